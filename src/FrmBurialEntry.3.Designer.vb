@@ -1,0 +1,53 @@
+Partial Class FrmBurialEntry
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TxtTDS As System.Windows.Forms.TextBox
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents TxtDiscount As System.Windows.Forms.TextBox
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents CHKCUSTOMER As System.Windows.Forms.CheckBox
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents CboBranch As System.Windows.Forms.ComboBox
+    Friend WithEvents PhotoPicture As System.Windows.Forms.PictureBox
+    Friend WithEvents PhotoPicture1 As System.Windows.Forms.PictureBox
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Public WithEvents cmdFile As System.Windows.Forms.Button
+    Public WithEvents cmdSnap As System.Windows.Forms.Button
+    Public WithEvents cmdphotoclear As System.Windows.Forms.Button
+    Public WithEvents cmdCamara As System.Windows.Forms.Button
+    Public WithEvents cmdCloseCamara As System.Windows.Forms.Button
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents FrameView As System.Windows.Forms.Panel
+    Friend WithEvents CboDeathV As System.Windows.Forms.ComboBox
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents MsfView As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents MsfSpecial As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents TxtFilter As System.Windows.Forms.TextBox
+    Friend WithEvents CboFilter As System.Windows.Forms.ComboBox
+    Friend WithEvents CmbParty1 As System.Windows.Forms.ComboBox
+    Friend WithEvents TxtSearchBillNoTo As System.Windows.Forms.TextBox
+    Friend WithEvents DtpViewTo As System.Windows.Forms.DateTimePicker
+    Friend WithEvents TxtTombNoV As System.Windows.Forms.TextBox
+    Friend WithEvents TxtSearchBillNo As System.Windows.Forms.TextBox
+    Friend WithEvents Label58 As System.Windows.Forms.Label
+    Friend WithEvents C1FlexGrid1 As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents Label57 As System.Windows.Forms.Label
+    Friend WithEvents Label60 As System.Windows.Forms.Label
+    Friend WithEvents Label61 As System.Windows.Forms.Label
+    Friend WithEvents CboBuriedByV As System.Windows.Forms.ComboBox
+    Friend WithEvents CboNode As System.Windows.Forms.ComboBox
+    Friend WithEvents Label63 As System.Windows.Forms.Label
+    Friend WithEvents DtpView As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label64 As System.Windows.Forms.Label
+    Friend WithEvents Label59 As System.Windows.Forms.Label
+    Friend WithEvents ChkRecdBy As System.Windows.Forms.CheckBox
+    Friend WithEvents CboCemeteryV As System.Windows.Forms.ComboBox
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents Label62 As System.Windows.Forms.Label
+    Friend WithEvents ComboBox5 As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBox6 As System.Windows.Forms.ComboBox
+    Friend WithEvents SkTimer As System.Windows.Forms.Timer
+    Friend WithEvents CmbParty As System.Windows.Forms.ComboBox
+    Friend WithEvents TxtRemarks As System.Windows.Forms.TextBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,21 @@
+Option Strict Off
+Option Explicit On
+
+Imports ADODB
+Partial Public Class FrmGiftVoucherReceiptS
+	Inherits System.Windows.Forms.Form
+
+	Private Sub CmdSave_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CmdSave.Click
+		
+	End Sub
+	
+	Private Sub RecPrint()
+		SKPrintDialog.ShowDialog()
+		' Only the printer name is copied onto SKPrint here.
+		SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
+		' Set after the dialog closes, so one copy prints whatever count the user chose.
+		SKPrint.PrinterSettings.Copies = 1
+		SKPrint.Print()
+	End Sub
+    
+End Class

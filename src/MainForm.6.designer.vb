@@ -1,0 +1,63 @@
+Partial Class MainForm
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents TxtTotDr1 As System.Windows.Forms.TextBox
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents TxtTranNo As System.Windows.Forms.TextBox
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents TxtTotCr1 As System.Windows.Forms.TextBox
+    Friend WithEvents TxtTotBal1 As System.Windows.Forms.TextBox
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents TxtTotDr As System.Windows.Forms.TextBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents TxtTotCr As System.Windows.Forms.TextBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents TxtTotBal As System.Windows.Forms.TextBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents CmbParty As System.Windows.Forms.ComboBox
+    Friend WithEvents ChkAreaShow As System.Windows.Forms.CheckBox
+    Friend WithEvents cboProject As System.Windows.Forms.ComboBox
+    Friend WithEvents CboBranch As System.Windows.Forms.ComboBox
+    Friend WithEvents DtpTranDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents MnuTravelsDataTransfer As System.Windows.Forms.MenuItem
+    Friend WithEvents MsfBank As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents MsfSalPopUp As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents MenuItem378 As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuBrokerMaster As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuSubscriptionEntry As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuSubscriptionMaster As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuSubscriptionAudit As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuSubscriptionStatusReport As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuHarvestEntry As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuHarvestReceipt As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuMemberList As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuFestivalMasters As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuFestivalReceipt As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuMemberCollectionReport As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem380 As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuBranchCashTransfer As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem381 As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuCustomerCelebration As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuCardCollectionReport As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuReceiptMasters As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuReceipts As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuRoomRentReceipt As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuRoomsMaster As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuRoomsAddress As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuRoomsArea As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuRoomsParty As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuLedger As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuRoomAdvanceReceipt As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuRoomAdvanceRefund As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuHarvestReport As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuMemberListEdit As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuSubScriptionReceiptIssueReport As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuBurialEntry As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuGiftVoucherIssue As System.Windows.Forms.MenuItem
+
+End Class
