@@ -3,7 +3,7 @@ Partial Public Class FrmHouseRoomTransfer
     Inherits System.Windows.Forms.Form
 
     Dim StrRnoTransfer As Long
-    Dim HType, HouseStr As String
+    Dim HouseStr As String
     Dim HoCon As Boolean
 
     Friend WithEvents CboColl As System.Windows.Forms.ComboBox

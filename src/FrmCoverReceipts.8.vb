@@ -49,71 +49,71 @@ Partial Public Class FrmCoverReceipts
         FileOpen(1, SKCurDir & "\SupSales.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
         If UCase(Trim(compcode)) = "SRR50" Then
             PRINTLINE = "MODEL TRADING CO"
-            PrintLine(1, Chr(&H1B) & "!" & Chr(18) & Space(17) & PRINTLINE & Chr(&H1B) & "!" & Chr(2))
+            FileSystem.PrintLine(1, Chr(&H1B) & "!" & Chr(18) & Space(17) & PRINTLINE & Chr(&H1B) & "!" & Chr(2))
             PRINTLINE = "SAMPLE TOWN - 600 000."
-            PrintLine(1, Space(Format((48 - Len(Trim(PRINTLINE))) / 2, "0")) & Trim(PRINTLINE))
+            FileSystem.PrintLine(1, Space(Format((48 - Len(Trim(PRINTLINE))) / 2, "0")) & Trim(PRINTLINE))
             PRINTLINE = "PHONE  : 00000 000000"
-            PrintLine(1, Space(Format((48 - Len(Trim(PRINTLINE))) / 2, "0")) & Trim(PRINTLINE))
+            FileSystem.PrintLine(1, Space(Format((48 - Len(Trim(PRINTLINE))) / 2, "0")) & Trim(PRINTLINE))
         End If
         PST(1) = RSet("Date  : " & Format(filedate, "dd/MMM/yyyy"), 19)
-        PrintLine(1, " -----------------------------------------------")
+        FileSystem.PrintLine(1, " -----------------------------------------------")
         If UCase(Trim(compcode)) = "SRR50" Then
             PST(0) = LSet("", 28)
         Else
 
             PST(0) = LSet("Bill No : " & Trim(recisssno), 28)
         End If
-        PrintLine(1, Space(1) & PST(0) & PST(1))
+        FileSystem.PrintLine(1, Space(1) & PST(0) & PST(1))
         millname = ""
         CRS = SKDATA("Select * from customer where CusCode=(Select top 1 cusCode from " & TRANDB & ".Dbo.Outstanding S where isnull(S.Flag,'') in('HARV') and refno=" & Val(newrefno) & " and RecIssNo=" & Val(recisssno) & " and yearcontrol='" & Replace(Trim(fileno), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & filedate.ToString("dd/MMM/yyyy") & "') ", MainCon)
         If CRS.Read = True Then
             PRINTLINE = " -----------------------------------------------"
-            PrintLine(1, PRINTLINE)
+            FileSystem.PrintLine(1, PRINTLINE)
             PRINTLINE = CRS.Item("cuscode") & ""
             If Trim(PRINTLINE) <> "" Then
                 PRINTLINE = LSet(Val(Trim(PRINTLINE)), 46)
-                PrintLine(1, Space(1) & PRINTLINE)
+                FileSystem.PrintLine(1, Space(1) & PRINTLINE)
             End If
             PRINTLINE = CRS.Item("cusname") & ""
             If Trim(PRINTLINE) <> "" Then
                 PRINTLINE = LSet(Trim(PRINTLINE), 46)
                 millname = PRINTLINE
-                PrintLine(1, Space(1) & PRINTLINE)
+                FileSystem.PrintLine(1, Space(1) & PRINTLINE)
             End If
             PRINTLINE = CRS.Item("doorno") & " " & CRS.Item("add1") & ""
             If Trim(PRINTLINE) <> "" Then
                 PRINTLINE = LSet(Trim(PRINTLINE), 46)
-                PrintLine(1, Space(1) & PRINTLINE)
+                FileSystem.PrintLine(1, Space(1) & PRINTLINE)
             End If
             PRINTLINE = CRS.Item("add2") & ""
             If Trim(PRINTLINE) <> "" Then
                 PRINTLINE = LSet(Trim(PRINTLINE), 46)
-                PrintLine(1, Space(1) & PRINTLINE)
+                FileSystem.PrintLine(1, Space(1) & PRINTLINE)
             End If
             PRINTLINE = CRS.Item("add3") & ""
             If Trim(PRINTLINE) <> "" Then
                 PRINTLINE = LSet(Trim(PRINTLINE), 46)
-                PrintLine(1, Space(1) & PRINTLINE)
+                FileSystem.PrintLine(1, Space(1) & PRINTLINE)
             End If
             PRINTLINE = CRS.Item("area") & ""
             If Trim(PRINTLINE) <> "" Then
                 PRINTLINE = LSet(Trim(PRINTLINE), 46)
-                PrintLine(1, Space(1) & PRINTLINE)
+                FileSystem.PrintLine(1, Space(1) & PRINTLINE)
             End If
             PRINTLINE = CRS.Item("city") & IIf(Trim(CRS.Item("pincode") & "") = "", "", "-") & CRS.Item("pincode") & ""
             If Trim(PRINTLINE) <> "" Then
                 PRINTLINE = LSet(Trim(PRINTLINE), 46)
-                PrintLine(1, Space(1) & PRINTLINE)
+                FileSystem.PrintLine(1, Space(1) & PRINTLINE)
             End If
             PRINTLINE = CRS.Item("phone") & "" & CRS.Item("cell") & ""
             If Trim(PRINTLINE) <> "" Then
                 PRINTLINE = LSet(Trim(PRINTLINE), 46)
-                PrintLine(1, Space(1) & PRINTLINE)
+                FileSystem.PrintLine(1, Space(1) & PRINTLINE)
             End If
         End If
         CRS.Close()
         PRINTLINE = " -----------------------------------------------"
-        PrintLine(1, PRINTLINE)
+        FileSystem.PrintLine(1, PRINTLINE)
         CRS = SKDATA("Select * from Collection S where refno=" & Val(newrefno) & " and RecIssNo=" & Val(recisssno) & " and yearcontrol='" & Replace(Trim(fileno), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & filedate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='R'", TranCon)
         If CRS.Read = True Then
             RFLAG = "CARD"
@@ -131,9 +131,9 @@ Partial Public Class FrmCoverReceipts
         If UCase(Trim(compcode)) = "SRR50" Then
             PRINTLINE = "Receipt No : " & Trim(recisssno)
         End If
-        PrintLine(1, Chr(&H1B) & "! " & Space(Format((26 - Len(Trim(PRINTLINE))) / 2, "0")) & Trim(PRINTLINE) & Chr(&H1B) & "!" & Chr(2))
+        FileSystem.PrintLine(1, Chr(&H1B) & "! " & Space(Format((26 - Len(Trim(PRINTLINE))) / 2, "0")) & Trim(PRINTLINE) & Chr(&H1B) & "!" & Chr(2))
         PRINTLINE = " -----------------------------------------------"
-        PrintLine(1, PRINTLINE)
+        FileSystem.PrintLine(1, PRINTLINE)
         TOTALBAGBILL = 0
         Dim TotBalanceAmount As Double = 0.0,
 TotDiscount As Double = 0.0,
@@ -143,33 +143,33 @@ Balanceamount As Double = 0.0
             PRINTLINE = Val(CRS.Item("Amount") & "") + Val(CRS.Item("Discount") & "")
             TotDiscount = Val(CRS.Item("discount") & "")
             PRINTLINE = "Received Rs " & Format(Val(PRINTLINE), "0.00") & " /-"
-            PrintLine(1, Space(1) & PRINTLINE)
+            FileSystem.PrintLine(1, Space(1) & PRINTLINE)
             PRINTLINE = Val(CRS.Item("Amount") & "") + Val(CRS.Item("Discount") & "")
             If Val(PRINTLINE) < 0 Then
                 PRINTLINE = (Val(PRINTLINE) * -1)
             End If
             PRINTLINE = "(" & SKPer.NoToWord(Val(PRINTLINE)) & ")"
             If Len(Trim(PRINTLINE)) > 46 Then
-                PrintLine(1, Space(1) & Mid(Trim(PRINTLINE), 1, 46))
-                PrintLine(1, Space(1) & Mid(Trim(PRINTLINE), 47, 46))
+                FileSystem.PrintLine(1, Space(1) & Mid(Trim(PRINTLINE), 1, 46))
+                FileSystem.PrintLine(1, Space(1) & Mid(Trim(PRINTLINE), 47, 46))
             Else
-                PrintLine(1, Space(1) & PRINTLINE)
+                FileSystem.PrintLine(1, Space(1) & PRINTLINE)
 
             End If
             PRINTLINE = "by " & RFLAG & " from "
-            PrintLine(1, Space(1) & PRINTLINE)
-            PrintLine(1, Space(1) & "M/s. " & millname)
+            FileSystem.PrintLine(1, Space(1) & PRINTLINE)
+            FileSystem.PrintLine(1, Space(1) & "M/s. " & millname)
             PRINTLINE = "towards settlement of"
-            PrintLine(1, Space(1) & PRINTLINE)
+            FileSystem.PrintLine(1, Space(1) & PRINTLINE)
             PST(0) = LSet("Sno.", 5)
             PST(1) = LSet("BillNo", 14)
             PST(2) = LSet("Date", 12)
             PST(3) = RSet("Amount", 15)
             PRINTLINE = " -----------------------------------------------"
-            PrintLine(1, PRINTLINE)
-            PrintLine(1, Space(1) & PST(0) & PST(1) & PST(2) & PST(3))
+            FileSystem.PrintLine(1, PRINTLINE)
+            FileSystem.PrintLine(1, Space(1) & PST(0) & PST(1) & PST(2) & PST(3))
             PRINTLINE = " -----------------------------------------------"
-            PrintLine(1, PRINTLINE)
+            FileSystem.PrintLine(1, PRINTLINE)
         Else
             MsgBox("Invalid Entry")
             CRS.Close()
@@ -204,48 +204,48 @@ Balanceamount As Double = 0.0
             TotBalanceAmount = TotBalanceAmount + Val(PRINTLINE)
 
             PRINTLINE = ""
-            PrintLine(1, Space(1) & PST(0) & PST(1) & PST(2) & PST(3))
+            FileSystem.PrintLine(1, Space(1) & PST(0) & PST(1) & PST(2) & PST(3))
         End While
         PRINTLINE = " -----------------------------------------------"
-        PrintLine(1, PRINTLINE)
+        FileSystem.PrintLine(1, PRINTLINE)
         PST(0) = LSet("", 5)
         PST(1) = LSet("Total", 14)
         PST(2) = LSet("", 12)
         PST(3) = RSet(Format(Val(TotBalanceAmount), "0.00"), 15)
         PRINTLINE = ""
-        PrintLine(1, Space(1) & PST(0) & PST(1) & PST(2) & PST(3))
+        FileSystem.PrintLine(1, Space(1) & PST(0) & PST(1) & PST(2) & PST(3))
         If Val(TotDiscount) <> 0 Then
             PST(0) = LSet("", 5)
             PST(1) = LSet("Discount", 14)
             PST(2) = LSet("", 12)
             PST(3) = RSet(Format(Val(TotDiscount), "0.00"), 15)
             PRINTLINE = ""
-            PrintLine(1, Space(1) & PST(0) & PST(1) & PST(2) & PST(3))
+            FileSystem.PrintLine(1, Space(1) & PST(0) & PST(1) & PST(2) & PST(3))
             PRINTLINE = " -----------------------------------------------"
-            PrintLine(1, PRINTLINE)
+            FileSystem.PrintLine(1, PRINTLINE)
             PST(0) = LSet("", 5)
             PST(1) = LSet("Received", 14)
             PST(2) = LSet("", 12)
             PST(3) = RSet(Format(Val(TotBalanceAmount) + Val(TotDiscount), "0.00"), 15)
             PRINTLINE = ""
-            PrintLine(1, Space(1) & PST(0) & PST(1) & PST(2) & PST(3))
+            FileSystem.PrintLine(1, Space(1) & PST(0) & PST(1) & PST(2) & PST(3))
         End If
         PRINTLINE = " -----------------------------------------------"
-        PrintLine(1, PRINTLINE)
-        PrintLine(1, " ")
-        PrintLine(1, " ")
-        PrintLine(1, " ")
-        PrintLine(1, " ")
-        PrintLine(1, Chr(&H1B) & "!" & Chr(14) & "Receiver's Signature      Cashier's Signature " & Chr(&H1B) & "!" & Chr(1))
-        PrintLine(1, " ")
-        PrintLine(1, " ")
-        PrintLine(1, ".")
-        PrintLine(1, Chr(&H1B) & Chr(105))
+        FileSystem.PrintLine(1, PRINTLINE)
+        FileSystem.PrintLine(1, " ")
+        FileSystem.PrintLine(1, " ")
+        FileSystem.PrintLine(1, " ")
+        FileSystem.PrintLine(1, " ")
+        FileSystem.PrintLine(1, Chr(&H1B) & "!" & Chr(14) & "Receiver's Signature      Cashier's Signature " & Chr(&H1B) & "!" & Chr(1))
+        FileSystem.PrintLine(1, " ")
+        FileSystem.PrintLine(1, " ")
+        FileSystem.PrintLine(1, ".")
+        FileSystem.PrintLine(1, Chr(&H1B) & Chr(105))
         FileClose(1)
         If Dir(SKCurDir & "\SupSalPrint.Bat", FileAttribute.Normal) = "" Then
             FileOpen(1, SKCurDir & "\SupSalPrint.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-            PrintLine(1, "type " & SKCurDir & "\SupSales.txt>Prn")
-            PrintLine(1, "Exit")
+            FileSystem.PrintLine(1, "type " & SKCurDir & "\SupSales.txt>Prn")
+            FileSystem.PrintLine(1, "Exit")
 
             FileClose(1)
         End If

@@ -1,6 +1,5 @@
 Imports System.Data.SqlClient
 Imports System.Security
-Imports System.String
 Partial Public Class FrmGiftVoucherAudit
     Inherits System.Windows.Forms.Form
 

@@ -49,18 +49,18 @@ Partial Public Class FrmGiftVoucherIssueToCustomer
         nDisCount = 0
         Do While Not EOF(1)
             i = i + 1
-            con.ap = LineInput(1)
+            conset.ap = LineInput(1)
             If i = 1 Then
-                AcNo = Mid(con.ap, InStr(1, con.ap, ":") + 1)
+                AcNo = Mid(conset.ap, InStr(1, conset.ap, ":") + 1)
             ElseIf i = 2 Then
-                RefNo = Mid(con.ap, InStr(1, con.ap, ":") + 1)
+                RefNo = Mid(conset.ap, InStr(1, conset.ap, ":") + 1)
             ElseIf i = 3 Then
-                RecNam = Mid(con.ap, InStr(1, con.ap, ":") + 1)
+                RecNam = Mid(conset.ap, InStr(1, conset.ap, ":") + 1)
             ElseIf i = 4 Then
-                SubNo = Mid(con.ap, InStr(1, con.ap, ":") + 1)
+                SubNo = Mid(conset.ap, InStr(1, conset.ap, ":") + 1)
             ElseIf i = 5 Then
                 Dim stDate As DateTime
-                stDate = Mid(con.ap, InStr(1, con.ap, ":") + 1)
+                stDate = Mid(conset.ap, InStr(1, conset.ap, ":") + 1)
                 ' Round-tripping through "dd/MMM/yyyy" drops any time part, so the date matches
                 ' the rdate literal built in every query below.
                 ChqDat = CDate(stDate.ToString("dd/MMM/yyyy"))

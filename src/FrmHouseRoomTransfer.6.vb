@@ -1,7 +1,6 @@
 Partial Public Class FrmHouseRoomTransfer
     Inherits System.Windows.Forms.Form
 
-    Dim HTypeTransfer As String
 
     Private Sub TxtChqNo_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtChqNo.Leave
         BackColorSk(sender, 0)

@@ -4,7 +4,7 @@ Imports System.Drawing.Printing
 Partial Public Class FrmMemberList
     Inherits System.Windows.Forms.Form
 
-    Private Sub PriroLor1_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs) Handles PriroLor1.PrintPage
+    Private Sub PriroLor1_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs) Handles SKPrint1.PrintPage
         If (ChkMemberCard.Checked) = True Then
             Dim Ln As Integer
             Dim ps As String = ""

@@ -1,6 +1,6 @@
 Imports LORVAREL.ClsMain
 Imports System.Data.SqlClient
-Partial Public Class reportform
+Partial Friend Class reportform
     Inherits System.Windows.Forms.Form
     ''' <summary>
     ''' Builds a member query from the field chosen by MainForm.rep and the ticked values. It then

@@ -42,6 +42,42 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("127.0.0.1")> _
+        Public ReadOnly Property SqlServer() As String
+            Get
+                Return CType(Me("SqlServer"), String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("1433")> _
+        Public ReadOnly Property SqlPort() As Integer
+            Get
+                Return CType(Me("SqlPort"), Integer)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("sa")> _
+        Public ReadOnly Property SqlUser() As String
+            Get
+                Return CType(Me("SqlUser"), String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("LorvarelSa1")> _
+        Public ReadOnly Property SqlPassword() As String
+            Get
+                Return CType(Me("SqlPassword"), String)
+            End Get
+        End Property
     End Class
 End Namespace
 

@@ -1,0 +1,20 @@
+Public Class FrmBankMaster
+
+    Public Sub New()
+        ' This call is required by the designer.
+        InitializeComponent()
+        ' Add any initialization after the InitializeComponent() call.
+        Me.MdiParent = MainForm
+        MainForm.Show()
+    End Sub
+
+    ''' <summary>
+    ''' Closing the form shows MainForm.Picture1 again and clears VFrmBankMaster, so the BANK MASTER
+    ''' menu opens it again.
+    ''' </summary>
+    Private Sub FrmBankMaster_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        MainForm.Picture1.Visible = True
+        VFrmBankMaster = False
+        MainForm.ViewSet()
+    End Sub
+End Class

@@ -1,0 +1,19 @@
+Public Class FrmDateChange
+
+    Public Sub New()
+        ' This call is required by the designer.
+        InitializeComponent()
+        ' Add any initialization after the InitializeComponent() call.
+        Me.MdiParent = MainForm
+        MainForm.Show()
+    End Sub
+
+    ''' <summary>
+    ''' The CHANGE CURRENT DATE menu has no open flag for this form; it checks Visible instead, so
+    ''' closing only shows MainForm.Picture1 again.
+    ''' </summary>
+    Private Sub FrmDateChange_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        MainForm.Picture1.Visible = True
+        MainForm.ViewSet()
+    End Sub
+End Class

@@ -1,0 +1,20 @@
+Public Class FrmOperDepartMent
+
+    Public Sub New()
+        ' This call is required by the designer.
+        InitializeComponent()
+        ' Add any initialization after the InitializeComponent() call.
+        Me.MdiParent = MainForm
+        MainForm.Show()
+    End Sub
+
+    ''' <summary>
+    ''' Closing the form shows MainForm.Picture1 again and clears VFrmOperDepartMent, so the
+    ''' OPERATOR / STAFF STATUS menu opens it again.
+    ''' </summary>
+    Private Sub FrmOperDepartMent_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        MainForm.Picture1.Visible = True
+        VFrmOperDepartMent = False
+        MainForm.ViewSet()
+    End Sub
+End Class

@@ -1,0 +1,20 @@
+Public Class FrmSavDayBook
+
+    Public Sub New()
+        ' This call is required by the designer.
+        InitializeComponent()
+        ' Add any initialization after the InitializeComponent() call.
+        Me.MdiParent = MainForm
+        MainForm.Show()
+    End Sub
+
+    ''' <summary>
+    ''' Closing the form shows MainForm.Picture1 again and clears VFrmSavDayBook, so the DAY BOOK
+    ''' menu opens it again.
+    ''' </summary>
+    Private Sub FrmSavDayBook_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        MainForm.Picture1.Visible = True
+        conset.VFrmSavDayBook = False
+        MainForm.ViewSet()
+    End Sub
+End Class

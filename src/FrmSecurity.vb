@@ -1,0 +1,20 @@
+Public Class FrmSecurity
+
+    Public Sub New()
+        ' This call is required by the designer.
+        InitializeComponent()
+        ' Add any initialization after the InitializeComponent() call.
+        Me.MdiParent = MainForm
+        MainForm.Show()
+    End Sub
+
+    ''' <summary>
+    ''' Closing the form shows MainForm.Picture1 again and clears VFrmSecurity, so the SECURITY
+    ''' MASTER menu opens it again.
+    ''' </summary>
+    Private Sub FrmSecurity_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        MainForm.Picture1.Visible = True
+        conset.VFrmSecurity = False
+        MainForm.ViewSet()
+    End Sub
+End Class
