@@ -9,6 +9,8 @@ Namespace Tests
         Public ReadOnly Seen As New List(Of String)
         ''' <summary>A test's own handling of a modal form; returns True when it handled it.</summary>
         Public Handler As Func(Of Form, Boolean)
+        ''' <summary>The path typed into the last file dialog.</summary>
+        Public LastFile As String
         Private ReadOnly Answers As New Queue(Of String)
         Private WithEvents Poll As Timer
 
@@ -23,8 +25,9 @@ Namespace Tests
             End If
         End Sub
 
-        ''' <summary>Queues answers: "Yes", "No", "OK", "Cancel", "Retry" for message boxes, any text
-        ''' for an input box (the text is typed, then OK pressed).</summary>
+        ''' <summary>Queues answers: "Yes", "No", "OK", "Cancel", "Retry" for message boxes, the text
+        ''' of a button of the program's own prompts, a path for a file dialog, any text for an input
+        ''' box (typed, then OK pressed).</summary>
         Public Sub Answer(ParamArray values As String())
             For Each v In values
                 Answers.Enqueue(v)
@@ -62,20 +65,42 @@ Namespace Tests
                     End If
                     f.DialogResult = result
                 ElseIf TypeOf f Is PrintPreviewDialog Then
+                    Seen.Add("(" & f.Text & ")")
                     f.DialogResult = DialogResult.OK
                 Else
-                    ' An input box: one text box and an OK button.
-                    Dim boxes = AllControls(f).OfType(Of TextBox).ToList()
-                    Dim ok = AllControls(f).OfType(Of Button).FirstOrDefault(Function(b) b.DialogResult = DialogResult.OK OrElse b.Text.Replace("&", "").ToUpper = "OK")
-                    If boxes.Count = 1 AndAlso ok IsNot Nothing Then
-                        Seen.Add(AllControls(f).OfType(Of Label).Select(Function(l) l.Text).FirstOrDefault() & "")
+                    Dim buttons = AllControls(f).OfType(Of Button).ToList()
+                    Dim boxes = AllControls(f).OfType(Of TextBox).Where(Function(b) b.Visible).ToList()
+                    Dim ok = buttons.FirstOrDefault(Function(b) b.DialogResult = DialogResult.OK OrElse b.Text.Replace("&", "").ToUpper = "OK")
+                    Dim fileName = AllControls(f).OfType(Of ComboBox).FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                    Dim labels = String.Join(" ", AllControls(f).OfType(Of Label).Where(Function(l) l.Visible AndAlso l.Text <> "").Select(Function(l) l.Text))
+                    If Answers.Count > 0 AndAlso Named(buttons, Answers.Peek()) IsNot Nothing Then
+                        ' The program's own prompts (FrmMsgBox...): the answer names a button.
+                        Seen.Add(labels)
+                        Named(buttons, Answers.Dequeue()).PerformClick()
+                    ElseIf Named(buttons, "Save", "Open") IsNot Nothing AndAlso fileName IsNot Nothing Then
+                        ' A file dialog: the answer is the path, else a new file in the temp folder.
+                        Seen.Add("(" & f.Text & ")")
+                        fileName.Text = If(Answers.Count > 0, Answers.Dequeue(), Path.Combine(Path.GetTempPath(), "lorvarel-" & Guid.NewGuid().ToString("N") & ".xls"))
+                        LastFile = fileName.Text
+                        Named(buttons, "Save", "Open").PerformClick()
+                    ElseIf boxes.Count = 1 AndAlso ok IsNot Nothing Then
+                        ' An input box: the answer is typed, then OK.
+                        Seen.Add(labels)
                         boxes(0).Text = If(Answers.Count > 0, Answers.Dequeue(), "")
                         ok.PerformClick()
                         If f.Visible Then f.DialogResult = DialogResult.OK
+                    ElseIf ok IsNot Nothing OrElse Named(buttons, "Print") IsNot Nothing Then
+                        ' Print and page set-up dialogs: accepted as they stand.
+                        Seen.Add("(" & f.Text & ")")
+                        If ok IsNot Nothing Then ok.PerformClick() Else Named(buttons, "Print").PerformClick()
                     End If
                 End If
             Next
         End Sub
+
+        Private Function Named(buttons As List(Of Button), ParamArray texts As String()) As Button
+            Return buttons.FirstOrDefault(Function(b) texts.Contains(b.Text.Replace("&", ""), StringComparer.OrdinalIgnoreCase))
+        End Function
 
         Private Function AllControls(parent As Control) As IEnumerable(Of Control)
             Dim list As New List(Of Control)
