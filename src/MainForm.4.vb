@@ -253,8 +253,8 @@ Err_Handler:
             .Top = 150
             .Height = 550
             .Columns(0).Width = 325
-            .Columns(1).Width = 0
-            .Columns(2).Width = 0
+            .Columns(1).Width = .Columns(1).MinimumWidth
+            .Columns(2).Width = .Columns(2).MinimumWidth
             ' This scrolls to the last row. The guard skips it for an empty list, where setting
             ' the index would fail.
             If .RowCount > 0 Then .FirstDisplayedScrollingRowIndex = .RowCount - 1
