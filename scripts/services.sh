@@ -20,6 +20,11 @@ if ! pg_lsclusters -h | grep -q online; then
     CLUSTER=$(pg_lsclusters -h | awk 'NR==1{print $1" "$2}')
     pg_ctlcluster $CLUSTER start
 fi
+# Every connection of the program is a session of the stand-in with its own PostgreSQL connection.
+if [ "$($SU "psql -tAc 'show max_connections'")" -lt 300 ]; then
+    $SU "psql -qc 'alter system set max_connections = 300'"
+    pg_ctlcluster $(pg_lsclusters -h | awk 'NR==1{print $1" "$2}') restart
+fi
 $SU "psql -tAc \"select 1 from pg_roles where rolname='lorvarel'\"" | grep -q 1 ||
     $SU "psql -qc \"create role lorvarel login superuser password 'lorvarel'\""
 $SU "psql -tAc \"select 1 from pg_database where datname='lorvarel'\"" | grep -q 1 ||

@@ -4,6 +4,7 @@
 set -euo pipefail
 ROOT="$(cd "$(dirname "$0")/.." && pwd)"
 dotnet build "$ROOT/stubs/SqlServerStandIn/SqlServerStandIn.vbproj" -nologo -v:q
+dotnet build "$ROOT/stubs/Smtp/Smtp.vbproj" -nologo -v:q
 dotnet build "$ROOT/tests/LORVAREL.Tests/LORVAREL.Tests.vbproj" -nologo -v:q
 bash "$ROOT/scripts/services.sh"
 cd "$ROOT/tests/LORVAREL.Tests/bin/Debug/net48"

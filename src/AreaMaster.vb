@@ -145,7 +145,8 @@ Public Class AreaMaster
                 R = R + 1
             Loop
             .AutoSizeCols()
-            .Row = 1
+            ' The cursor goes to the first area; an empty list (a new church) has none.
+            If .Rows.Count > 1 Then .Row = 1
             .Focus()
         End With
     End Sub

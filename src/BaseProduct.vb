@@ -1,4 +1,4 @@
-''' <summary>Runs the program's stored procedures on the main database.</summary>
+''' <summary>Runs the program's stored procedures on the year's database, whose tables they write.</summary>
 Module BaseProduct
 
     ''' <summary>
@@ -6,7 +6,7 @@ Module BaseProduct
     ''' parameters, in that order. The callers name the procedure there and pass Sql as "".
     ''' </summary>
     Public Sub QueryBasedFill(ByVal Sql As String, ByVal PValue() As String)
-        Using Con As New SqlConnection(MainStr)
+        Using Con As New SqlConnection(TranStr)
             Con.Open()
             Dim Cmd As New SqlCommand("", Con)
             Dim Args As String = ""

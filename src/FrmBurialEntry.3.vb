@@ -122,8 +122,8 @@ Partial Public Class FrmBurialEntry
         Dim objtip As System.Windows.Forms.ToolTip
         Dim strbranch As String
         EntMode = 1
-        PhotoPicture.Load(SKCurDir & "\sksun.jpg")
-        PhotoPicture1.Load(SKCurDir & "\sksun.jpg")
+        PhotoPicture.Load(SKCurDir & "/sksun.jpg")
+        PhotoPicture1.Load(SKCurDir & "/sksun.jpg")
         TxtSubNo.Text = ""
         MsfSpecial.Visible = False
         ' Clears the previous entry's reference numbers. ERefNo 0 means no entry is being edited.

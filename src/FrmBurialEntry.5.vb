@@ -43,7 +43,7 @@ Partial Public Class FrmBurialEntry
 
         StrColumn = StrColumn + "upstaff,"
         ' Val turns a non-numeric user code into 0.
-        StrInsert = StrInsert + Val(Trim(My.Forms.frmSKSUNMAIN.lblusercode.Text)) & ","
+        StrInsert = StrInsert & Val(Trim(My.Forms.frmSKSUNMAIN.lblusercode.Text)) & ","
 
         StrColumn = StrColumn + "uptime,"
         ' Parts are not zero-padded, so 9:05:07 is stored as "9:5:7".

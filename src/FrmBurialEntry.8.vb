@@ -10,9 +10,9 @@ Partial Public Class FrmBurialEntry
         SendMessage(hCap, 1074, 0, 0)
         ' The capture is saved under this node's id, and that same file is then shown in the
         ' picture box.
-        myCapture.SKWeb(hCap, WM_CAP_FILE_SAVEDIBA, 0, SKCurDir + "\" + Node_Id + ".JPG")
+        myCapture.SKWeb(hCap, WM_CAP_FILE_SAVEDIBA, 0, SKCurDir + "\" + Node_Id + ".jpg")
         SendMessage(hCap, 1074, -1, 0)
-        PhotoPicture.Load(SKCurDir + "\" + Node_Id + ".jpg")
+        PhotoPicture.Load(SKCurDir + "/" + Node_Id + ".jpg")
         cmdCloseCamara_Click(cmdCloseCamara, e)
         CboBuriedBy.Focus()
     End Sub
@@ -20,7 +20,7 @@ Partial Public Class FrmBurialEntry
 
 #Region " Code for loading default image"
     Private Sub cmdphotoclear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdphotoclear.Click
-        PhotoPicture.Load(SKCurDir + "\sksun.jpg")
+        PhotoPicture.Load(SKCurDir + "/sksun.jpg")
     End Sub
 #End Region
 #Region "File Loading"
@@ -30,13 +30,13 @@ Partial Public Class FrmBurialEntry
         ' Dir returns an empty string when the chosen file does not exist, so the default picture
         ' is used.
         If Trim(SKOpenFileDialog.FileName) = "" Or Dir(SKOpenFileDialog.FileName) = "" Then
-            PhotoPicture.Load(SKCurDir + "\sksun.jpg")
+            PhotoPicture.Load(SKCurDir + "/sksun.jpg")
         Else
             ' The default picture is shown before the copy, so if the copy throws, the default
             ' stays on screen.
-            PhotoPicture.Load(SKCurDir + "\sksun.jpg")
+            PhotoPicture.Load(SKCurDir + "/sksun.jpg")
             FileCopy(SKOpenFileDialog.FileName, SKCurDir + "\" + Node_Id + ".jpg")
-            PhotoPicture.Load(SKCurDir + "\" + Node_Id + ".jpg")
+            PhotoPicture.Load(SKCurDir + "/" + Node_Id + ".jpg")
         End If
         PhotoPicture.Visible = True
         PhotoPicture1.Visible = False

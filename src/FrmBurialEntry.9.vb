@@ -134,15 +134,15 @@ Partial Public Class FrmBurialEntry
                 If Not Trim(.Item(.Row, "PictPath") & "") = "" Then
                     Str = Trim(.Item(.Row, "PictPath") & "")
                     If Not Dir$(PICTPATH & "\" & Str) = "" Then
-                        Me.PhotoPicture.Load(PICTPATH & "\" & Str)
-                        Me.PhotoPicture1.Load(PICTPATH & "\" & Str)
+                        Me.PhotoPicture.Load(PICTPATH & "/" & Str)
+                        Me.PhotoPicture1.Load(PICTPATH & "/" & Str)
                     Else
-                        Me.PhotoPicture.Load(SKCurDir & "\lantalor.jpg")
-                        Me.PhotoPicture1.Load(SKCurDir & "\lantalor.jpg")
+                        Me.PhotoPicture.Load(SKCurDir & "/lantalor.jpg")
+                        Me.PhotoPicture1.Load(SKCurDir & "/lantalor.jpg")
                     End If
                 Else
-                    Me.PhotoPicture.Load(SKCurDir & "\lantalor.jpg")
-                    Me.PhotoPicture1.Load(SKCurDir & "\lantalor.jpg")
+                    Me.PhotoPicture.Load(SKCurDir & "/lantalor.jpg")
+                    Me.PhotoPicture1.Load(SKCurDir & "/lantalor.jpg")
                 End If
                 ' The search box stays hidden while a record is loaded for editing.
                 Me.TxtSearch.Visible = False

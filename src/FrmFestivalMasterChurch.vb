@@ -191,7 +191,7 @@ AutoGen:
 Edit_Rtn:
             If MainForm.RSS.IsClosed = False Then MainForm.RSS.Close()
             MainForm.StrSql = New SqlCommand("Select * from code", HeadMainCon)
-            MainForm.RSS = MainForm.StrSql.ExecuteReader
+            MainForm.RSS = MainForm.StrSql.ExecuteReader : MainForm.RSS.Close()
 
             MainForm.RSS = SKDATA("SELECT * FROM CODE", HeadMainCon)
             If MainForm.RSS.IsClosed = False Then MainForm.RSS.Close()
@@ -552,9 +552,11 @@ ErrGetHoConChk:
             MainForm.StrSql.ExecuteNonQuery()
             MainForm.RSS = MainForm.StrSql.ExecuteReader
             If MainForm.RSS.Read = False Then
+                MainForm.RSS.Close()
                 MsgBox("Invalid Account Name")
                 Exit Sub
             End If
+            MainForm.RSS.Close()
             CboBranch.Focus()
         ElseIf e.KeyCode = Keys.F1 Then
             Dim J As ComboBox
@@ -574,6 +576,7 @@ ErrGetHoConChk:
                 J.Items.Add(IIf(Trim(MainForm.RSS("CusName") & "") = "", "", Trim(MainForm.RSS("CusName") & "") & "`" & IIf(MainForm.RSS("CusCode") & "" = "", "", MainForm.RSS("CusCode") & "")))
                 R = R + 1
             Loop
+            MainForm.RSS.Close()
             ' R counts every row read, including empty-name items.
             If R > 0 Then J.Text = J.Items.Item(0) : J.Focus() Else MsgBox("Party Name Empty")
             J = Nothing

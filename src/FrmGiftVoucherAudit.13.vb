@@ -187,9 +187,9 @@ Partial Public Class FrmGiftVoucherAudit
                 .AlternatingRowsDefaultCellStyle.BackColor = Color.Beige
                 .DataSource = DSS.Tables("SKSuperOutParty" & Node_Id)
                 .Refresh()
-                ' The Code column is zero width, so it is hidden but can still be read by name
+                ' The Code column is narrowed to its least width, and can still be read by name
                 ' when a row is picked.
-                .Columns(0).Width = 425 : .Columns(1).Width = 0
+                .Columns(0).Width = 425 : .Columns(1).Width = .Columns(1).MinimumWidth
             End With
             ' CmbParty mirrors the typed text until a row is picked.
             CmbParty.Text = TxtSearch.Text

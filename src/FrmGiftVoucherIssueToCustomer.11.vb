@@ -204,9 +204,9 @@ Partial Public Class FrmGiftVoucherIssueToCustomer
                 .DataSource = Ds.Tables("SKSuperOutParty" & Node_Id)
                 .Refresh()
                 .Columns(0).Width = 425
-                ' Width 0 hides the Code column. DataSearch_KeyDown and RowEnter still read it by
-                ' name.
-                .Columns(1).Width = 0
+                ' The Code column is narrowed to its least width. DataSearch_KeyDown and RowEnter
+                ' still read it by name.
+                .Columns(1).Width = .Columns(1).MinimumWidth
             End With
             CmbParty.Text = TxtSearch.Text
         End With

@@ -203,9 +203,9 @@ Partial Public Class FrmGiftVoucherReceiptS
                 .DataSource = rs.Tables("SKSuperOutParty" & Node_Id)
                 .Refresh()
                 .Columns(0).Width = 425
-                ' The Code column is hidden by zero width but kept, because selection reads it by
-                ' the name "Code".
-                .Columns(1).Width = 0
+                ' The Code column is narrowed to its least width but kept, because selection reads
+                ' it by the name "Code".
+                .Columns(1).Width = .Columns(1).MinimumWidth
             End With
             CmbParty.Text = TxtSearch.Text
         End With

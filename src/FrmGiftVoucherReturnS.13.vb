@@ -206,7 +206,7 @@ Partial Public Class FrmGiftVoucherReturnS
                 .Refresh()
                 .Columns(0).Width = 425
                 ' Code stays in the grid because the row handlers read it by column name.
-                .Columns(1).Width = 0
+                .Columns(1).Width = .Columns(1).MinimumWidth
             End With
 
             ' CmbParty follows the typed text while the search is in progress.

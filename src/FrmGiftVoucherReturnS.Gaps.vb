@@ -1,4 +1,6 @@
-' Members that the pieces of FrmGiftVoucherReturnS use and that no piece declared.
+' Members that the pieces of FrmGiftVoucherReturnS use and that no piece declared. The SAVE
+' button's handler of FrmGiftVoucherReturnS.5.vb belongs to another form of that name and stays
+' out of the build (README.md); the button saves here as Enter in Remarks does.
 Partial Public Class FrmGiftVoucherReturnS
     Inherits System.Windows.Forms.Form
 
@@ -6,4 +8,12 @@ Partial Public Class FrmGiftVoucherReturnS
     ''' Serial number of the bill lines printed by Print2.
     ''' </summary>
     Dim lnCnt As Integer
+
+    ''' <summary>
+    ''' SAVE checks the party, the voucher name and every voucher of the range, then saves the
+    ''' return, as Enter in Remarks does.
+    ''' </summary>
+    Private Sub CmdSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdSave.Click
+        TxtRemarks_KeyDown(TxtRemarks, E1)
+    End Sub
 End Class

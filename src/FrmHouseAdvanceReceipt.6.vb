@@ -41,15 +41,15 @@ Partial Public Class FrmHouseAdvanceReceipt
 
         Dim StrFmt As New StringFormat
         StrFmt.Alignment = StringAlignment.Near
-        StrFmt.FormatFlags = StringFormatFlags.LineLimit
+        StrFmt.FormatFlags = StringFormatFlags.LineLimit Or StringFormatFlags.NoClip
 
         Dim StrFmt1 As New StringFormat
         StrFmt1.Alignment = StringAlignment.Far
-        StrFmt1.FormatFlags = StringFormatFlags.LineLimit
+        StrFmt1.FormatFlags = StringFormatFlags.LineLimit Or StringFormatFlags.NoClip
 
         Dim StrFmt2 As New StringFormat
         StrFmt2.Alignment = StringAlignment.Center
-        StrFmt2.FormatFlags = StringFormatFlags.LineLimit
+        StrFmt2.FormatFlags = StringFormatFlags.LineLimit Or StringFormatFlags.NoClip
 
 
         Dim Myrectangle As RectangleF

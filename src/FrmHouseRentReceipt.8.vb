@@ -65,13 +65,13 @@ Partial Public Class FrmHouseRentReceipt
         Page = 0
         FStL = New StringFormat
         FStL.Alignment = StringAlignment.Near
-        FStL.FormatFlags = StringFormatFlags.LineLimit
+        FStL.FormatFlags = StringFormatFlags.LineLimit Or StringFormatFlags.NoClip
         FStR = New StringFormat
         FStR.Alignment = StringAlignment.Far
-        FStR.FormatFlags = StringFormatFlags.LineLimit
+        FStR.FormatFlags = StringFormatFlags.LineLimit Or StringFormatFlags.NoClip
         FSt = New StringFormat
         FSt.Alignment = StringAlignment.Center
-        FSt.FormatFlags = StringFormatFlags.LineLimit
+        FSt.FormatFlags = StringFormatFlags.LineLimit Or StringFormatFlags.NoClip
         rf = New RectangleF(80, 0, 150, 15)
         Pn = New Pen(Color.Black, 1)
         FntItem = New Font("BebasNeue-Bold", 6, FontStyle.Regular)

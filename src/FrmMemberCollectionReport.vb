@@ -327,9 +327,9 @@ Public Class FrmMemberCollectionReport
                     Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer where isnull(de,'')<>'Y' and isnull(EmployeeNo,'') =@MemberNo) "
                 End If
                 If RadioLive.Checked Then
-                    Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')<>'Y') "
+                    Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer C where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')<>'Y') "
                 ElseIf RadioWOLive.Checked Then
-                    Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')='Y') "
+                    Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer C where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')='Y') "
                 End If
                 ' Gives one row per member. The single-fund layout has no separate header or
                 ' detail rows.
@@ -351,9 +351,9 @@ Public Class FrmMemberCollectionReport
                     Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer where isnull(de,'')<>'Y' and isnull(EmployeeNo,'') =@MemberNo) "
                 End If
                 If RadioLive.Checked Then
-                    Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')<>'Y') "
+                    Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer C where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')<>'Y') "
                 ElseIf RadioWOLive.Checked Then
-                    Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')='Y') "
+                    Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer C where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')='Y') "
                 End If
                 Sqlstr = Sqlstr & " Order By Rno1,SubscriptionNo,CusCode,Rno,RDate"
             Else
@@ -385,9 +385,9 @@ Public Class FrmMemberCollectionReport
                             Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer where isnull(de,'')<>'Y' and isnull(EmployeeNo,'') =@MemberNo) "
                         End If
                         If RadioLive.Checked Then
-                            Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')<>'Y') "
+                            Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer C where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')<>'Y') "
                         ElseIf RadioWOLive.Checked Then
-                            Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')='Y') "
+                            Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer C where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')='Y') "
                         End If
                         Sqlstr = Sqlstr & RVal1
                         Sqlstr = Sqlstr & " Group by CusCode"
@@ -423,9 +423,9 @@ Public Class FrmMemberCollectionReport
                             Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer where isnull(de,'')<>'Y' and isnull(EmployeeNo,'') =@MemberNo) "
                         End If
                         If RadioLive.Checked Then
-                            Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')<>'Y') "
+                            Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer C where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')<>'Y') "
                         ElseIf RadioWOLive.Checked Then
-                            Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')='Y') "
+                            Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer C where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')='Y') "
                         End If
                         Sqlstr = Sqlstr & RVal1
                         Sqlstr = Sqlstr & " union all "
@@ -458,9 +458,9 @@ Public Class FrmMemberCollectionReport
                             Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer where isnull(de,'')<>'Y' and isnull(EmployeeNo,'') =@MemberNo) "
                         End If
                         If RadioLive.Checked Then
-                            Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')<>'Y') "
+                            Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer C where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')<>'Y') "
                         ElseIf RadioWOLive.Checked Then
-                            Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')='Y') "
+                            Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer C where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')='Y') "
                         End If
                         Sqlstr = Sqlstr & RVal1
                         Sqlstr = Sqlstr & " Group by CusCode"
@@ -487,9 +487,9 @@ Public Class FrmMemberCollectionReport
                             Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer where isnull(de,'')<>'Y' and isnull(EmployeeNo,'') =@MemberNo) "
                         End If
                         If RadioLive.Checked Then
-                            Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')<>'Y') "
+                            Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer C where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')<>'Y') "
                         ElseIf RadioWOLive.Checked Then
-                            Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')='Y') "
+                            Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer C where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')='Y') "
                         End If
                         Sqlstr = Sqlstr & " Group by CusCode"
                         Sqlstr = Sqlstr & " union all "
@@ -509,9 +509,9 @@ Public Class FrmMemberCollectionReport
                             Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer where isnull(de,'')<>'Y' and isnull(EmployeeNo,'') =@MemberNo) "
                         End If
                         If RadioLive.Checked Then
-                            Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')<>'Y') "
+                            Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer C where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')<>'Y') "
                         ElseIf RadioWOLive.Checked Then
-                            Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')='Y') "
+                            Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer C where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')='Y') "
                         End If
                         ' Several records of one member on the same RDate merge into one detail
                         ' row.
@@ -538,9 +538,9 @@ Public Class FrmMemberCollectionReport
                                 Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer where isnull(de,'')<>'Y' and isnull(EmployeeNo,'') =@MemberNo) "
                             End If
                             If RadioLive.Checked Then
-                                Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')<>'Y') "
+                                Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer C where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')<>'Y') "
                             ElseIf RadioWOLive.Checked Then
-                                Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')='Y') "
+                                Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer C where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')='Y') "
                             End If
                             ' Gives one subtotal per member per YearControl value. A null
                             ' YearControl shows as "TOTAL [  ]".
@@ -567,9 +567,9 @@ Public Class FrmMemberCollectionReport
                             Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer where isnull(de,'')<>'Y' and isnull(EmployeeNo,'') =@MemberNo) "
                         End If
                         If RadioLive.Checked Then
-                            Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')<>'Y') "
+                            Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer C where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')<>'Y') "
                         ElseIf RadioWOLive.Checked Then
-                            Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')='Y') "
+                            Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer C where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')='Y') "
                         End If
                         Sqlstr = Sqlstr & " Group by CusCode"
                     End If
@@ -595,9 +595,9 @@ Public Class FrmMemberCollectionReport
                         Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer where isnull(de,'')<>'Y' and isnull(EmployeeNo,'') =@MemberNo) "
                     End If
                     If RadioLive.Checked Then
-                        Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')<>'Y') "
+                        Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer C where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')<>'Y') "
                     ElseIf RadioWOLive.Checked Then
-                        Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')='Y') "
+                        Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer C where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')='Y') "
                     End If
                     Sqlstr = Sqlstr & RVal1
                     Sqlstr = Sqlstr & " Group by AdjtDated "
@@ -635,9 +635,9 @@ Public Class FrmMemberCollectionReport
                     Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer where isnull(de,'')<>'Y' and isnull(EmployeeNo,'') =@MemberNo) "
                 End If
                 If RadioLive.Checked Then
-                    Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')<>'Y') "
+                    Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer C where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')<>'Y') "
                 ElseIf RadioWOLive.Checked Then
-                    Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')='Y') "
+                    Sqlstr = Sqlstr & " and isnull(D.CusCode,0) in (select CusCode from " & MainDB & ".Dbo.Customer C where isnull(de,'')<>'Y'  and isnull(C.BadDebts,'')='Y') "
                 End If
                 ' Rno1 puts all member rows (0) before the grand total (999). Within a member, Rno
                 ' orders the header (0), then details and subtotals (10), then the member total

@@ -162,7 +162,7 @@ Public Class FrmRecTypeMaster
             End If
             If MainForm.RSS.IsClosed = False Then MainForm.RSS.Close()
             MainForm.StrSql = New SqlCommand("Select * from code", HeadMainCon)
-            MainForm.RSS = MainForm.StrSql.ExecuteReader
+            MainForm.RSS = MainForm.StrSql.ExecuteReader : MainForm.RSS.Close()
 
             MainForm.RSS = SKDATA("SELECT * FROM CODE", HeadMainCon)
             ' All readers on HeadMainCon are closed before BeginTransaction. Both commands are
@@ -573,7 +573,8 @@ hoerr:
             MainForm.StrSql.Connection.Open()
             MainForm.StrSql.ExecuteNonQuery()
             MainForm.RSS = MainForm.StrSql.ExecuteReader()
-            If MainForm.RSS.Read = False Then MsgBox("Invalid Account Name") : Exit Sub
+            If MainForm.RSS.Read = False Then MainForm.RSS.Close() : MsgBox("Invalid Account Name") : Exit Sub
+            MainForm.RSS.Close()
             ChkActive.Focus()
             Exit Sub
 
@@ -592,6 +593,7 @@ hoerr:
                 CmbTemp.Items.Add(IIf(Trim(MainForm.RSS!CusName & "") = "", "", Trim(MainForm.RSS!CusName & "") & "`" & IIf(MainForm.RSS!CusCode & "" = "", "", MainForm.RSS!CusCode & "")))
                 R = R + 1
             End While
+            MainForm.RSS.Close()
             If R > 0 Then CmbTemp.Text = CmbTemp.Items(0) : CmbTemp.Focus() Else MsgBox("Party Name Empty")
             CmbTemp = Nothing
             Exit Sub

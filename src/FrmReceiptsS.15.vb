@@ -18,13 +18,13 @@ Partial Public Class FrmReceiptsS
 
         Dim lAlign As New StringFormat
         lAlign.Alignment = StringAlignment.Near
-        lAlign.FormatFlags = StringFormatFlags.LineLimit
+        lAlign.FormatFlags = StringFormatFlags.LineLimit Or StringFormatFlags.NoClip
         Dim rAlign As New StringFormat
         rAlign.Alignment = StringAlignment.Far
-        rAlign.FormatFlags = StringFormatFlags.LineLimit
+        rAlign.FormatFlags = StringFormatFlags.LineLimit Or StringFormatFlags.NoClip
         Dim CenterLoc As New StringFormat
         CenterLoc.Alignment = StringAlignment.Center
-        CenterLoc.FormatFlags = StringFormatFlags.LineLimit
+        CenterLoc.FormatFlags = StringFormatFlags.LineLimit Or StringFormatFlags.NoClip
 
         Dim RL As New RectangleF(80, 0, 150, 15)
         Dim BlackPen As New Pen(Color.Black, 1)

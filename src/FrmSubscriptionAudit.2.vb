@@ -108,7 +108,7 @@ Partial Public Class FrmSubscriptionAudit
         End With
     End Sub
 
-    Private Sub CmdExit_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub CmdExit_Click(sender As System.Object, e As System.EventArgs) Handles CmdExit.Click
         MainForm.Picture1.Visible = True
         Me.WindowState = FormWindowState.Minimized
         MainForm.ViewSet()
@@ -116,7 +116,7 @@ Partial Public Class FrmSubscriptionAudit
         Me.Close()
     End Sub
 
-    Private Sub DtpTranDate_KeyDown(sender As System.Object, e As System.Windows.Forms.KeyEventArgs)
+    Private Sub DtpTranDate_KeyDown(sender As System.Object, e As System.Windows.Forms.KeyEventArgs) Handles DtpTranDate.KeyDown
         ' Enter in the start date moves focus to the end date.
         If e.KeyCode = Keys.Return Then DtpToDate.Focus()
     End Sub

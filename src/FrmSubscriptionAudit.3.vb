@@ -20,11 +20,11 @@ Partial Public Class FrmSubscriptionAudit
         End If
     End Sub
 
-    Private Sub CboYear_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CboYear_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboYear.Enter
         BackColorSk(sender, 1)
     End Sub
 
-    Private Sub CboYear_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub CboYear_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboYear.KeyDown
         If e.KeyCode = Keys.Enter Then
             ' An empty year keeps focus here, because the receipt query matches YearControl
             ' against this text.
@@ -36,16 +36,16 @@ Partial Public Class FrmSubscriptionAudit
         End If
     End Sub
 
-    Private Sub CboYear_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CboYear_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboYear.Leave
         BackColorSk(sender, 0)
     End Sub
 
 
-    Private Sub TxtNo_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtNo_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtNo.Enter
         BackColorSk(sender, 1)
     End Sub
 
-    Private Sub TxtNo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtNo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtNo.KeyDown
         If e.KeyCode = Keys.Enter Then
             Dim Str, CusImage As String, i As Integer, tCusCode As Double
             Str = ""
@@ -155,12 +155,12 @@ Partial Public Class FrmSubscriptionAudit
                     If Not (rs("pictpath") Is System.DBNull.Value) Then
                         CusImage = rs("pictpath")
                         If Dir(PICTPATH & "\" & CusImage) <> "" Then
-                            PhotoPicture.Load(PICTPATH & "\" & CusImage)
+                            PhotoPicture.Load(PICTPATH & "/" & CusImage)
                         Else
-                            PhotoPicture.Load(SKCurDir & "\sksun.jpg")
+                            PhotoPicture.Load(SKCurDir & "/sksun.jpg")
                         End If
                     Else
-                        PhotoPicture.Load(SKCurDir & "\sksun.jpg")
+                        PhotoPicture.Load(SKCurDir & "/sksun.jpg")
                     End If
                 Else
                     ' Returning here skips GenData and leaves the grid with its previous contents,

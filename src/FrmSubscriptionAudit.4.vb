@@ -208,14 +208,14 @@ Errs:
         End If
     End Sub
 
-    Private Sub TxtNo_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TxtNo_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtNo.Leave
         BackColorSk(sender, 0)
     End Sub
 
-    Private Sub TxtNo_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TxtNo_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtNo.TextChanged
     End Sub
 
-    Private Sub Msf_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub Msf_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Msf.KeyDown
         If e.KeyCode = Keys.Enter Then
             With Msf
                 ' Enter moves across columns 1 to 11 and then wraps to column 1 of the next row.

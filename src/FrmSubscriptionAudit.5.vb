@@ -35,7 +35,7 @@ Partial Public Class FrmSubscriptionAudit
             TxtNo.Text = Val(CDE)
         End With
     End Sub
-    Private Sub Msf_KeyDownEdit(sender As Object, e As C1.Win.C1FlexGrid.KeyEditEventArgs)
+    Private Sub Msf_KeyDownEdit(sender As Object, e As C1.Win.C1FlexGrid.KeyEditEventArgs) Handles Msf.KeyDownEdit
         With Msf
             If e.KeyCode = Windows.Forms.Keys.Return Then
                 ' Return in column 11 or later goes to column 1 of the next row. On the last row
@@ -59,7 +59,7 @@ Partial Public Class FrmSubscriptionAudit
 
         End With
     End Sub
-    Private Sub Msf_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Msf_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles Msf.KeyPress
         With Msf
             ' Columns 11 and later cannot be typed into. Elsewhere only digits, backspace (code 8)
             ' and "." are accepted.
@@ -70,7 +70,7 @@ Partial Public Class FrmSubscriptionAudit
             End If
         End With
     End Sub
-    Private Sub Msf_KeyPressEdit(sender As Object, e As C1.Win.C1FlexGrid.KeyPressEditEventArgs)
+    Private Sub Msf_KeyPressEdit(sender As Object, e As C1.Win.C1FlexGrid.KeyPressEditEventArgs) Handles Msf.KeyPressEdit
         With Msf
             If .Col >= 11 Then
                 e.Handled = True
@@ -79,7 +79,7 @@ Partial Public Class FrmSubscriptionAudit
             End If
         End With
     End Sub
-    Private Sub Msf_RowColChange(sender As System.Object, e As System.EventArgs)
+    Private Sub Msf_RowColChange(sender As System.Object, e As System.EventArgs) Handles Msf.RowColChange
         Dim RSPer As SqlDataReader
         Dim tmpstr, StrEmpNo As String
         ' Runs before the row check, so the line total refreshes even on rows below 3 or when
@@ -160,18 +160,18 @@ Partial Public Class FrmSubscriptionAudit
                         StrEmpNo = RSPer.Item("pictpath")
                         ' Falls back to sksun.jpg when pictpath is null or the file is not found.
                         If Dir(PICTPATH & "\" & StrEmpNo, FileAttribute.Normal) <> "" Then
-                            PhotoPicture.Load(PICTPATH & "\" & StrEmpNo)
+                            PhotoPicture.Load(PICTPATH & "/" & StrEmpNo)
                         Else
-                            PhotoPicture.Load(SKCurDir & "\sksun.jpg")
+                            PhotoPicture.Load(SKCurDir & "/sksun.jpg")
                         End If
                     Else
-                        PhotoPicture.Load(SKCurDir & "\sksun.jpg")
+                        PhotoPicture.Load(SKCurDir & "/sksun.jpg")
                     End If
                 End If
             End With
         End With
     End Sub
-    Private Sub CmdSave_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub CmdSave_Click(sender As System.Object, e As System.EventArgs) Handles CmdSave.Click
         SAVE()
     End Sub
 End Class

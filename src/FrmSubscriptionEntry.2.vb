@@ -13,9 +13,9 @@ Partial Public Class FrmSubscriptionEntry
     Public WithEvents cmdConversion As System.Windows.Forms.Button
 
     Dim cuspurity As Double = 0.0
-    Dim Con As New OleDbConnection
-    Dim Ada1 As New OleDbDataAdapter
-    Dim cmd1 As New OleDbCommandBuilder
+    Dim Con As OleDbConnection
+    Dim Ada1 As OleDbDataAdapter
+    Dim cmd1 As OleDbCommandBuilder
     Dim Dt1 As New DataTable
 
     Private Sub FrmSubscriptionEntry_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated

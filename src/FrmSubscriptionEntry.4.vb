@@ -86,12 +86,12 @@ Partial Public Class FrmSubscriptionEntry
                         ' Falls back to sksun.jpg when there is no stored path or the file is
                         ' missing.
                         If Dir(PICTPATH & "\" & OpPicture) <> "" Then
-                            PhotoPicture.Load(PICTPATH & "\" & OpPicture)
+                            PhotoPicture.Load(PICTPATH & "/" & OpPicture)
                         Else
-                            PhotoPicture.Load(SKCurDir & "\sksun.jpg")
+                            PhotoPicture.Load(SKCurDir & "/sksun.jpg")
                         End If
                     Else
-                        PhotoPicture.Load(SKCurDir & "\sksun.jpg")
+                        PhotoPicture.Load(SKCurDir & "/sksun.jpg")
                     End If
 
                     ' A removed member still loads. This is a warning only.

@@ -6,10 +6,10 @@ Partial Public Class FrmSubscriptionStatusReport
     Inherits System.Windows.Forms.Form
 
     Dim cuspurity As Double = 0
-    Public Con As New OleDbConnection
+    Public Con As OleDbConnection
 
-    Public Ada1 As New OleDbDataAdapter
-    Public cmd1 As New OleDbCommandBuilder
+    Public Ada1 As OleDbDataAdapter
+    Public cmd1 As OleDbCommandBuilder
     Public Dt1 As New DataTable
 
     ''' <summary>

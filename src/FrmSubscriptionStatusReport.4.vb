@@ -85,12 +85,12 @@ Partial Public Class FrmSubscriptionStatusReport
             If (RdPhoto("pictpath") Is System.DBNull.Value) = False Then
                 PictPath = RdPhoto("pictpath")
                 If Dir(conset.PICTPATH + "\" + PictPath) <> "" Then
-                    Me.PhotoPicture.Load(conset.PICTPATH + "\" + PictPath)
+                    Me.PhotoPicture.Load(conset.PICTPATH + "/" + PictPath)
                 Else
-                    Me.PhotoPicture.Load(conset.SKCurDir + "\sksun.jpg")
+                    Me.PhotoPicture.Load(conset.SKCurDir + "/sksun.jpg")
                 End If
             Else
-                Me.PhotoPicture.Load(conset.SKCurDir + "\sksun.jpg")
+                Me.PhotoPicture.Load(conset.SKCurDir + "/sksun.jpg")
             End If
         Else
             ' An unknown number leaves the list cleared, but the photo and the stored name, mobile
@@ -222,12 +222,12 @@ Partial Public Class FrmSubscriptionStatusReport
                 If (Rs("pictpath") Is System.DBNull.Value) = False Then
                     Pic = Rs("pictpath")
                     If Dir(conset.PICTPATH + "\" + Pic) <> "" Then
-                        Me.PhotoPicture.Load(conset.PICTPATH + "\" + Pic)
+                        Me.PhotoPicture.Load(conset.PICTPATH + "/" + Pic)
                     Else
-                        Me.PhotoPicture.Load(conset.SKCurDir + "\sksun.jpg")
+                        Me.PhotoPicture.Load(conset.SKCurDir + "/sksun.jpg")
                     End If
                 Else
-                    Me.PhotoPicture.Load(conset.SKCurDir + "\sksun.jpg")
+                    Me.PhotoPicture.Load(conset.SKCurDir + "/sksun.jpg")
                 End If
             End If
             LvItems = Nothing

@@ -36,6 +36,7 @@ Partial Public Class FrmSubscriptionStatusReport
         Dim TmpNo As Double
         Dim I As Integer
         If TranCon.State = System.Data.ConnectionState.Closed Then TranCon.Open()
+        CloseReader(TranCon)
         Dim CmdCus As New SqlCommand("Select * from COFRegister where isnull(de,'')<>'Y' and Flag='SE' and isnull(YearControl,'')=@YearControl and isnull(RecIss,'')='I' and CusCode=" & Val(TmpCusCode) & "", TranCon)
         CmdCus.Parameters.AddWithValue("@YearControl", Trim(CboYear.Text))
         RsCus = CmdCus.ExecuteReader()

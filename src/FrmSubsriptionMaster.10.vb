@@ -446,14 +446,14 @@ Partial Public Class FrmSubsriptionMaster
         SendMessage(hCap, WM_CAP_SET_PREVIEWRATE, 0, 0)
 
         ' The shot is saved as SKCurDir\<Node_Id>.JPG. Each snap for the same Node_Id replaces the
-        ' previous file. The .jpg spelling used to load it names the same file, because Windows
-        ' paths ignore case.
+        ' previous file. It is loaded under the same spelling, since not every file system
+        ' ignores case.
         objSkweb.SKWeb(hCap, WM_CAP_SAVEDIB, 0, SKCurDir & "\" & Node_Id & ".JPG")
 
         SendMessage(hCap, WM_CAP_SET_PREVIEWRATE, 66, 0)
 
 
-        PhotoPicture.Load(SKCurDir & "\" & Node_Id & ".jpg")
+        PhotoPicture.Load(SKCurDir & "/" & Node_Id & ".JPG")
         cmdCloseCamara_Click(cmdCloseCamara, e)
 
         CboScheme.Focus()
@@ -461,7 +461,7 @@ Partial Public Class FrmSubsriptionMaster
     Private Sub cmdphotoclear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdphotoclear.Click
         ' The placeholder sksun.jpg must exist in SKCurDir, because Clear, File and a missing file
         ' all load it.
-        PhotoPicture.Load(SKCurDir & "\sksun.jpg")
+        PhotoPicture.Load(SKCurDir & "/sksun.jpg")
 
 
     End Sub
@@ -469,14 +469,14 @@ Partial Public Class FrmSubsriptionMaster
         SKOpenFileDialog.ShowDialog()
         ' A blank name, or a path Dir cannot find, leaves the placeholder sksun.jpg showing.
         If Trim(SKOpenFileDialog.FileName) = "" Or Dir(SKOpenFileDialog.FileName) = "" Then
-            PhotoPicture.Load(SKCurDir & "\sksun.jpg")
+            PhotoPicture.Load(SKCurDir & "/sksun.jpg")
         Else
             ' The placeholder is loaded before the chosen file is copied onto
             ' SKCurDir\<Node_Id>.jpg, the same path cmdSnap writes, and the copy is then
             ' displayed.
-            PhotoPicture.Load(SKCurDir & "\sksun.jpg")
+            PhotoPicture.Load(SKCurDir & "/sksun.jpg")
             FileCopy(SKOpenFileDialog.FileName, SKCurDir & "\" & Node_Id & ".jpg")
-            PhotoPicture.Load(SKCurDir & "\" & Node_Id & ".jpg")
+            PhotoPicture.Load(SKCurDir & "/" & Node_Id & ".jpg")
         End If
 
 

@@ -89,6 +89,8 @@ Partial Public Class FrmSubsriptionMaster
 
             TxtCustID.Text = MainForm.RSS("Oper_ShName") & ""
             cusflx.Visible = False
+            ' The connection runs one reader at a time, so the member's reader is closed first.
+            MainForm.RSS.Close()
             ' The second-language fields come from customerT under the same cuscode. If there is
             ' no row there, these fields keep whatever they showed before.
             STR = "select * from customerT B where cuscode=" & Val(Ecuscode)
@@ -125,16 +127,16 @@ Partial Public Class FrmSubsriptionMaster
                     PictSavname = r("pictpath")
                     If Dir(PICTPATH & "\" & PictSavname) <> "" Then
 
-                        PhotoPicture.Load(PICTPATH & "\" & PictSavname)
+                        PhotoPicture.Load(PICTPATH & "/" & PictSavname)
                     Else
-                        PhotoPicture.Load(SKCurDir & "\sksun.jpg")
+                        PhotoPicture.Load(SKCurDir & "/sksun.jpg")
                     End If
 
                 Else
-                    PhotoPicture.Load(SKCurDir & "\sksun.jpg")
+                    PhotoPicture.Load(SKCurDir & "/sksun.jpg")
                 End If
             Else
-                PhotoPicture.Load(SKCurDir & "\sksun.jpg")
+                PhotoPicture.Load(SKCurDir & "/sksun.jpg")
             End If
             r.Close()
             CmdEdit.Enabled = True

@@ -148,7 +148,7 @@ Partial Public Class FrmSubsriptionMaster
             MsgBox("Picture Path Set in Controls")
             Exit Sub
         End If
-        PhotoPicture.Load(DorreTo & "\lantalor.jpg")
+        PhotoPicture.Load(DorreTo & "/lantalor.jpg")
         chkBadDebts.Checked = False
         TxtBadDebtsRemarks.Text = ""
         With cbowholesalerate

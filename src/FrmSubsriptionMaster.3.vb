@@ -291,6 +291,8 @@ Err1:
                     End If
                 End If
             End If
+            ' The connection runs one reader at a time, so the name check's reader is closed.
+            If MainForm.RSS IsNot Nothing AndAlso MainForm.RSS.IsClosed = False Then MainForm.RSS.Close()
         ElseIf e.KeyCode = Keys.Down Then
             cusflx.Focus()
         ElseIf e.KeyCode = Keys.F3 Then

@@ -80,6 +80,8 @@ Partial Public Class FrmSubsriptionMaster
                 .Items(R).SubItems.Add(8).Text = IIf(MainForm.RSS("DoorNo") & "" = "", "", MainForm.RSS("DoorNo") & ", ") & IIf(MainForm.RSS("Add1") & "" = "", "", MainForm.RSS("Add1")) & IIf(MainForm.RSS("Add2") & "" = "", "", MainForm.RSS("Add2")) & IIf(MainForm.RSS("Add3") & "" = "", "", MainForm.RSS("Add3"))
                 R = R + 1
             Loop
+            ' The connection runs one reader at a time, so the list's reader is closed once read.
+            MainForm.RSS.Close()
         End With
     End Sub
     Private Sub TxtName_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles TxtName.Leave

@@ -161,7 +161,7 @@ L0:
                     If Dir(PICTPATH & "\tmp.jpg") = "" Then
                         System.IO.Directory.CreateDirectory(PICTPATH)
                     End If
-                    If UCase(Trim(PhotoPicture.ImageLocation)) <> UCase(Trim(SKCurDir & "\lantalor.jpg")) Then
+                    If UCase(Trim(PhotoPicture.ImageLocation)) <> UCase(Trim(SKCurDir & "/lantalor.jpg")) Then
                         PICTPATH = TxtPictPath.Text
                         PictSavname = ""
                         If Dir(PhotoPicture.ImageLocation) <> "" Then
@@ -178,11 +178,11 @@ L0:
                                 FileCopy(PhotoPicture.ImageLocation, PICTPATH & "\" & Val(cuscode) & ".jpg")
                             End If
                         Else
-                            PhotoPicture.Load(SKCurDir & "\lantalor.jpg")
+                            PhotoPicture.Load(SKCurDir & "/lantalor.jpg")
                         End If
                     End If
                 Else
-                    PhotoPicture.Load(SKCurDir & "\lantalor.jpg")
+                    PhotoPicture.Load(SKCurDir & "/lantalor.jpg")
                 End If
                 StrInsert = StrInsert & "," & "'" & Val(cuscode) & ".jpg'"
                 StrColumn = StrColumn & ",Oper_ShName" : StrInsert = StrInsert & "," & cuscode
@@ -320,7 +320,7 @@ L0:
                     If Dir(PICTPATH & "\tmp.jpg") = "" Then
                         System.IO.Directory.CreateDirectory(PICTPATH)
                     End If
-                    If UCase(Trim(PhotoPicture.ImageLocation)) <> UCase(Trim(SKCurDir & "\lantalor.jpg")) Then
+                    If UCase(Trim(PhotoPicture.ImageLocation)) <> UCase(Trim(SKCurDir & "/lantalor.jpg")) Then
                         PICTPATH = TxtPictPath.Text
                         PictSavname = ""
                         If Dir(PhotoPicture.ImageLocation) <> "" Then
@@ -337,11 +337,11 @@ L0:
                                 FileCopy(PhotoPicture.ImageLocation, PICTPATH & "\" & Val(Ecuscode) & ".jpg")
                             End If
                         Else
-                            PhotoPicture.Load(SKCurDir & "\lantalor.jpg")
+                            PhotoPicture.Load(SKCurDir & "/lantalor.jpg")
                         End If
                     End If
                 Else
-                    PhotoPicture.Load(SKCurDir & "\lantalor.jpg")
+                    PhotoPicture.Load(SKCurDir & "/lantalor.jpg")
                 End If
                 StrColumn = StrColumn & Val(Ecuscode) & ".jpg'," : StrColumn = StrColumn & "WholeSaleRate=" & Val(Trim(Mid(cbowholesalerate.Text, InStr(Trim(cbowholesalerate.Text), "`") + 1)))
                 On Error GoTo 1

@@ -109,6 +109,9 @@ Partial Public Class FrmSubsriptionMaster
                         TxtCustID.Text = MainForm.RSS.Item("Oper_ShName") & ""
                         ' The search list is hidden once the record is on the form.
                         .Visible = False
+                        ' The connection runs one reader at a time, so the member's reader is
+                        ' closed before the next query.
+                        MainForm.RSS.Close()
 
                         sql = "select * from customerT B where cuscode=" & Val(Ecuscode)
                         DRFS = conset.SKDATA(sql, conset.MainCon)
@@ -146,15 +149,15 @@ Partial Public Class FrmSubsriptionMaster
                                 ' Dir$ returns "" when the file is missing, so a stored path with
                                 ' no file on disk falls back to the default picture.
                                 If Dir$(conset.PICTPATH & "\" & PictSavname) <> "" Then
-                                    PhotoPicture.Load(conset.PICTPATH & "\" & PictSavname)
+                                    PhotoPicture.Load(conset.PICTPATH & "/" & PictSavname)
                                 Else
-                                    PhotoPicture.Load(conset.SKCurDir & "\sksun.jpg")
+                                    PhotoPicture.Load(conset.SKCurDir & "/sksun.jpg")
                                 End If
                             Else
-                                PhotoPicture.Load(conset.SKCurDir & "\sksun.jpg")
+                                PhotoPicture.Load(conset.SKCurDir & "/sksun.jpg")
                             End If
                         Else
-                            PhotoPicture.Load(conset.SKCurDir & "\sksun.jpg")
+                            PhotoPicture.Load(conset.SKCurDir & "/sksun.jpg")
                         End If
                         DRFS.Close()
                         ' Edit and Delete are enabled only after a member has been loaded.

@@ -242,6 +242,8 @@ Partial Public Class FrmSubsriptionMaster
                     ' before.
                     CmdEdit_Click(CmdEdit, SKClick)
                 End If
+                ' The connection runs one reader at a time, so this reader is closed once read.
+                MainForm.RSS.Close()
             End If
         End If
     End Sub

@@ -71,8 +71,8 @@ Partial Public Class MainForm
             FileClose(1)
         End If
 
-        ' Windows file names ignore case, so this opens the year.txt created above.
-        FileOpen(1, SKCurDir & "\YEAR.TXT", OpenMode.Input)
+        ' This opens the year.txt created above, or the one already there.
+        FileOpen(1, SKCurDir & "\year.txt", OpenMode.Input)
         i = 0
         Do Until EOF(1)
             i = i + 1

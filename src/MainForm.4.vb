@@ -12,6 +12,8 @@ Partial Public Class MainForm
 
     Private Sub Timer1_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Timer1.Tick
         Dim SKCnt As Boolean
+        ' Until the start-up has connected (consett) there is no server date to show or check.
+        If Trim(MainStr) = "" Then Exit Sub
         Timer1.Interval = 6000
         conset.BckTime = conset.BckTime + 1
         lblUserCode.Text = Val(conset.UserCode)
@@ -23,9 +25,10 @@ Partial Public Class MainForm
 
         LblBranchName.Text = DefaultBranchName
         LblBranchName.Refresh()
-        ' Formatting drops the time of day, so on the last licence day From equals To in the
-        ' comparison below.
-        DtpFrDate.Value = Format(DtpFrDate.Value, "dd/MMM/yyyy")
+        ' The From date is the server's date without its time of day, so changing the local clock
+        ' does not change the days left, and on the last licence day From equals To below.
+        ServerDateRead()
+        DtpFrDate.Value = Format(ServerDate, "dd/MMM/yyyy")
         ' If the To date is 5 days after From, the label reads "Renewal   5   Days Left ".
         LicenseValidDays = DateDiff(DateInterval.Day, CDate(DtpFrDate.Value), CDate(DtpToDate.Value))
         lbllicense.Text = "Renewal" & "   " & LicenseValidDays & "   " & "Days Left "
@@ -179,8 +182,11 @@ Partial Public Class MainForm
 
                                 ' Shell with style 0 runs the batch hidden and returns without
                                 ' waiting for it. WITH FORMAT in the backup overwrites an existing
-                                ' file of the same name anyway.
+                                ' file of the same name anyway, so where no Windows command shell
+                                ' runs the batch the backup still goes on.
+                                On Error Resume Next
                                 Shell(Trim(TxtFile.Text) & "\skde.bat", 0)
+                                On Error GoTo Err_Handler
 
 
                                 FILENAME = Trim(TxtFile.Text) & "\" & SKFILENAME & ".bak"

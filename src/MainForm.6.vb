@@ -30,7 +30,7 @@ Partial Public Class MainForm
         End If
         ' The new copy is launched from SKCurDir before End, because End stops this process and
         ' nothing after it runs.
-        Shell(conset.SKCurDir & "\LORVAREL.EXE")
+        Shell(conset.SKCurDir & "/LORVAREL.exe")
         End
     End Sub
 

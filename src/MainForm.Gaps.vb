@@ -16,6 +16,17 @@ Partial Public Class MainForm
     Dim LicenseValidDays As Long
 
     ''' <summary>
+    ''' Reads the server's date (getdate()) into ServerDate, as VISIBLES does on every menu open. It
+    ''' runs on a connection of its own, so a reader a screen holds open on MainCon stays open.
+    ''' </summary>
+    Sub ServerDateRead()
+        Using Con As New SqlConnection(MainStr)
+            Con.Open()
+            ServerDate = CDate(New SqlCommand("Select getdate()", Con).ExecuteScalar).Date
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Fills MsfBank with the cash and bank summary of the day StrDate (dd/MMM/yyyy): one row per
     ''' account, the cash account of ParamControl CASHCODE, the default bank account of BANKCODE
     ''' and each active bank of BankMaster, with its Collection balance before that day, the money

@@ -145,6 +145,9 @@ Module conset
         HeadTranStr = ConString(TRANDB)
         RepTranStr = ConString(RepTranDB)
         MastStr = ConString("master")
+        ' The receipt saves check their date against the financial year held on MainForm.
+        MainForm.DtpFinancialYearFrDate.Value = FrDate
+        MainForm.DtpFinancialYearToDate.Value = ToDate
         Try
             MainCon = OpenCon(MainCon, MainStr)
             TranCon = OpenCon(TranCon, TranStr)
@@ -199,11 +202,18 @@ Module conset
         SKConnection.Open()
     End Function
 
-    Private Sub CloseReader(ByVal Con As SqlConnection)
+    ''' <summary>Closes the reader SKDATA last gave out on Con, if it is still open, so that a
+    ''' command of the caller's own can run on Con.</summary>
+    Public Sub CloseReader(ByVal Con As SqlConnection)
         Dim Rdr As SqlDataReader = Nothing
         If LastReader.TryGetValue(Con, Rdr) Then
             LastReader.Remove(Con)
             If Not Rdr.IsClosed Then Rdr.Close()
+        End If
+        ' The screens' shared reader MainForm.RSS, run through MainForm.StrSql, is left open the
+        ' same way.
+        If MainForm.RSS IsNot Nothing AndAlso MainForm.StrSql IsNot Nothing AndAlso MainForm.StrSql.Connection Is Con Then
+            If Not MainForm.RSS.IsClosed Then MainForm.RSS.Close()
         End If
     End Sub
 
@@ -396,12 +406,13 @@ Module conset
         Return Cbo
     End Function
 
+    ' Areas and cities are the places of Params, where the member master checks them on Enter.
     Public Function AreaBox(ByVal Cbo As ComboBox) As ComboBox
-        Return MasterBox(Cbo, "AREA")
+        Return FillComboBoxNormal(Cbo, "Select Distinct Area From Params where isnull(Active,'')<>'N' and isnull(Area,'')<>'' Order by Area", MainCon, "")
     End Function
 
     Public Function CityBox(ByVal Cbo As ComboBox) As ComboBox
-        Return MasterBox(Cbo, "CITY")
+        Return FillComboBoxNormal(Cbo, "Select Distinct City From Params where isnull(Active,'')<>'N' and isnull(City,'')<>'' Order by City", MainCon, "")
     End Function
 
     Public Function CategoryBox(ByVal Cbo As ComboBox) As ComboBox

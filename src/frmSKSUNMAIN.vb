@@ -19,6 +19,16 @@ Public Class frmSKSUNMAIN
         Me.MdiParent = MainForm
         lblusercode.Text = Val(UserCode)
         LBLUSERNAME.Text = UserName
+        YearShow()
+    End Sub
+
+    ''' <summary>
+    ''' The financial year's first and last day go to MainForm's year pickers, against which the
+    ''' screens check the dates they save ("Mis Matching Financial Year").
+    ''' </summary>
+    Private Sub YearShow()
+        MainForm.DtpFinancialYearFrDate.Value = FrDate
+        MainForm.DtpFinancialYearToDate.Value = ToDate
     End Sub
 
     ''' <summary>
@@ -103,6 +113,8 @@ Public Class frmSKSUNMAIN
             LogCmd.Parameters.Clear()
             LogCmd.CommandText = "Select GetDate()"
             Dim LogDate As Date = LogCmd.ExecuteScalar
+            ' The server's date, which the logout writes too.
+            ServerDate = LogDate.Date
             LogTrans = LogCon.BeginTransaction
             LogCmd.Transaction = LogTrans
             LogCmd.CommandText = "Insert into OperatorLog (OperName,Oper_Code,ServerDate,UpDated,UpTime,Node_ID,INOUT,Remarks) values (@OperName,@Oper_Code,@ServerDate,@UpDated,@UpTime,@Node_ID,'I',@Remarks)"
@@ -239,6 +251,7 @@ Public Class frmSKSUNMAIN
         PrintLine(FileNo, "Setup file :" & dirr)
         FileClose(FileNo)
 
+        YearShow()
         ' MainForm's title names the year database.
         If Trim(OldTranDb) <> "" Then MainForm.Text = Replace(MainForm.Text, OldTranDb, TRANDB)
         MsgBox("Financial Year " & LstYear.Text & " Selected", MsgBoxStyle.Information)

@@ -1,9 +1,9 @@
 ''' <summary>
 ''' The small master-list editor. One form serves every simple list (AREA, CITY, CATEGORY,
 ''' BLOODGROUP, RELIGION, OCCUPATION, MEMBER, REMARKS); Label1 names the list, and the values are
-''' the MasterList rows of that ListType, the same rows the AreaBox, CityBox ... combos of conset
-''' are filled from. Callers close and show the form and only then set Label1, so the list is read
-''' when Label1 changes.
+''' the MasterList rows of that ListType, or for AREA and CITY the Area and City of the places in
+''' Params, the same rows the AreaBox, CityBox ... combos of conset are filled from. Callers close
+''' and show the form and only then set Label1, so the list is read when Label1 changes.
 ''' </summary>
 Public Class frmarea
 
@@ -38,6 +38,7 @@ Public Class frmarea
         Dim ConView As New SqlConnection(MainStr)
         ConView.Open()
         Dim CmdView As New SqlCommand("Select Name from MasterList where ListType=@ListType order by Name", ConView)
+        If PlaceColumn() <> "" Then CmdView.CommandText = "Select Distinct " & PlaceColumn() & " Name from Params where isnull(" & PlaceColumn() & ",'')<>'' order by Name"
         CmdView.Parameters.AddWithValue("@ListType", Trim(Label1.Text))
         Dim DsView As SqlDataReader = CmdView.ExecuteReader
         Do While DsView.Read
@@ -46,6 +47,15 @@ Public Class frmarea
         DsView.Close()
         ConView.Close()
     End Sub
+
+    ''' <summary>
+    ''' The column of Params that holds the list Label1 names (Area, City), or "" for a list kept
+    ''' in MasterList.
+    ''' </summary>
+    Private Function PlaceColumn() As String
+        If Trim(Label1.Text) = "AREA" Or Trim(Label1.Text) = "CITY" Then Return StrConv(Trim(Label1.Text), VbStrConv.ProperCase)
+        Return ""
+    End Function
 
     Private Sub CmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdSave.Click
         Call save()
@@ -82,6 +92,7 @@ Public Class frmarea
         Dim dbc As New SqlConnection(MainStr)
         dbc.Open()
         Dim dbComm As New SqlCommand("Select count(*) from MasterList where ListType=@ListType and Name=@Name", dbc)
+        If PlaceColumn() <> "" Then dbComm.CommandText = "Select count(*) from Params where " & PlaceColumn() & "=@Name"
         dbComm.Parameters.AddWithValue("@ListType", Trim(Label1.Text))
         dbComm.Parameters.AddWithValue("@Name", StrName)
         If Val(dbComm.ExecuteScalar & "") > 0 Then
@@ -91,6 +102,7 @@ Public Class frmarea
             Exit Sub
         End If
         dbComm.CommandText = "Insert into MasterList(ListType,Name) values (@ListType,@Name)"
+        If PlaceColumn() <> "" Then dbComm.CommandText = "Insert into Params(" & PlaceColumn() & ") values (@Name)"
         dbComm.ExecuteNonQuery()
         dbc.Close()
         ListFill()

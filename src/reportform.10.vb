@@ -233,7 +233,7 @@ Partial Friend Class reportform
                     End If
                     ' Wait is False, so the method returns without waiting for the batch to
                     ' finish.
-                    Shell(SKCurDir & "\SKAddress.Bat", AppWinStyle.MinimizedFocus, False)
+                    If Environment.OSVersion.Platform = PlatformID.Unix Then Shell("lp -o document-format=text/plain """ & SKCurDir & "/Address.Txt""", AppWinStyle.MinimizedFocus, False) Else Shell(SKCurDir & "\SKAddress.Bat", AppWinStyle.MinimizedFocus, False) ' Unix has no DOS Prn: CUPS's lp prints the text file
                 End If
             End If
         End With

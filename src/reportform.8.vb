@@ -160,7 +160,7 @@ Partial Friend Class reportform
                             FileClose(1)
                         End If
                         ' Shell returns without waiting for printing to finish.
-                        Shell(SKCurDir & "\SKAddress.Bat")
+                        If Environment.OSVersion.Platform = PlatformID.Unix Then Shell("lp -o document-format=text/plain """ & SKCurDir & "/Address.Txt""") Else Shell(SKCurDir & "\SKAddress.Bat") ' Unix has no DOS Prn: CUPS's lp prints the text file
                     End If
                 End If
             ElseIf e.KeyCode = Keys.S Then

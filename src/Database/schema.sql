@@ -256,6 +256,12 @@ CREATE TABLE Params (
 )
 GO
 
+-- The places (country, state, district, city, area) the member master lists and checks; its
+-- home place, the one a new member starts with, is there from the start.
+INSERT INTO Params (Country, CountryT, State, StateT, District, DistrictT, City, CityT, Active)
+VALUES ('INDIA', N'இந்தியா', 'TAMIL NADU', N'தமிழ்நாடு', 'SALEM', N'சேலம்', 'SALEM', N'சேலம்', 'Y')
+GO
+
 CREATE TABLE Operator (
     Oper_Code int NOT NULL PRIMARY KEY,
     OperName varchar(100),
@@ -504,6 +510,7 @@ CREATE TABLE BurialRegister (
     dedated datetime,
     destaff int,
     detime varchar(20),
+    DelReason varchar(500),
     Transfered varchar(10)
 )
 GO
@@ -715,10 +722,11 @@ CREATE TABLE BControl (
 )
 GO
 
--- The year's control row. YearControl is the two 2-digit years at the end of the database name
--- (SRRA82627 gives 2627): the code compares it unquoted, so it must read as a number.
+-- The year's control row. YearControl is the calendar year the financial year starts in (SRRA82627
+-- gives 2026): the subscription screens list the years from it down to 2019 and date a year's dues
+-- from "01/Apr/" & YearControl; the code compares it unquoted, so it must read as a number.
 INSERT INTO BControl (RefNo, YearControl, Lok, TranNo, StartKitNo, OutStandReceiptNo)
-VALUES (0, RIGHT('$(TRANDB)', 4), 'N', 0, 0, 0)
+VALUES (0, '20' + LEFT(RIGHT('$(TRANDB)', 4), 2), 'N', 0, 0, 0)
 GO
 
 -- Last bill number of each bill type; a type's row is inserted on its first use. No key: the
@@ -1139,9 +1147,9 @@ FROM MemberTrans
 GO
 
 -- =============================================================================================
--- Stored procedures (main database, where the program calls them)
+-- Stored procedures (year database: they write its tables; BaseProduct calls them on it)
 -- =============================================================================================
-USE $(MAINDB)
+USE $(TRANDB)
 GO
 
 -- Audit save of the gift voucher audit form (FrmGiftVoucherAudit.5.vb, through
@@ -1149,58 +1157,39 @@ GO
 -- and not yet audited (the form's "without audit" list: not deleted, AdjtDated set, AuditDate
 -- empty) as one audit, as SAVE in FrmGiftVoucherAudit.4.vb does for a range: the next RefNo of
 -- BControl and the next 'VOUCHER AUDIT' number of BillControl, one VoucherTransAudit row (VAUD)
--- per voucher, and the audit columns of the voucher stamped with the same numbers.
+-- per voucher, and the audit columns of the voucher stamped with the same numbers. With no
+-- voucher waiting it takes no number.
 CREATE PROCEDURE Sp_GiftVoucherAudit_Save
     @Remarks varchar(100) = ''
 AS
+IF NOT EXISTS (SELECT Rno FROM $(MAINDB).Dbo.GiftVoucher WHERE isnull(de, '') <> 'Y' AND AuditDate IS NULL AND AdjtDated IS NOT NULL)
+    RETURN 0
 DECLARE @RefNo numeric(20,5)
 DECLARE @RecIssNo numeric(20,5)
 DECLARE @YearControl varchar(20)
 DECLARE @AuditDate datetime
 DECLARE @BillNo varchar(50)
 SET @AuditDate = CONVERT(datetime, CONVERT(varchar(11), GETDATE(), 106))
-SELECT @RefNo = isnull(RefNo, 0) + 1, @YearControl = isnull(YearControl, '') FROM $(TRANDB).Dbo.BControl
-INSERT INTO $(TRANDB).Dbo.BillControl (BillType)
-SELECT 'VOUCHER AUDIT' WHERE NOT EXISTS (SELECT BillType FROM $(TRANDB).Dbo.BillControl WHERE BillType = 'VOUCHER AUDIT')
-SELECT @RecIssNo = isnull(max(BillNo), 0) + 1 FROM $(TRANDB).Dbo.BillControl WHERE BillType = 'VOUCHER AUDIT'
+SELECT @RefNo = isnull(RefNo, 0) + 1, @YearControl = isnull(YearControl, '') FROM BControl
+INSERT INTO BillControl (BillType)
+SELECT 'VOUCHER AUDIT' WHERE NOT EXISTS (SELECT BillType FROM BillControl WHERE BillType = 'VOUCHER AUDIT')
+SELECT @RecIssNo = isnull(max(BillNo), 0) + 1 FROM BillControl WHERE BillType = 'VOUCHER AUDIT'
 SET @BillNo = 'VA' + CAST(CAST(@RecIssNo AS bigint) AS varchar(20)) + '-' + @YearControl
-UPDATE $(TRANDB).Dbo.BControl SET RefNo = @RefNo
-UPDATE $(TRANDB).Dbo.BillControl SET BillNo = @RecIssNo, EntryDate = @AuditDate, LUpDated = @AuditDate
+UPDATE BControl SET RefNo = @RefNo
+UPDATE BillControl SET BillNo = @RecIssNo, EntryDate = @AuditDate, LUpDated = @AuditDate
 WHERE BillType = 'VOUCHER AUDIT'
-INSERT INTO $(TRANDB).Dbo.VoucherTransAudit (CusCode, RDate, BillNo, BType, VoucherCode, Prefix, VoucherNo,
+INSERT INTO VoucherTransAudit (CusCode, RDate, BillNo, BType, VoucherCode, Prefix, VoucherNo,
     VoucherID, Pieces, Amount, AgainstCusCode, TCusCode, RefNo, RecIssNo, YearControl, Remarks, Branch,
     StaffCode, ProjectCode, EntryPoint, RecIss, updated, edi, de)
 SELECT CusCode, @AuditDate, @BillNo, 'VAUD', CouponCode, PreFix, VoucherNo, VoucherID, 1, CouponValue, 0,
     CusCode, @RefNo, @RecIssNo, @YearControl, @Remarks, AdjtBranch, StaffCode, ProjectCode,
     'VOUCHER AUDITSS', 'R', @AuditDate, 'N', 'N'
-FROM GiftVoucher
+FROM $(MAINDB).Dbo.GiftVoucher
 WHERE isnull(de, '') <> 'Y' AND AuditDate IS NULL AND AdjtDated IS NOT NULL
-UPDATE GiftVoucher SET Transfered = '', AuditFlag = 'Y', AuditRefNo = @RefNo, AuditRecIssNo = @RecIssNo,
+UPDATE $(MAINDB).Dbo.GiftVoucher SET Transfered = '', AuditFlag = 'Y', AuditRefNo = @RefNo, AuditRecIssNo = @RecIssNo,
     AuditDate = @AuditDate, AuditYearControl = @YearControl, AuditBranch = AdjtBranch, AuditBillNo = @BillNo
 WHERE isnull(de, '') <> 'Y' AND AuditDate IS NULL AND AdjtDated IS NOT NULL
 RETURN 0
-GO
-
--- Issue of gift voucher @GVId (GiftVoucher.Rno) to member @CustomerId on @CashDate, called once
--- per grid row through ADO (FrmGiftVoucherIssueToCustomer.4.vb). Marks the voucher issued to the
--- member as the customer issue of FrmGiftVoucherIssueToCustomer.3.vb does (CusCode, CIDate),
--- keeps a GVDetails row for the issue tag the caller writes next, and returns the voucher number.
-CREATE PROCEDURE Sp_GiftVoucherIssueToCustomer
-    @CashDate datetime,
-    @CounterNo varchar(5),
-    @GVId int,
-    @CustomerId int,
-    @Remarks varchar(50),
-    @CustomCardNo varchar(50),
-    @UserId int,
-    @CenterId int
-AS
-DECLARE @VocNo int
-UPDATE GiftVoucher SET Transfered = '', CusCode = @CustomerId, CIDate = @CashDate WHERE Rno = @GVId
-INSERT INTO GVDetails (GVId, Issuedate)
-SELECT @GVId, @CashDate WHERE NOT EXISTS (SELECT GVId FROM GVDetails WHERE GVId = @GVId)
-SELECT @VocNo = VoucherNo FROM GiftVoucher WHERE Rno = @GVId
-RETURN @VocNo
 GO
 
 -- =============================================================================================

@@ -20,6 +20,9 @@ Namespace C1.Win.C1FlexGrid
         Private _pages As List(Of PrintPageLayout)
         Private _pageIndex As Integer
         Private _scale As Single
+        Private _monoPaper As Boolean
+        Private _paper As PrintController
+        Private _preview As PrintPreviewDialog
 
         Private Class PrintPageLayout
             Public Rows As New List(Of Integer)
@@ -58,7 +61,7 @@ Namespace C1.Win.C1FlexGrid
 
         ''' <summary>
         ''' Shows the page setup and print dialogs the flags ask for (Cancel stops), then the preview
-        ''' (printed from its own button) or prints straight away.
+        ''' (printed from its own button, once a press) or prints straight away.
         ''' </summary>
         Friend Sub PrintGrid(docName As String, flags As PrintGridFlags, header As String, footer As String)
             _document.DocumentName = If(docName, "")
@@ -76,39 +79,113 @@ Namespace C1.Win.C1FlexGrid
                     If dlg.ShowDialog(owner) <> DialogResult.OK Then Return
                 End Using
             End If
+            ' The document prints through the plain controller a new document has. Mono's print
+            ' dialog wraps the document's controller in one with a status window each time it is
+            ' accepted, and Mono's preview takes a document so wrapped for its own: it printed the
+            ' pages on paper instead of showing them, and printing from it gave a second copy.
+            _paper = New StandardPrintController
+            _document.PrintController = _paper
+            TurnPaper()
             AddHandler _document.BeginPrint, AddressOf Document_BeginPrint
             AddHandler _document.PrintPage, AddressOf Document_PrintPage
+            AddHandler _document.EndPrint, AddressOf Document_EndPrint
             Try
                 If (flags And PrintGridFlags.ShowPreviewDialog) <> 0 Then
                     Using dlg As New PrintPreviewDialog With {.Document = _document, .Text = _document.DocumentName}
+                        _preview = dlg
+                        ' Mono's preview has a tool bar whose first button, Print, does nothing; here
+                        ' it prints the document as the print button of .NET's tool strip does.
+                        For Each bar As ToolBar In dlg.Controls.OfType(Of ToolBar)()
+                            AddHandler bar.ButtonClick, Sub(s, e) If e.Button Is DirectCast(s, ToolBar).Buttons(0) Then _document.Print()
+                        Next
                         dlg.ShowDialog(owner)
                     End Using
                 Else
                     _document.Print()
                 End If
             Finally
+                UnturnPaper()
+                _preview = Nothing
                 RemoveHandler _document.BeginPrint, AddressOf Document_BeginPrint
                 RemoveHandler _document.PrintPage, AddressOf Document_PrintPage
+                RemoveHandler _document.EndPrint, AddressOf Document_EndPrint
             End Try
+        End Sub
+
+        Private Shared ReadOnly OnMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
+
+        ' Mono takes a landscape page for portrait paper to be turned: its preview draws it on a
+        ' portrait sheet (the right of the page cut off), and it hands it so to CUPS (landscape=True),
+        ' whose PDF printer then turns some pages and not others. While the grid is previewed and
+        ' printed under Mono, a landscape page is therefore given as paper of the turned size.
+        Private _turnedPaper As PaperSize
+
+        Private Sub TurnPaper()
+            Dim ps As PageSettings = _document.DefaultPageSettings
+            If Not OnMono OrElse Not ps.Landscape Then Return
+            _turnedPaper = ps.PaperSize
+            ps.PaperSize = New PaperSize(_turnedPaper.PaperName, _turnedPaper.Height, _turnedPaper.Width)
+            ps.Landscape = False
+        End Sub
+
+        Private Sub UnturnPaper()
+            If _turnedPaper Is Nothing Then Return
+            _document.DefaultPageSettings.Landscape = True
+            _document.DefaultPageSettings.PaperSize = _turnedPaper
+            _turnedPaper = Nothing
         End Sub
 
         Private Sub Document_BeginPrint(sender As Object, e As PrintEventArgs)
             _pages = Nothing
             _pageIndex = 0
+            _monoPaper = OnMono AndAlso Not _document.PrintController.IsPreview
+        End Sub
+
+        ' Mono's preview leaves its own controller on the document once it has drawn the pages
+        ' (.NET's puts the document's back); after that drawing the document prints on paper again,
+        ' so that printing from the preview reaches the printer.
+        Private Sub Document_EndPrint(sender As Object, e As PrintEventArgs)
+            If _preview IsNot Nothing AndAlso _preview.IsHandleCreated AndAlso _document.PrintController IsNot _paper Then
+                _preview.BeginInvoke(New MethodInvoker(Sub() _document.PrintController = _paper))
+            End If
         End Sub
 
         ' Pixels of the grid to hundredths of an inch, the printer's page unit.
         Private Const PixelToPage As Single = 100.0F / 96.0F
 
-        Private Function TextHeight(g As Graphics, text As String, f As Font) As Single
-            Return If(text = "", 0, f.GetHeight(g) + 8)
+        ' The height of a header or footer in hundredths of an inch, the same on paper and in the
+        ' preview so that both have the same pages; it may run over several lines (vbCrLf).
+        Private Function TextHeight(text As String, f As Font) As Single
+            Return If(text = "", 0, f.GetHeight(100.0F) * text.Split(ControlChars.Lf).Length + 8)
+        End Function
+
+        ' The page less its margins in hundredths of an inch. Mono's MarginBounds of a landscape page
+        ' takes the top and bottom margins from the sides and the side margins from the top and bottom.
+        Private Shared Function MarginBounds(ps As PageSettings) As Rectangle
+            Dim w As Integer = If(ps.Landscape, ps.PaperSize.Height, ps.PaperSize.Width)
+            Dim h As Integer = If(ps.Landscape, ps.PaperSize.Width, ps.PaperSize.Height)
+            Return New Rectangle(ps.Margins.Left, ps.Margins.Top, w - ps.Margins.Left - ps.Margins.Right, h - ps.Margins.Top - ps.Margins.Bottom)
         End Function
 
         Private Sub Document_PrintPage(sender As Object, e As PrintPageEventArgs)
             Dim g As Graphics = e.Graphics
-            Dim m As Rectangle = e.MarginBounds
-            Dim headH As Single = TextHeight(g, _header, HeaderFont)
-            Dim footH As Single = TextHeight(g, _footer, FooterFont)
+            Dim pageState As Drawing2D.GraphicsState = g.Save()
+            If _monoPaper Then
+                ' Mono's printer graphics (libgdiplus on a PostScript surface measured in points)
+                ' scale lines and fills from the page unit, hundredths of an inch, to points, but
+                ' place text at its coordinates taken as points, size a font by its pixels at 96 dpi
+                ' taken as points, and leave text laid out in a rectangle blank (their visible clip
+                ' is empty). With the page unit in points all of them agree, the world transform
+                ' scaling hundredths of an inch to points. A font then prints at 96/72 of its size
+                ' times the world scale: on the page as in Mono's preview (an image with a pixel a
+                ' hundredth of an inch, whose fonts are sized at 96 dpi), and in the grid in the same
+                ' proportion to the cells as on the screen.
+                g.PageUnit = GraphicsUnit.Point
+                g.ScaleTransform(0.72F, 0.72F)
+            End If
+            Dim m As Rectangle = MarginBounds(e.PageSettings)
+            Dim headH As Single = TextHeight(_header, HeaderFont)
+            Dim footH As Single = TextHeight(_footer, FooterFont)
             Dim body As New RectangleF(m.Left, m.Top + headH, m.Width, Math.Max(1, m.Height - headH - footH))
 
             If _pages Is Nothing Then _scale = Paginate(body)
@@ -146,6 +223,7 @@ Namespace C1.Win.C1FlexGrid
             Dim pageNo As Integer = _pageIndex + 1
             DrawParts(g, _header, HeaderFont, New RectangleF(m.Left, m.Top, m.Width, headH), pageNo)
             DrawParts(g, _footer, FooterFont, New RectangleF(m.Left, m.Bottom - footH, m.Width, footH), pageNo)
+            g.Restore(pageState)
 
             _pageIndex += 1
             e.HasMorePages = _pageIndex < _pages.Count
@@ -191,8 +269,9 @@ Namespace C1.Win.C1FlexGrid
                 scale = Math.Min(PixelToPage, body.Width / Math.Max(1, totalW))
             End If
 
-            Dim rowGroups As List(Of List(Of Integer)) = Split(dataRows, body.Height / scale - fixedH, Function(r) _grid.Rows(r).HeightDisplay)
-            Dim colGroups As List(Of List(Of Integer)) = Split(dataCols, body.Width / scale - fixedW, Function(c) _grid.Cols(c).Width)
+            ' Half a pixel of room more, so that a grid scaled to fit is not split by rounding.
+            Dim rowGroups As List(Of List(Of Integer)) = Split(dataRows, body.Height / scale - fixedH + 0.5F, Function(r) _grid.Rows(r).HeightDisplay)
+            Dim colGroups As List(Of List(Of Integer)) = Split(dataCols, body.Width / scale - fixedW + 0.5F, Function(c) _grid.Cols(c).Width)
             _pages = New List(Of PrintPageLayout)
             For ci As Integer = 0 To colGroups.Count - 1
                 For Each rg As List(Of Integer) In rowGroups

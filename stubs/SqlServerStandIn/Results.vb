@@ -21,6 +21,7 @@ Public Class ResultColumn
     Public Kind As ColumnKind
     Public Scale As Integer      ' Decimal
     Public MaxChars As Integer   ' Text: the longest value (over 4000: nvarchar(max))
+    Public IsIdentity As Boolean ' an IDENTITY column of a table, selected as it is
 
     Public Sub New(name As String, kind As ColumnKind)
         Me.Name = name

@@ -45,7 +45,6 @@ Public Class SqlSession
     Private Cancelled As Boolean
 
     Private Const Savepoint As String = "standin_statement"
-    Private Shared ReadOnly Bookkeeping As New Text.RegularExpressions.Regex("^\s*(insert\s+into|delete\s+from|update)\s+sqlsrv\.", Text.RegularExpressions.RegexOptions.IgnoreCase)
 
     ' Once, before any session: the translator's support objects and its catalogue of spellings.
     Public Shared Sub Initialize(settings As StandInSettings)
@@ -59,6 +58,8 @@ Public Class SqlSession
             Using cmd As New NpgsqlCommand(Translator.SupportScript(), c)
                 cmd.ExecuteNonQuery()
             End Using
+            ' a new database: the script has just made the citext type, which Npgsql must know
+            c.ReloadTypes()
             StandInLog.Write(0, "start", "ran " & TSqlTranslator.SupportFileName)
         End Using
         ' A new connection: the support script may set database defaults (datestyle).
@@ -69,8 +70,25 @@ Public Class SqlSession
         End Using
     End Sub
 
+    ' What the catalogue was read from (tables, columns, spellings). The script runner, another
+    ' process, may make the databases again behind the server: each login reads the catalogue
+    ' again when this has changed.
+    Private Const CatalogueMarkSql As String =
+        "select count(*)::text || '.' || coalesce(sum(a.attrelid::int8 * 1000 + a.attnum), 0)::text || '.' ||" &
+        " (select count(*) from sqlsrv.colnames)::text from pg_attribute a join pg_class c on c.oid = a.attrelid" &
+        " join pg_namespace n on n.oid = c.relnamespace where c.relkind in ('r', 'v', 'p', 'm') and a.attnum > 0" &
+        " and not a.attisdropped and n.nspname in (select sqlsrv.db_schemas())"
+    Private Shared CatalogueMark As String
+
+    Private Shared Function CatalogueMarkOf(c As NpgsqlConnection) As String
+        Using cmd As New NpgsqlCommand(CatalogueMarkSql, c)
+            Return CStr(cmd.ExecuteScalar())
+        End Using
+    End Function
+
     ' What the translator knows of the tables (TSqlTranslator.CatalogueSql), read on connection c.
     Private Shared Sub LoadCatalogue(c As NpgsqlConnection)
+        CatalogueMark = CatalogueMarkOf(c)
         Dim rows As New List(Of String())
         Using cmd As New NpgsqlCommand(TSqlTranslator.CatalogueSql, c)
             Using r = cmd.ExecuteReader()
@@ -99,6 +117,7 @@ Public Class SqlSession
         If String.IsNullOrEmpty(database) Then database = "master"
         Pg = NewPgConnection()
         Pg.Open()
+        If CatalogueMarkOf(Pg) <> CatalogueMark Then LoadCatalogue(Pg)
         Dim spelling = LookupDatabase(database)
         If spelling Is Nothing Then Return "Cannot open database """ & database & """ requested by the login. The login failed."
         LoginDatabase = spelling
@@ -369,12 +388,15 @@ Public Class SqlSession
                 SavepointOpen = True
             End If
             Dim rs As ResultSet = Nothing
+            Dim notRun = False
             SyncLock CancelGate
                 Running = batch
             End SyncLock
             Try
                 Using reader = batch.ExecuteReader()
-                    If reader.FieldCount > 0 AndAlso Not AllVoid(reader) Then rs = ReadResult(reader, st)
+                    ' the result set of a procedure's (batch's) SELECT that did not run: its one-column stand-in table
+                    notRun = reader.FieldCount = 1 AndAlso reader.GetName(0) = "sqlsrv_none"
+                    If reader.FieldCount > 0 AndAlso Not AllVoid(reader) AndAlso Not notRun Then rs = ReadResult(reader, st)
                     While reader.NextResult()
                     End While
                 End Using
@@ -400,16 +422,15 @@ Public Class SqlSession
                 End If
                 Return
             End If
+            ' the translator's own upkeep (schema sqlsrv): not the client's statement; and a SELECT
+            ' that did not run answers nothing, as in SQL Server
+            If st.IsInternal OrElse notRun Then Return
             If rs IsNot Nothing Then
                 sink.ResultSet(rs)
                 sink.StatementDone(DoneCommand.Select, rs.Rows.Count, False)
                 Return
             End If
             Dim count = CLng(bc.Rows)
-            If Bookkeeping.IsMatch(st.PgText) Then
-                ' the translator's own upkeep (schema sqlsrv): not the client's statement
-                Return
-            End If
             Select Case bc.StatementType
                 Case Npgsql.StatementType.Insert, Npgsql.StatementType.Copy
                     sink.StatementDone(DoneCommand.Insert, count, False)
@@ -442,6 +463,7 @@ Public Class SqlSession
             Dim name = Translator.ResultColumnName(st, reader.GetName(i), schema(i).TableOID)
             Dim c As New ResultColumn(name, KindOf(reader.GetFieldType(i)))
             If c.Kind = ColumnKind.Decimal AndAlso schema(i).NumericScale.HasValue Then c.Scale = Math.Min(28, Math.Max(0, schema(i).NumericScale.Value))
+            c.IsIdentity = Translator.IsIdentityColumn(schema(i).TableOID, schema(i).ColumnAttributeNumber.GetValueOrDefault())
             rs.Columns.Add(c)
         Next
         While reader.Read()
@@ -620,6 +642,10 @@ Public Class SqlSession
             Dim pe = DirectCast(ex, PostgresException)
             number = ErrorNumber(pe)
             text = pe.MessageText
+            ' relation "x" does not exist: SQL Server's words
+            Dim q1 = text.IndexOf(""""c)
+            Dim q2 = If(q1 >= 0, text.IndexOf(""""c, q1 + 1), -1)
+            If number = 208 AndAlso q2 > q1 Then text = "Invalid object name '" & text.Substring(q1 + 1, q2 - q1 - 1) & "'."
         Else
             number = 50000
             text = ex.Message

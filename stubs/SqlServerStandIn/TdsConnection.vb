@@ -17,10 +17,16 @@ Public Class TdsServer
         Console.Error.WriteLine("SQL Server stand-in listening on " & settings.ListenAddress & ":" & settings.Port & ", log " & StandInLog.FilePath)
         Do
             Dim client = listener.AcceptTcpClient()
-            Dim conn As New TdsConnection(client)
-            Dim t As New Thread(AddressOf conn.Run)
-            t.IsBackground = True
-            t.Start()
+            Try
+                Dim conn As New TdsConnection(client)
+                Dim t As New Thread(AddressOf conn.Run)
+                t.IsBackground = True
+                t.Start()
+            Catch ex As Exception
+                ' a client gone before it was served: the server goes on
+                StandInLog.Write(0, "fault", ex.ToString())
+                client.Close()
+            End Try
         Loop
     End Sub
 
@@ -108,6 +114,11 @@ Public Class TdsConnection
                     End Select
                 Catch ex As TSqlTranslationException
                     resp.Message(True, ex.Number, 1, 16, ex.Message, 1)
+                    ok = False
+                Catch ex As Exception
+                    ' a fault of the stand-in's own: an error to this client; the server goes on
+                    StandInLog.Write(Session.Spid, "fault", ex.ToString())
+                    resp.Message(True, 50000, 1, 16, "The SQL Server stand-in failed on this request: " & ex.Message, 1)
                     ok = False
                 Finally
                     Session.EndRequest()
@@ -246,7 +257,14 @@ Public Class TdsConnection
             StandInLog.Write(Session.Spid, "login", "refused: user or password")
             Return False
         End If
-        Dim problem = Session.Open(database)
+        Dim problem As String
+        Try
+            problem = Session.Open(database)
+        Catch ex As Exception
+            ' PostgreSQL refused (too many clients, shut down): the login fails, the server goes on
+            StandInLog.Write(Session.Spid, "fault", ex.ToString())
+            problem = "Cannot open database """ & database & """ requested by the login: " & ex.Message
+        End Try
         If problem IsNot Nothing Then
             resp.Message(True, 4060, 1, 11, problem, 1)
             resp.Message(True, 18456, 1, 14, "Login failed for user '" & user & "'.", 1)

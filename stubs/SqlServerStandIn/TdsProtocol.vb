@@ -531,7 +531,9 @@ Public Class TdsWriter
         WriteUInt16(CUShort(columns.Count))
         For Each c In columns
             WriteInt32(0)        ' user type
-            WriteUInt16(&H9)     ' nullable, updatability unknown
+            ' nullable, updatability unknown, and identity for an IDENTITY column (nullable still:
+            ' the types are the nullable ones, INTN and the like, which SqlClient reads only so)
+            WriteUInt16(If(c.IsIdentity, CUShort(&H19), CUShort(&H9)))
             TypeInfo(c)
             WriteBVarChar(c.Name)
         Next

@@ -21,8 +21,15 @@ Namespace Tests
             runner.Run(listener, filter)
             Console.WriteLine()
             Console.WriteLine(listener.Passed & " passed, " & listener.Failed & " failed")
-            Return If(listener.Failed > 0 OrElse listener.Passed = 0, 1, 0)
+            Console.Out.Flush()
+            ' Ends at once: libgdiplus sometimes crashes while Mono finalizes fonts at exit.
+            _exit(If(listener.Failed > 0 OrElse listener.Passed = 0, 1, 0))
+            Return 1
         End Function
+
+        <Runtime.InteropServices.DllImport("libc")>
+        Private Sub _exit(status As Integer)
+        End Sub
 
         Private Class Listener
             Implements ITestListener

@@ -42,8 +42,10 @@ Partial Friend Class TSqlBatch
     Private PlVars As Dictionary(Of String, String)
     Private PlDeclares As List(Of String)
     Private NoNameCount As Integer
-    ' CREATE PROCEDURE: the result sets of the body (SELECTs that return rows), their column spellings.
+    ' CREATE PROCEDURE, batches with variables: the result sets of the body (SELECTs that return
+    ' rows), their column spellings; each is kept in the temporary table PlResultTable & k.
     Private PlResults As List(Of Dictionary(Of String, String))
+    Private PlResultTable As String = "sqlsrv_rs_"
 
     Public ReadOnly Output As New List(Of TSqlStatement)
 
@@ -114,6 +116,7 @@ Partial Friend Class TSqlBatch
     End Function
 
     Private Function ParseOne(nodes As List(Of Node), ByRef i As Integer) As SqlStmt
+        Runtime.CompilerServices.RuntimeHelpers.EnsureSufficientExecutionStack()
         While i < nodes.Count AndAlso nodes(i).IsOp(";")
             i += 1
         End While
@@ -274,7 +277,9 @@ Partial Friend Class TSqlBatch
                 Dim st = AddPg(ExecText(nodes, Nothing))
                 st.IsReturnValue = True
                 Dim k = 1
-                AddProcResults(ReadName(nodes, k))
+                Dim parts = ReadName(nodes, k)
+                CheckProcedure(parts)
+                AddProcResults(parts)
                 Return
             Case "RETURN"
                 NewStatement(TSqlStatementKind.NoOp)
@@ -292,6 +297,7 @@ Partial Friend Class TSqlBatch
                 Next
             End If
             st.RefreshCatalogue = t.Item3
+            st.IsInternal = TypeOf t Is Upkeep
         Next
     End Sub
 

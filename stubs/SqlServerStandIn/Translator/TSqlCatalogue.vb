@@ -16,6 +16,8 @@ Friend Class CatalogueSnapshot
     Public ReadOnly Spellings As New Dictionary(Of String, String)(StringComparer.Ordinal)
     ' "<table oid>.<column>" -> spelling
     Public ReadOnly TableSpellings As New Dictionary(Of String, String)(StringComparer.Ordinal)
+    ' "<table oid>.<attribute number>" of identity columns
+    Public ReadOnly IdentityAttributes As New HashSet(Of String)(StringComparer.Ordinal)
 
     ' "schema.procedure" -> number of result sets; "schema.procedure#k" -> column spellings
     Public ReadOnly ProcResults As New Dictionary(Of String, Integer)(StringComparer.Ordinal)
@@ -27,7 +29,7 @@ Friend Class CatalogueSnapshot
         Return Nothing
     End Function
 
-    ' row: schema, table, column, spelling, type, identity ("a"/"d" or ""), table oid
+    ' row: schema, table, column, spelling, type, identity ("a"/"d" or ""), table oid, attribute number
     Public Sub Add(row As String())
         Dim tkey = row(0) & "." & row(1)
         If row(4) = "#proc" Then
@@ -54,6 +56,7 @@ Friend Class CatalogueSnapshot
         cols.Add(row(2))
         Types(tkey & "." & row(2)) = row(4)
         If Not String.IsNullOrEmpty(row(5)) Then Identity.Add(tkey & "." & row(2))
+        If Not String.IsNullOrEmpty(row(5)) AndAlso row.Length > 7 Then IdentityAttributes.Add(row(6) & "." & row(7))
         If Not String.IsNullOrEmpty(row(3)) AndAlso row(3) <> row(2) Then
             If Not Spellings.ContainsKey(row(2)) Then Spellings(row(2)) = row(3)
             If row.Length > 6 Then TableSpellings(row(6) & "." & row(2)) = row(3)

@@ -16,6 +16,18 @@ Partial Friend Class TSqlBatch
         Return Tuple.Create(text, NoRows, refresh)
     End Function
 
+    ' A statement of the translator's own upkeep of its catalogue (TSqlStatement.IsInternal).
+    Private Class Upkeep
+        Inherits Tuple(Of String, Dictionary(Of String, String), Boolean)
+        Public Sub New(text As String, refresh As Boolean)
+            MyBase.New(text, NoRows, refresh)
+        End Sub
+    End Class
+
+    Private Shared Function Internal(text As String, Optional refresh As Boolean = True) As Tuple(Of String, Dictionary(Of String, String), Boolean)
+        Return New Upkeep(text, refresh)
+    End Function
+
     ' ---------------------------------------------------------------------------------------------
     ' Types
     ' ---------------------------------------------------------------------------------------------
@@ -96,7 +108,7 @@ Partial Friend Class TSqlBatch
                 If parts Is Nothing Then Throw Syntax(nodes, j)
                 Dim db = parts(parts.Count - 1)
                 res.Add(T3("create schema " & Ident(db)))
-                res.Add(T3("select sqlsrv.note_database(" & Lit(db) & ")", True))
+                res.Add(Internal("select sqlsrv.note_database(" & Lit(db) & ")"))
             Case "CREATE INDEX", "CREATE UNIQUE", "CREATE CLUSTERED", "CREATE NONCLUSTERED"
                 res.Add(T3(CreateIndex(nodes, i)))
             Case "CREATE SCHEMA", "CREATE LOGIN", "CREATE USER", "CREATE ROLE", "ALTER LOGIN", "ALTER USER", "ALTER ROLE",
@@ -114,8 +126,8 @@ Partial Friend Class TSqlBatch
                 If parts Is Nothing Then Throw Syntax(nodes, j)
                 Dim db = parts(parts.Count - 1)
                 res.Add(T3("drop schema " & If(ifExists, "if exists ", "") & Ident(db) & " cascade"))
-                res.Add(T3("delete from sqlsrv.databases where name = " & Lit(db.ToLowerInvariant()), True))
-                res.Add(T3("delete from sqlsrv.colnames where schemaname = " & Lit(db.ToLowerInvariant()), True))
+                res.Add(Internal("delete from sqlsrv.databases where name = " & Lit(db.ToLowerInvariant())))
+                res.Add(Internal("delete from sqlsrv.colnames where schemaname = " & Lit(db.ToLowerInvariant())))
             Case "DROP INDEX"
                 ' DROP INDEX t.ix / DROP INDEX ix ON t
                 Dim j = i + 1
@@ -171,7 +183,7 @@ Partial Friend Class TSqlBatch
             Return res
         End If
         res.Add(T3("create table " & Ident(schema) & "." & Ident(table) & " (" & String.Join(", ", defs) & ")"))
-        res.Add(T3(CatalogueInsert(schema, table, spellings), True))
+        res.Add(Internal(CatalogueInsert(schema, table, spellings)))
         Return res
     End Function
 
@@ -333,7 +345,7 @@ Partial Friend Class TSqlBatch
                 Continue For
             End If
             res.Add(T3("drop " & kind & " " & If(ifExists, "if exists ", "") & Ident(schema) & "." & Ident(name)))
-            res.Add(T3("delete from sqlsrv.colnames where schemaname = " & Lit(schema) & " and tablename = " & Lit(name.ToLowerInvariant()), True))
+            res.Add(Internal("delete from sqlsrv.colnames where schemaname = " & Lit(schema) & " and tablename = " & Lit(name.ToLowerInvariant())))
         Next
         Return res
     End Function
@@ -368,7 +380,7 @@ Partial Friend Class TSqlBatch
                 End If
             Next
             If adds.Count > 0 Then res.Add(T3("alter table " & tref & " " & String.Join(", ", adds)))
-            res.Add(T3(CatalogueInsert(schema, table, spell), True))
+            res.Add(Internal(CatalogueInsert(schema, table, spell)))
         ElseIf act.IsWord("ALTER") AndAlso i + 2 < nodes.Count AndAlso nodes(i + 1).IsWord("COLUMN") Then
             Dim col = nodes(i + 2).Text
             Dim te = TypeEnd(nodes, i + 3)
@@ -419,7 +431,7 @@ Partial Friend Class TSqlBatch
         If spell.Count = 0 Then spell.AddRange(names.Values.Where(Function(v) v <> ""))
         If replace Then res.Add(T3("drop view if exists " & Ident(schema) & "." & Ident(view)))
         res.Add(T3("create view " & Ident(schema) & "." & Ident(view) & colList & " as " & q))
-        res.Add(T3(CatalogueInsert(schema, view, spell), True))
+        res.Add(Internal(CatalogueInsert(schema, view, spell)))
         Return res
     End Function
 
@@ -496,10 +508,10 @@ Partial Friend Class TSqlBatch
         End If
         Dim res As New List(Of Tuple(Of String, Dictionary(Of String, String), Boolean))
         If replace Then res.Add(T3("drop function if exists " & Ident(schema) & "." & Ident(name)))
-        res.Add(T3("delete from sqlsrv.colnames where schemaname = " & Lit(schema) & " and tablename = " & Lit(name.ToLowerInvariant()) & " and lname like '#%'"))
+        res.Add(Internal("delete from sqlsrv.colnames where schemaname = " & Lit(schema) & " and tablename = " & Lit(name.ToLowerInvariant()) & " and lname like '#%'", False))
         res.Add(T3("create function " & Ident(schema) & "." & Ident(name) & "(" & String.Join(", ", sig) & ") returns integer language plpgsql" &
                    " set search_path = " & Ident(schema) & ", sqlsrv, public as $sqlsrv$" & vbLf & body & vbLf & "$sqlsrv$"))
-        res.Add(T3(CatalogueInsert(schema, name, New String() {}), True))
+        res.Add(Internal(CatalogueInsert(schema, name, New String() {})))
         ' the number of result sets and their column spellings, for the calls
         Dim rows As New List(Of String) From {"(" & Lit(schema) & ", " & Lit(name.ToLowerInvariant()) & ", '#results', '" & nres & "', true)"}
         For k = 0 To nres - 1
@@ -507,8 +519,8 @@ Partial Friend Class TSqlBatch
                 rows.Add("(" & Lit(schema) & ", " & Lit(name.ToLowerInvariant()) & ", " & Lit("#" & (k + 1) & "." & kv.Key) & ", " & Lit(If(kv.Value = "", "#noname", kv.Value)) & ", true)")
             Next
         Next
-        res.Add(T3("insert into sqlsrv.colnames (schemaname, tablename, lname, spelling, fromddl) values " & String.Join(", ", rows) &
-                   " on conflict (schemaname, tablename, lname) do update set spelling = excluded.spelling", True))
+        res.Add(Internal("insert into sqlsrv.colnames (schemaname, tablename, lname, spelling, fromddl) values " & String.Join(", ", rows) &
+                   " on conflict (schemaname, tablename, lname) do update set spelling = excluded.spelling"))
         PlVars = Nothing
         PlDeclares = Nothing
         PlResults = Nothing
@@ -539,6 +551,7 @@ Partial Friend Class TSqlBatch
     End Function
 
     Private Function PlStatement(s As SqlStmt, ind As String, isFunction As Boolean) As String
+        Runtime.CompilerServices.RuntimeHelpers.EnsureSufficientExecutionStack()
         Select Case s.Kind
             Case "BLOCK"
                 Return PlStatements(s.Body, ind, isFunction)
@@ -581,11 +594,11 @@ Partial Friend Class TSqlBatch
                         If PlResults Is Nothing Then
                             Throw New TSqlTranslationException(40000, "A SELECT that returns rows inside a batch with variables is not supported by the stand-in.")
                         End If
-                        ' a result set of the procedure: kept in a temporary table that the call reads
+                        ' a result set of the procedure (batch): kept in a temporary table that the call (the batch) reads
                         Dim names As New Dictionary(Of String, String)(StringComparer.Ordinal)
                         Dim q = QueryText(nodes, names, Nothing, True)
                         PlResults.Add(names)
-                        Dim t = "sqlsrv_rs_" & PlResults.Count.ToString()
+                        Dim t = PlResultTable & PlResults.Count.ToString()
                         Return ind & "drop table if exists pg_temp." & t & ";" & vbLf &
                                ind & "create temp table " & t & " as " & q & ";" & vbLf
                     End If
@@ -604,8 +617,24 @@ Partial Friend Class TSqlBatch
                 Dim target As String = Nothing
                 If nodes.Count > 3 AndAlso nodes(1).Kind = TokKind.Var AndAlso nodes(2).IsOp("=") Then target = VarRef(nodes(1).Text)
                 Dim call0 = ExecText(nodes, target)
-                If target IsNot Nothing Then Return ind & target & " := " & call0.Substring(7) & ";" & vbLf
-                Return ind & "perform " & call0.Substring(7) & ";" & vbLf
+                Dim callText = If(target IsNot Nothing, ind & target & " := ", ind & "perform ") & call0.Substring(7) & ";" & vbLf
+                If isFunction Then Return callText
+                ' in a batch, the procedure's result sets are the batch's next ones
+                Dim k = If(target IsNot Nothing, 3, 1)
+                Dim parts = ReadName(nodes, k)
+                CheckProcedure(parts)
+                Dim key = SchemaOfParts(parts) & "." & parts(parts.Count - 1).ToLowerInvariant()
+                Dim n = Cat.ProcResults(key)
+                Dim sb As New StringBuilder(callText)
+                For j = 1 To n
+                    Dim names As Dictionary(Of String, String) = Nothing
+                    If Not Cat.ProcResultNames.TryGetValue(key & "#" & j, names) Then names = New Dictionary(Of String, String)(StringComparer.Ordinal)
+                    PlResults.Add(names)
+                    Dim t = PlResultTable & PlResults.Count.ToString()
+                    sb.Append(ind & "drop table if exists pg_temp." & t & ";" & vbLf &
+                              ind & "create temp table " & t & " as select * from pg_temp.sqlsrv_rs_" & j & ";" & vbLf)
+                Next
+                Return sb.ToString()
             Case "BEGIN", "COMMIT", "ROLLBACK", "SAVE"
                 ' a function runs inside the caller's transaction
                 Return ""
@@ -622,7 +651,7 @@ Partial Friend Class TSqlBatch
         For Each t In StatementTexts(nodes)
             ' the catalogue helpers return nothing: PERFORM in PL/pgSQL
             Dim text = t.Item1
-            If text.StartsWith("select sqlsrv.note_") Then text = "perform " & text.Substring(7)
+            If TypeOf t Is Upkeep AndAlso text.StartsWith("select ") Then text = "perform " & text.Substring(7)
             out.Append(ind & text & ";" & vbLf)
         Next
         If s.Key = "INSERT" OrElse s.Key = "UPDATE" OrElse s.Key = "DELETE" Then out.Append(ind & "get diagnostics sqlsrv_rowcount = row_count;" & vbLf)
@@ -705,6 +734,7 @@ Partial Friend Class TSqlBatch
         Dim i = 0
         Dim parts = ReadName(nodes, i)
         If parts Is Nothing Then Throw New TSqlTranslationException(2812, "Could not find stored procedure '" & procName & "'.")
+        CheckProcedure(parts)
         Dim st As New TSqlStatement()
         Dim args As New List(Of String)
         If parameterNames IsNot Nothing Then
@@ -722,6 +752,12 @@ Partial Friend Class TSqlBatch
         st.IsReturnValue = True
         Output.Add(st)
         AddProcResults(parts)
+    End Sub
+
+    ' A procedure called by name that no CREATE PROCEDURE made: SQL Server's error 2812.
+    Private Sub CheckProcedure(parts As List(Of String))
+        If Cat.ProcResults.ContainsKey(SchemaOfParts(parts) & "." & parts(parts.Count - 1).ToLowerInvariant()) Then Return
+        Throw New TSqlTranslationException(2812, "Could not find stored procedure '" & String.Join(".", parts) & "'.")
     End Sub
 
     ' The result sets of a procedure just called: its temporary tables, in order.
@@ -747,16 +783,37 @@ Partial Friend Class TSqlBatch
     Private Sub RunProcedural(stmts As List(Of SqlStmt))
         PlVars = New Dictionary(Of String, String)(StringComparer.Ordinal)
         PlDeclares = New List(Of String)
+        PlResults = New List(Of Dictionary(Of String, String))
+        PlResultTable = "sqlsrv_batch_rs_"
         Dim refresh = False
         Dim body = PlBody(stmts, False)
+        Dim results = PlResults
         PlVars = Nothing
         PlDeclares = Nothing
+        PlResults = Nothing
+        PlResultTable = "sqlsrv_rs_"
         If Placeholders.Count > 0 Then
             Throw New TSqlTranslationException(40000, "Parameters in a batch with control flow are not supported by the stand-in.")
         End If
+        Dim refreshes = body.Contains("sqlsrv.colnames") OrElse body.Contains("sqlsrv.note_") OrElse
+                        Regex.IsMatch(body, "\b(create|drop|alter)\s(?!temp table |table if exists pg_temp\.)", RegexOptions.IgnoreCase)
+        ' the batch's result sets: each in a temporary table, one empty column while its SELECT
+        ' has not run; read after the block, in order
+        If results.Count > 0 Then
+            Dim tables = Enumerable.Range(1, results.Count).Select(Function(k) "sqlsrv_batch_rs_" & k).ToList()
+            Dim at = body.IndexOf("begin" & vbLf, StringComparison.Ordinal) + ("begin" & vbLf).Length
+            body = body.Insert(at, "    drop table if exists " & String.Join(", ", tables.Select(Function(t) "pg_temp." & t)) & ";" & vbLf &
+                               String.Join("", tables.Select(Function(t) "    create temp table " & t & " (sqlsrv_none int);" & vbLf)))
+        End If
         Dim st = AddPg("do $sqlsrv$" & vbLf & body & vbLf & "$sqlsrv$")
-        st.RefreshCatalogue = body.Contains("sqlsrv.colnames") OrElse body.Contains("sqlsrv.note_") OrElse
-                              Regex.IsMatch(body, "\b(create|drop|alter)\s", RegexOptions.IgnoreCase)
+        st.RefreshCatalogue = refreshes
+        For k = 1 To results.Count
+            Dim rs = AddPg("select * from pg_temp.sqlsrv_batch_rs_" & k)
+            For Each kv In results(k - 1)
+                rs.ColumnNames(kv.Key) = kv.Value
+            Next
+            rs.ColumnNames("sqlsrv_none") = ""
+        Next
     End Sub
 
 End Class

@@ -73,11 +73,9 @@ Partial Friend Class TSqlBatch
                     Dim sp = names.Values.Where(Function(v) v <> "").Select(Function(v) Lit(v))
                     Dim identCol = IdentityOfSelectInto(nodes)
                     If identCol IsNot Nothing Then
-                        res.Add(Tuple.Create("select sqlsrv.copy_identity(" & Lit(schema) & ", " & Lit(table) & ", " & Lit(identCol) & ")",
-                                             CType(Nothing, Dictionary(Of String, String)), False))
+                        res.Add(Internal("select sqlsrv.copy_identity(" & Lit(schema) & ", " & Lit(table) & ", " & Lit(identCol) & ")", False))
                     End If
-                    res.Add(Tuple.Create("select sqlsrv.note_table(" & Lit(schema) & ", " & Lit(table) & ", array[" & String.Join(", ", sp) & "]::text[])",
-                                         CType(Nothing, Dictionary(Of String, String)), True))
+                    res.Add(Internal("select sqlsrv.note_table(" & Lit(schema) & ", " & Lit(table) & ", array[" & String.Join(", ", sp) & "]::text[])"))
                 End If
             Case "INSERT"
                 res.Add(Tuple.Create(InsertText(nodes), CType(Nothing, Dictionary(Of String, String)), False))
@@ -105,6 +103,7 @@ Partial Friend Class TSqlBatch
     ' and unnamed columns get a name. into: the SELECT ... INTO target, taken out of the query.
     Private Function QueryText(nodes As List(Of Node), Optional names As Dictionary(Of String, String) = Nothing,
                                Optional ByRef into As List(Of String) = Nothing, Optional topLevel As Boolean = False) As String
+        Runtime.CompilerServices.RuntimeHelpers.EnsureSufficientExecutionStack()
         ' split into UNION members
         Dim members As New List(Of List(Of Node))
         Dim ops As New List(Of String)
@@ -169,9 +168,9 @@ Partial Friend Class TSqlBatch
             ' ORDER BY of a UNION names result columns: drop table qualifiers
             Dim items = SplitCommas(globalOrder).Select(Function(it)
                                                             If it.Count >= 3 AndAlso it(0).IsName AndAlso it(1).IsOp(".") AndAlso it(2).IsName Then
-                                                                Return ExprText(Slice(it, 2))
+                                                                Return OrderItemText(it, ExprText(Slice(it, 2)))
                                                             End If
-                                                            Return ExprText(it)
+                                                            Return OrderItemText(it, ExprText(it))
                                                         End Function)
             sb.Append(" order by " & String.Join(", ", items))
         End If
@@ -297,9 +296,15 @@ Partial Friend Class TSqlBatch
         If p.WhereNodes IsNot Nothing Then sb.Append(" where " & ExprText(p.WhereNodes))
         If p.GroupNodes IsNot Nothing Then sb.Append(" group by " & ExprText(p.GroupNodes) & GroupExtra(p))
         If p.HavingNodes IsNot Nothing Then sb.Append(" having " & ExprText(p.HavingNodes))
-        If p.OrderNodes IsNot Nothing Then sb.Append(" order by " & ExprText(p.OrderNodes))
+        If p.OrderNodes IsNot Nothing Then sb.Append(" order by " & String.Join(", ", SplitCommas(p.OrderNodes).Select(Function(it) OrderItemText(it, ExprText(it)))))
         If p.Top IsNot Nothing Then sb.Append(" limit " & p.Top)
         Return sb.ToString()
+    End Function
+
+    ' An ORDER BY item as SQL Server sorts it: NULL below every value, so first going up and last
+    ' going down (PostgreSQL sorts NULL above every value).
+    Private Function OrderItemText(item As List(Of Node), text As String) As String
+        Return text & If(item.Count > 0 AndAlso item(item.Count - 1).IsWord("DESC"), " nulls last", " nulls first")
     End Function
 
     ' SQL Server lets a subquery of the select list use a GROUP BY expression such as
@@ -324,6 +329,7 @@ Partial Friend Class TSqlBatch
     End Function
 
     Private Shared Function ContainsSubquery(n As Node) As Boolean
+        Runtime.CompilerServices.RuntimeHelpers.EnsureSufficientExecutionStack()
         If Not n.IsGroup Then Return False
         If n.IsSubquery Then Return True
         Return n.Children.Any(Function(c) ContainsSubquery(c))
@@ -331,6 +337,7 @@ Partial Friend Class TSqlBatch
 
     ' Column references (a, t.a) in an expression, outside subqueries.
     Private Shared Function ColumnRefsIn(nodes As List(Of Node)) As List(Of String)
+        Runtime.CompilerServices.RuntimeHelpers.EnsureSufficientExecutionStack()
         Dim res As New List(Of String)
         Dim i = 0
         While i < nodes.Count
@@ -436,6 +443,7 @@ Partial Friend Class TSqlBatch
     ' FROM
     ' ---------------------------------------------------------------------------------------------
     Private Function ParseFrom(nodes As List(Of Node)) As List(Of FromItem)
+        Runtime.CompilerServices.RuntimeHelpers.EnsureSufficientExecutionStack()
         Dim items As New List(Of FromItem)
         Dim i = 0
         Dim join = ""
@@ -868,6 +876,7 @@ Partial Friend Class TSqlBatch
     End Function
 
     Private Function ExprText(nodes As List(Of Node)) As String
+        Runtime.CompilerServices.RuntimeHelpers.EnsureSufficientExecutionStack()
         nodes = TypeCaseLiterals(nodes)
         ' x = '' / x <> '': SQL Server converts '' to the type of x
         For k = 0 To nodes.Count - 1

@@ -25,7 +25,10 @@
 '       <schema>.<name>(p_<param> ...) returning integer, made from CREATE PROCEDURE by
 '       Translate; each SELECT of its body that returns rows fills a temporary table
 '       (pg_temp.sqlsrv_rs_<k>) that those statements read. EXEC proc ... inside a batch is
-'       translated the same way.
+'       translated the same way. A batch with variables or control flow (one DO block) keeps
+'       its result sets (its SELECTs', and those of the procedures it EXECs) the same way in
+'       pg_temp.sqlsrv_batch_rs_<k>, read by the statements after the block. A table whose
+'       SELECT did not run has the one column sqlsrv_none: no result set is sent for it.
 '
 '   TSqlStatement
 '       Kind            what to do (TSqlStatementKind below)
@@ -39,6 +42,9 @@
 '                       column without a name, as SQL Server sends it)
 '       IsReturnValue   see TranslateProcedureCall
 '       RefreshCatalogue  after running it (successfully), reload the catalogue (see below)
+'       IsInternal      the translator's own upkeep of its catalogue (schema sqlsrv) after CREATE,
+'                       SELECT ... INTO, ALTER or DROP: not a statement of the client's, so it
+'                       answers nothing (no DONE, no row count)
 '       Database        UseDatabase, BackupDatabase, AlterDatabaseRecovery, ShrinkFile: the
 '                       database as written (without brackets); for BackupDatabase it is Nothing
 '                       when DatabaseParameter is set
@@ -63,11 +69,13 @@
 '   tr.ResultColumnName(statement, pgName, tableOid): the spelling from the query (alias or
 '   column as written), else the spelling of CREATE TABLE / SELECT INTO of the column's table
 '   (tableOid: NpgsqlDataReader.GetColumnSchema()(i).TableOID, 0 if unknown), else pgName.
+'   tr.IsIdentityColumn(tableOid, attributeNumber) (GetColumnSchema()(i).ColumnAttributeNumber):
+'   the column is an IDENTITY column of its table, selected as it is (COLMETADATA's identity flag).
 '
 '   Catalogue (column order, types, identity columns and spellings of the tables, which the
 '   translation of INSERT / UPDATE needs): at start-up, and after each statement with
 '   RefreshCatalogue = True (on the same connection, so that uncommitted DDL is seen), run
-'   TSqlTranslator.CatalogueSql and pass its rows, each as seven strings, to
+'   TSqlTranslator.CatalogueSql and pass its rows, each as eight strings, to
 '   TSqlTranslator.LoadCatalogue(rows).
 '
 '   At start-up (once, on one connection, before the catalogue): run tr.SupportScript() (the text
@@ -106,6 +114,7 @@ Public Class TSqlStatement
     Public ColumnNames As New Dictionary(Of String, String)(StringComparer.Ordinal)
     Public IsReturnValue As Boolean
     Public RefreshCatalogue As Boolean
+    Public IsInternal As Boolean
     Public Database As String
     Public DatabaseParameter As String
     Public FileParameter As String
@@ -131,9 +140,9 @@ End Class
 
 Public Class TSqlTranslator
 
-    ' schema, table, column (lower case), spelling, PostgreSQL type, identity ("a"/"d" or ""), table oid
+    ' schema, table, column (lower case), spelling, PostgreSQL type, identity ("a"/"d" or ""), table oid, attribute number
     Public Const CatalogueSql As String =
-        "select s, t, c, sp, ty, id, o from (" &
+        "select s, t, c, sp, ty, id, o, k from (" &
         "select n.nspname::text as s, c.relname::text as t, a.attname::text as c, coalesce(cn.spelling, '') as sp," &
         " format_type(a.atttypid, a.atttypmod) as ty, a.attidentity::text as id, c.oid::text as o, a.attnum::int as k" &
         " from pg_attribute a join pg_class c on c.oid = a.attrelid join pg_namespace n on n.oid = c.relnamespace" &
@@ -187,12 +196,19 @@ Public Class TSqlTranslator
         Return pgName
     End Function
 
+    Public Function IsIdentityColumn(tableOid As UInteger, attributeNumber As Short) As Boolean
+        Return tableOid <> 0 AndAlso Catalogue.IdentityAttributes.Contains(tableOid.ToString() & "." & attributeNumber.ToString())
+    End Function
+
     Public Function Translate(batchText As String, currentDatabase As String, parameterNames As IEnumerable(Of String)) As List(Of TSqlStatement)
         Dim b As New TSqlBatch(currentDatabase, parameterNames, Catalogue)
         Try
             b.Run(batchText)
         Catch ex As TSqlTranslationException
             Throw
+        Catch ex As InsufficientExecutionStackException
+            ' the recursive steps check their stack, so that no statement can overflow it
+            Throw New TSqlTranslationException(191, "Some part of your SQL statement is nested too deeply. Rewrite the query or break it up into smaller queries.")
         Catch ex As Exception
             ' a statement the translator could not follow
             Throw New TSqlTranslationException(102, "Incorrect syntax (the stand-in could not translate the statement: " & ex.Message & ").")

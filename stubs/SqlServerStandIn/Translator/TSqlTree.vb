@@ -56,14 +56,19 @@ Friend Class Node
     ' A group whose first token is SELECT (a subquery).
     Public ReadOnly Property IsSubquery As Boolean
         Get
-            If Tok IsNot Nothing OrElse Children.Count = 0 Then Return False
-            If Children(0).IsWord("SELECT") Then Return True
-            Return Children(0).IsGroup AndAlso Children(0).IsSubquery
+            ' ((select ...)): down the first children, without recursion (any depth)
+            Dim n = Me
+            While n.Tok Is Nothing AndAlso n.Children.Count > 0
+                If n.Children(0).IsWord("SELECT") Then Return True
+                n = n.Children(0)
+            End While
+            Return False
         End Get
     End Property
 
     Public Overrides Function ToString() As String
         If Tok IsNot Nothing Then Return Tok.ToString()
+        Runtime.CompilerServices.RuntimeHelpers.EnsureSufficientExecutionStack()
         Return "(" & String.Join(" ", Children) & ")"
     End Function
 End Class
@@ -77,6 +82,7 @@ Friend Module TSqlTree
     End Function
 
     Private Function BuildLevel(toks As List(Of Tok), ByRef pos As Integer, inGroup As Boolean) As List(Of Node)
+        Runtime.CompilerServices.RuntimeHelpers.EnsureSufficientExecutionStack()
         Dim list As New List(Of Node)
         While pos < toks.Count
             Dim t = toks(pos)

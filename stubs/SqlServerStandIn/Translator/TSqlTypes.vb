@@ -80,6 +80,7 @@ Partial Friend Class TSqlBatch
     ' The type class of an expression: int, numeric, float, datetime, text; "literal" for a string
     ' literal, "null" for NULL; Nothing when it can't be told.
     Private Function ExprClass(e As List(Of Node), tables As List(Of TableRefInfo)) As String
+        Runtime.CompilerServices.RuntimeHelpers.EnsureSufficientExecutionStack()
         If e.Count = 0 Then Return Nothing
         If e(0).IsOp("-", "+") AndAlso e.Count > 1 Then e = Slice(e, 1)
         If e.Count = 1 Then
@@ -161,7 +162,10 @@ Partial Friend Class TSqlBatch
             End Select
             Return Nothing
         End If
-        ' arithmetic: the highest class of the operands
+        ' db.owner.table.column: the column of table
+        If e.Count >= 5 AndAlso e.All(Function(x) x.IsName OrElse x.IsOp(".")) AndAlso e(e.Count - 2).IsOp(".") Then Return ColumnClass(tables, e(e.Count - 3).Text, e(e.Count - 1).Text)
+        ' arithmetic: the highest class of the operands (none: a form not told apart here)
+        If Not e.Any(Function(x) x.IsOp("+", "-", "*", "/", "%")) Then Return Nothing
         Dim cls As String = Nothing
         Dim cur As New List(Of Node)
         For Each n In e.Concat({New Node(New Tok(TokKind.Op, "+"))})

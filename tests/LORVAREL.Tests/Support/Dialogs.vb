@@ -12,6 +12,7 @@ Namespace Tests
         ''' <summary>The path typed into the last file dialog.</summary>
         Public LastFile As String
         Private ReadOnly Answers As New Queue(Of String)
+        Private ReadOnly FirstSeen As New Dictionary(Of Form, Date)
         Private WithEvents Poll As Timer
 
         ''' <summary>Clears what was seen and queued, and starts watching.</summary>
@@ -79,6 +80,11 @@ Namespace Tests
                         Named(buttons, Answers.Dequeue()).PerformClick()
                     ElseIf Named(buttons, "Save", "Open") IsNot Nothing AndAlso fileName IsNot Nothing Then
                         ' A file dialog: the answer is the path, else a new file in the temp folder.
+                        ' Mono's dialog hangs when closed while it still draws its folder's
+                        ' thumbnails, so it is left open for two seconds first.
+                        If Not FirstSeen.ContainsKey(f) Then FirstSeen(f) = Now
+                        If Now < FirstSeen(f).AddSeconds(2) Then Continue For
+                        FirstSeen.Remove(f)
                         Seen.Add("(" & f.Text & ")")
                         fileName.Text = If(Answers.Count > 0, Answers.Dequeue(), Path.Combine(Path.GetTempPath(), "lorvarel-" & Guid.NewGuid().ToString("N") & ".xls"))
                         LastFile = fileName.Text

@@ -48,7 +48,17 @@ Namespace Tests
             UserName = OperatorName
             My.MyProject.Forms.frmSKSUNMAIN.lblusercode.Text = CStr(OperatorCode)
             My.MyProject.Forms.frmSKSUNMAIN.LBLUSERNAME.Text = OperatorName
-            My.MyProject.Forms.MainForm.DtpToDate.Value = Today.AddYears(1)
+            Dim main = My.MyProject.Forms.MainForm
+            main.DtpToDate.Value = Today.AddYears(1)
+            ' What the login leaves on MainForm: its labels and the operator's menus.
+            main.lblUserCode.Text = CStr(OperatorCode)
+            main.lblUserName.Text = OperatorName
+            MenuVisible(OperatorCode)
+            ' Screens show MainForm themselves; its Load is the licence check and the start-up,
+            ' whose state is set above, so it is shown without it.
+            Dim load = GetType(MainForm).GetMethod("mainform_Load", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            GetType(Form).GetEvent("Load").RemoveEventHandler(main, [Delegate].CreateDelegate(GetType(EventHandler), main, load))
+            main.Show()
         End Sub
 
         ''' <summary>Runs the schema script through the stand-in's script mode, dropping the
@@ -95,15 +105,14 @@ Namespace Tests
 
         Private Function MenuTags() As IEnumerable(Of String)
             Dim tags As New List(Of String)
-            Dim walk As Action(Of ToolStripItemCollection) = Sub(items)
-                                                                  For Each item As ToolStripItem In items
-                                                                      If Trim(item.Tag & "") <> "" Then tags.Add(Trim(item.Tag & ""))
-                                                                      If TypeOf item Is ToolStripMenuItem Then walk(CType(item, ToolStripMenuItem).DropDownItems)
-                                                                  Next
-                                                              End Sub
-            For Each strip In My.MyProject.Forms.MainForm.Controls.OfType(Of MenuStrip)()
-                walk(strip.Items)
-            Next
+            ' MainForm's menus are a MainMenu (SKMainMenu) of MenuItems.
+            Dim walk As Action(Of Menu.MenuItemCollection) = Sub(items)
+                                                                 For Each item As MenuItem In items
+                                                                     If Trim(item.Tag & "") <> "" Then tags.Add(Trim(item.Tag & ""))
+                                                                     walk(item.MenuItems)
+                                                                 Next
+                                                             End Sub
+            walk(My.MyProject.Forms.MainForm.SKMainMenu.MenuItems)
             Return tags
         End Function
 
