@@ -80,6 +80,7 @@ Partial Public Class FrmBurialEntry
 
     End Sub
     Private Sub SKPrint_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles SKPrint.PrintPage
+        PrintPageUnit(sender, e)
 
     End Sub
     Private Sub CmdView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdView.Click

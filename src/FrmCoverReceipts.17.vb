@@ -6,6 +6,7 @@ Partial Public Class FrmCoverReceipts
     ''' rows (560 units) lower, so the two copies share every row number.
     ''' </summary>
     Private Sub SKPrint_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles SKPrint.PrintPage
+        PrintPageUnit(sender, e)
 
         Dim Mdate As Date
         Dim MRefNo As Double

@@ -7,6 +7,7 @@ Partial Public Class FrmGiftVoucherAudit
     ''' second copy 28 lines of 20 units (560 units) lower on the page.
     ''' </summary>
     Private Sub SKPrint_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles SKPrint.PrintPage
+        PrintPageUnit(sender, e)
         Dim Rs As SqlClient.SqlDataReader
         Dim Rs1 As SqlClient.SqlDataReader
         Dim AcName As String

@@ -8,6 +8,7 @@ Partial Public Class FrmGiftVoucherIssueS
     ''' its copy at (PrintRecCount + 28) * 20 + Y, which is 560 units lower.
     ''' </summary>
     Private Sub SKPrint_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles SKPrint.PrintPage
+        PrintPageUnit(sender, e)
         Dim IRefNo, IRecIssNo As Double
         Dim IDate As Date
         Dim BillStr, PrnStr As String

@@ -10,6 +10,7 @@ Partial Public Class FrmGiftVoucherIssueToCustomer
     ''' and again at row nSNo + 28, which puts the second copy 560 units lower.
     ''' </summary>
     Private Sub SKPrint_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles SKPrint.PrintPage
+        PrintPageUnit(sender, e)
         Dim AcNo As Double, RefNo As Double, RecNam As String, ChqNo As String, ChqDat As Date, nTotAmt As Double, nGAmount As Double
         Dim strPrint As String = "", BillPrefix As Boolean = False, nSNo As Integer, sFormat As New StringFormat(), FRect As New RectangleF(80, 0, 150, 15), bPen As New Pen(Color.Black, 1)
         nSNo = 0

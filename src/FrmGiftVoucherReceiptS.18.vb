@@ -7,6 +7,7 @@ Partial Public Class FrmGiftVoucherReceiptS
     ''' and purpose come from the Collection, MemberTrans and Customer tables.
     ''' </summary>
     Private Sub SKPrint_PrintPage(sender As System.Object, e As System.Drawing.Printing.PrintPageEventArgs) Handles SKPrint.PrintPage
+        PrintPageUnit(sender, e)
         Dim PrnFlg As Boolean = False
         Dim LinSp As Integer = 0
         Dim pm As New StringFormat()

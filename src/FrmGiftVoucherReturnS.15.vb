@@ -6,6 +6,7 @@ Partial Class FrmGiftVoucherReturnS
     ''' lower, so the second copy starts 560 units below the first.
     ''' </summary>
     Private Sub SKPrint_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles SKPrint.PrintPage
+        PrintPageUnit(sender, e)
         Dim I As Integer
         Dim Dr1, Dr2 As SqlClient.SqlDataReader
         Dim BillDt As Date

@@ -11,6 +11,7 @@ Partial Public Class FrmHouseAdvanceReceipt
     ''' once for the top copy and once 28 rows (560 px) lower for the second copy.
     ''' </summary>
     Private Sub SKPrint_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles SKPrint.PrintPage
+        PrintPageUnit(sender, e)
         Dim ST As SqlDataReader = Nothing
         Dim RS As SqlDataReader
         Dim DupRws As Double

@@ -8,6 +8,7 @@ Partial Public Class FrmHouseAdvanceRefund
     ''' matches the voucher, it shows "Invalid Entry" and nothing is drawn.
     ''' </summary>
     Private Sub SKPrint_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles SKPrint.PrintPage
+        PrintPageUnit(sender, e)
         Dim Sk As SqlDataReader = Nothing
         Dim SK1 As SqlDataReader
         Dim I As Integer

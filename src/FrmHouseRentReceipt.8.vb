@@ -8,6 +8,7 @@ Partial Public Class FrmHouseRentReceipt
     ''' to both calls.
     ''' </summary>
     Private Sub SKPrint_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles SKPrint.PrintPage
+        PrintPageUnit(sender, e)
         Dim SNo As Double
         Dim strPaymentMode As String
         Dim Pn As Pen

@@ -24,6 +24,7 @@ Partial Public Class FrmHouseRoomTransfer
     ''' cheque or chit details.
     ''' </summary>
     Private Sub SKPrint_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles SKPrint.PrintPage
+        PrintPageUnit(sender, e)
         Dim thanks, refno As Double
         Dim vno As String
         Dim PrintCode As StringFormat

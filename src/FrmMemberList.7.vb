@@ -15,6 +15,7 @@ Partial Public Class FrmMemberList
     ''' is set, and HasMorePages is then left at its default.
     ''' </summary>
     Private Sub SKPrint_PrintPage(sender As Object, e As Printing.PrintPageEventArgs) Handles SKPrint.PrintPage
+        PrintPageUnit(sender, e)
         '' Print each page of the document. 
 
 #Region "Declaration"

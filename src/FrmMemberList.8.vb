@@ -5,6 +5,7 @@ Partial Public Class FrmMemberList
     Inherits System.Windows.Forms.Form
 
     Private Sub PriroLor1_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs) Handles SKPrint1.PrintPage
+        PrintPageUnit(sender, e)
         If (ChkMemberCard.Checked) = True Then
             Dim Ln As Integer
             Dim ps As String = ""

@@ -873,6 +873,7 @@ L0:
     Private Sub LstCity_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LstCity.SelectedIndexChanged
     End Sub
     Private Sub SKPrint_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles SKPrint.PrintPage
+        PrintPageUnit(sender, e)
         Dim a1 As String = ""
         Dim Pen1 As New Pen(Color.Black, 1)
         Dim Pen2 As New Pen(Color.Black, 0.5)

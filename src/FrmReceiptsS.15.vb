@@ -11,6 +11,7 @@ Partial Public Class FrmReceiptsS
     ''' With 20 units per row that puts the second copy 560 units below the first.
     ''' </summary>
     Private Sub SKPrint_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles SKPrint.PrintPage
+        PrintPageUnit(sender, e)
 
         Dim NewLine As String = ""
         Dim DataF As Boolean = False

@@ -9,6 +9,7 @@ Partial Public Class FrmSubsriptionMaster
     ''' named Rs in the key handler shadow it and are not this reader.
     ''' </summary>
     Private Sub SKPrint_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles SKPrint.PrintPage
+        PrintPageUnit(sender, e)
         Dim myString As String = ""
         Dim p As New Pen(Color.Black, 1)
         Dim Pen As New Pen(Color.Black, 0.5)

@@ -196,6 +196,17 @@ Module conset
         Return Con
     End Function
 
+    ''' <summary>
+    ''' Mono's printer page places text in points while it reads the program's hundredths of an
+    ''' inch, so a receipt prints 100/72 too large; there the page is drawn in points scaled to
+    ''' hundredths, which lands everything where it does on Windows. Previews need nothing.
+    ''' </summary>
+    Public Sub PrintPageUnit(ByVal sender As Object, ByVal e As PrintPageEventArgs)
+        If Type.GetType("Mono.Runtime") Is Nothing OrElse CType(sender, PrintDocument).PrintController.IsPreview Then Exit Sub
+        e.Graphics.PageUnit = GraphicsUnit.Point
+        e.Graphics.ScaleTransform(0.72F, 0.72F)
+    End Sub
+
     ''' <summary>An open connection to the database DbName on this server.</summary>
     Public Function SKConnection(ByVal DbName As String) As SqlConnection
         SKConnection = New SqlConnection(ConString(DbName))

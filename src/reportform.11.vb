@@ -10,6 +10,7 @@ Partial Friend Class reportform
     ''' layouts always end after one page.
     ''' </summary>
     Private Sub SKPrint_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles SKPrint.PrintPage
+        PrintPageUnit(sender, e)
         Dim intprestartnoleft As Integer
         Dim prnth As Integer, intLoop As Integer, prnstr As String, intNewPage As Integer
         Dim crrow As Integer, crcolumn As Integer

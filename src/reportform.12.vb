@@ -20,6 +20,7 @@ Partial Class reportform
         End If
     End Sub
     Private Sub SKPrint1_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles SKPrint1.PrintPage
+        PrintPageUnit(sender, e)
         Dim i As Integer = 0
         Dim P As Integer = 0
         ' Currow picks the list row to print and must be a valid item index.

@@ -58,13 +58,6 @@ Namespace Tests
             Return -1
         End Function
 
-        ''' <summary>Under Mono a printed page unit (1/100 inch) lands as a point (1/72 inch), so only the
-        ''' left 72% of an A4 layout is on an A4 sheet: the receipt is printed on an A3 sheet, where
-        ''' the whole A4 layout lands.</summary>
-        Private Shared Sub A3(doc As Printing.PrintDocument)
-            doc.DefaultPageSettings.PaperSize = doc.PrinterSettings.PaperSizes.Cast(Of Printing.PaperSize).First(Function(p) p.PaperName = "A3")
-        End Sub
-
         Private Shared Function Count(sql As String, con As SqlConnection, ParamArray values As Object()) As Integer
             Return CInt(TestProgram.Scalar(sql, con, values))
         End Function
@@ -112,7 +105,6 @@ Namespace Tests
             Main.MnuReceipts.PerformClick()
             Dim f = My.MyProject.Forms.FrmReceiptsS
             Dim before = PdfFiles()
-            A3(f.SKPrint)
             f.CmdAdd.PerformClick()
             Enter(f.CboFestival, "CHURCH FUND")
             Assert.AreEqual("1", f.TxtReceiptNo.Text, "the next number is shown")
@@ -236,7 +228,6 @@ Namespace Tests
             Assert.AreEqual(-1, RowOf(g, "Name", "MARY JOSEPH"))
             ' D reprints the receipt of the row; F4 writes the list for Excel.
             Dim before = PdfFiles()
-            A3(f.SKPrint)
             g.Row = RowOf(g, "Name", "JOHN PETER")
             Dialogs.Answer("YES")
             Press(g, Keys.D)
@@ -309,7 +300,6 @@ Namespace Tests
             Enter(f.TxtSearchBillNo, "")
             ' D prints the cover receipt with the amount in words.
             Dim before = PdfFiles()
-            A3(f.SKPrint)
             g.Row = RowOf(g, "Name", "JOHN PETER")
             Dialogs.Answer("YES")
             Press(g, Keys.D)
