@@ -19,16 +19,6 @@ Public Class frmSKSUNMAIN
         Me.MdiParent = MainForm
         lblusercode.Text = Val(UserCode)
         LBLUSERNAME.Text = UserName
-        YearShow()
-    End Sub
-
-    ''' <summary>
-    ''' The financial year's first and last day go to MainForm's year pickers, against which the
-    ''' screens check the dates they save ("Mis Matching Financial Year").
-    ''' </summary>
-    Private Sub YearShow()
-        MainForm.DtpFinancialYearFrDate.Value = FrDate
-        MainForm.DtpFinancialYearToDate.Value = ToDate
     End Sub
 
     ''' <summary>
@@ -251,7 +241,6 @@ Public Class frmSKSUNMAIN
         PrintLine(FileNo, "Setup file :" & dirr)
         FileClose(FileNo)
 
-        YearShow()
         ' MainForm's title names the year database.
         If Trim(OldTranDb) <> "" Then MainForm.Text = Replace(MainForm.Text, OldTranDb, TRANDB)
         MsgBox("Financial Year " & LstYear.Text & " Selected", MsgBoxStyle.Information)

@@ -13,13 +13,6 @@ Namespace Tests
 
         <SetUp> Public Sub Start()
             TestProgram.Fresh()
-            ' Every screen's constructor shows MainForm, whose Load is the licence check the tests
-            ' start behind: MainForm is shown without it, as the check leaves it.
-            If Not Main.Visible Then
-                Dim load = GetType(MainForm).GetMethod("mainform_Load", BindingFlags.NonPublic Or BindingFlags.Instance)
-                GetType(Form).GetEvent("Load").RemoveEventHandler(Main, [Delegate].CreateDelegate(GetType(EventHandler), Main, load))
-                Main.Show()
-            End If
             ' The church's own set-up: two voucher types, two staff members who sell vouchers (an
             ' operator each), a member, and the account codes the saves post to.
             TestProgram.Exec("insert into GiftCouponMaster(CouponCode,CouponName,CouponAcCode,Prefix,ValidDay,CouponValue,de) values (1,'CHRISTMAS',501,'GV',30,100,'N'),(2,'EASTER',502,'EV',60,50,'N')", MainCon)

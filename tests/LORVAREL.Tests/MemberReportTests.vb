@@ -9,14 +9,6 @@ Namespace Tests
 
         <SetUp> Public Sub Start()
             TestProgram.Fresh()
-            ' The forms make themselves MDI children of MainForm and show it; its Load is the
-            ' licence check start-up has passed, so it is shown here without that.
-            Dim m = My.MyProject.Forms.MainForm
-            If Not m.Visible Then
-                Dim load = GetType(MainForm).GetMethod("mainform_Load", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                GetType(Form).GetEvent("Load").RemoveEventHandler(m, [Delegate].CreateDelegate(GetType(EventHandler), m, load))
-                m.Show()
-            End If
             TestProgram.Exec("insert into AreaMaster(AreaCode,AreaName,AreaNameT,AreaOrder,Active) values ('A1','NORTH',N'வடக்கு',1,'Y'),('A2','SOUTH',N'தெற்கு',2,'Y')", MainCon)
             Member(1, "JOHN PETER", "Mr", "A", "PETER", "12", "CHURCH STREET", "NORTH", "9876543210", "john@example.test", "A1", "101", "5", "", "ஜான் பீட்டர்")
             Member(2, "MARY JOSEPH", "Mrs", "", "JOSEPH", "7", "LAKE ROAD", "SOUTH", "9123456780", "mary@example.test", "A2", "102", "3", "", "மேரி ஜோசப்")

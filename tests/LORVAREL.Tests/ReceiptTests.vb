@@ -9,16 +9,6 @@ Namespace Tests
 
         <SetUp> Public Sub Start()
             TestProgram.Fresh()
-            ' These screens show MainForm as their MDI parent; it is shown here without its Load
-            ' (the licence check start-up has passed already).
-            If Not Main.Visible Then
-                Dim load = GetType(MainForm).GetMethod("mainform_Load", BindingFlags.NonPublic Or BindingFlags.Instance)
-                GetType(Form).GetEvent("Load").RemoveEventHandler(Main, [Delegate].CreateDelegate(GetType(EventHandler), Main, load))
-                Main.Show()
-            End If
-            ' The financial year the start-up selected (nothing in the program sets these pickers).
-            Main.DtpFinancialYearFrDate.Value = FrDate
-            Main.DtpFinancialYearToDate.Value = ToDate
             Church()
         End Sub
 

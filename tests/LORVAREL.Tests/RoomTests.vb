@@ -17,10 +17,6 @@ Namespace Tests
             TestProgram.Param("DISCOUNTCODE", "", DiscountCode)
             TestProgram.Exec("insert into Customer(CusCode,CusName,Cell,category,de) values (101,'JOHN PAUL','9876543210','ROOM','N')", MainCon)
             TestProgram.Exec("insert into Customer(CusCode,CusName,Cell,category,de) values (102,'MARY ROSE','9123456780','ROOM','N')", MainCon)
-            ' Nothing at start-up sets these two pickers of MainForm, against which the receipt
-            ' saves check the date; here they hold the financial year.
-            Main.DtpFinancialYearFrDate.Value = FrDate
-            Main.DtpFinancialYearToDate.Value = ToDate
         End Sub
 
         <TearDown> Public Sub Finish()
@@ -322,18 +318,7 @@ Namespace Tests
             Dim p = My.MyProject.Forms.FrmHouseParty
             p.CmdAdd.PerformClick()
             Pick(p.DataSearch, "DoorNo", "12")
-            ' frmCustomerForm shows MainForm, which in the running program is on screen already,
-            ' its Load (start-up and licence check) run before any menu. Here MainForm was never
-            ' shown, so its Load is held back while the form shows it, as start-up already is.
-            Dim loadKey = GetType(Form).GetField("LoadEvent", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
-            Dim events = CType(GetType(ComponentModel.Component).GetProperty("Events", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Main), ComponentModel.EventHandlerList)
-            Dim startUp = events(loadKey)
-            events.RemoveHandler(loadKey, startUp)
-            Try
-                p.cmdNewAddress.PerformClick()
-            Finally
-                events.AddHandler(loadKey, startUp)
-            End Try
+            p.cmdNewAddress.PerformClick()
             Dim c = My.MyProject.Forms.frmCustomerForm
             c.TxtName.Text = "Anne Marie"
             c.TxtCellNo.Text = "9000011111"
