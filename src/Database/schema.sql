@@ -656,40 +656,6 @@ CREATE TABLE TagType (
 )
 GO
 
--- Gift voucher returns, written through an updatable ADO recordset (FrmGiftVoucherReturnS.5.vb)
--- on AlnovelConString. The save writes Financialyear while its WHERE reads finyear: both exist.
-CREATE TABLE GiftReturnMaster (
-    SNo int IDENTITY(1,1) NOT NULL PRIMARY KEY,
-    TransNo varchar(50),
-    ReceiptNo varchar(50),
-    TransDate datetime,
-    EDATE datetime,
-    Accode varchar(50),
-    Name varchar(100),
-    Amount numeric(15,2),
-    TotalQty numeric(15,3),
-    AmtRec numeric(15,2),
-    ENTFROM varchar(100),
-    UserName varchar(100),
-    Remarks varchar(500),
-    CustomerType varchar(100),
-    EMPNo varchar(100),
-    Financialyear varchar(50),
-    finyear varchar(50),
-    AuditFlag varchar(10)
-)
-GO
-
--- Issue tag and date of a gift voucher issued to a member through Sp_GiftVoucherIssueToCustomer
--- (FrmGiftVoucherIssueToCustomer.4.vb, on GLStockConnection). GVId is the voucher's
--- GiftVoucher.Rno.
-CREATE TABLE GVDetails (
-    GVId int NOT NULL PRIMARY KEY,
-    IssueTagno varchar(20),
-    Issuedate datetime
-)
-GO
-
 -- The single counter row; "Select GetDate() ... from Code" reads the server clock through it.
 INSERT INTO Code (cuscode, GiftCouponCode) VALUES (0, 0)
 GO
