@@ -85,8 +85,8 @@ Namespace Tests
 
         ''' <summary>The child started with faketime's library so that its clock shows the day.</summary>
         Private Shared Function FakeClock(day As Date) As String()
-            Dim library = "/usr/lib/x86_64-linux-gnu/faketime/libfaketime.so.1"
-            Assert.IsTrue(File.Exists(library), "the Debian package faketime sets the child's clock")
+            Dim library = Directory.GetDirectories("/usr/lib", "*-linux-gnu*").Select(Function(d) Path.Combine(d, "faketime", "libfaketime.so.1")).FirstOrDefault(AddressOf File.Exists)
+            Assert.IsNotNull(library, "the Debian package faketime sets the child's clock")
             Return {"LD_PRELOAD=" & library, "FAKETIME=@" & day.ToString("yyyy-MM-dd") & " 10:00:00"}
         End Function
 
