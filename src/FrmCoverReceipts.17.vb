@@ -20,13 +20,13 @@ Partial Public Class FrmCoverReceipts
         Dim AcName As String
         Dim Ar2 As New StringFormat
         Ar.Alignment = StringAlignment.Near
-        Ar.FormatFlags = StringFormatFlags.LineLimit Or StringFormatFlags.NoClip
+        Ar.FormatFlags = StringFormatFlags.LineLimit
         Ar2.Alignment = StringAlignment.Far
-        Ar2.FormatFlags = StringFormatFlags.LineLimit Or StringFormatFlags.NoClip
+        Ar2.FormatFlags = StringFormatFlags.LineLimit
         Dim ArC As New StringFormat
         With ArC
             .Alignment = StringAlignment.Center
-            .FormatFlags = StringFormatFlags.LineLimit Or StringFormatFlags.NoClip
+            .FormatFlags = StringFormatFlags.LineLimit
         End With
         Dim RectPrint As New RectangleF(80, 0, 150, 15)
         Dim PP As New Pen(Color.Black, 1.0F)

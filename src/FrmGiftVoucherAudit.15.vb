@@ -43,13 +43,13 @@ Partial Public Class FrmGiftVoucherAudit
         LineCount = 0
         strFormat = New System.Drawing.StringFormat
         strFormat.Alignment = StringAlignment.Near
-        strFormat.FormatFlags = StringFormatFlags.LineLimit Or StringFormatFlags.NoClip
+        strFormat.FormatFlags = StringFormatFlags.LineLimit
         strFormatR = New System.Drawing.StringFormat
         strFormatR.Alignment = StringAlignment.Far
-        strFormatR.FormatFlags = StringFormatFlags.LineLimit Or StringFormatFlags.NoClip
+        strFormatR.FormatFlags = StringFormatFlags.LineLimit
         strFormatC = New System.Drawing.StringFormat
         strFormatC.Alignment = StringAlignment.Center
-        strFormatC.FormatFlags = StringFormatFlags.LineLimit Or StringFormatFlags.NoClip
+        strFormatC.FormatFlags = StringFormatFlags.LineLimit
 
         Area = New RectangleF(80, 0, 150, 15)
         BB = New System.Drawing.Pen(Color.Black, 1)

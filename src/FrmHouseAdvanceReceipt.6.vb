@@ -42,15 +42,15 @@ Partial Public Class FrmHouseAdvanceReceipt
 
         Dim StrFmt As New StringFormat
         StrFmt.Alignment = StringAlignment.Near
-        StrFmt.FormatFlags = StringFormatFlags.LineLimit Or StringFormatFlags.NoClip
+        StrFmt.FormatFlags = StringFormatFlags.LineLimit
 
         Dim StrFmt1 As New StringFormat
         StrFmt1.Alignment = StringAlignment.Far
-        StrFmt1.FormatFlags = StringFormatFlags.LineLimit Or StringFormatFlags.NoClip
+        StrFmt1.FormatFlags = StringFormatFlags.LineLimit
 
         Dim StrFmt2 As New StringFormat
         StrFmt2.Alignment = StringAlignment.Center
-        StrFmt2.FormatFlags = StringFormatFlags.LineLimit Or StringFormatFlags.NoClip
+        StrFmt2.FormatFlags = StringFormatFlags.LineLimit
 
 
         Dim Myrectangle As RectangleF

@@ -67,15 +67,15 @@ Partial Public Class FrmHouseAdvanceRefund
         Dim R1 As Integer
         Dim Formating1 As StringFormat = New StringFormat()
         Formating1.Alignment = StringAlignment.Near
-        Formating1.FormatFlags = StringFormatFlags.LineLimit Or StringFormatFlags.NoClip
+        Formating1.FormatFlags = StringFormatFlags.LineLimit
 
         Dim Formating3 As StringFormat = New StringFormat()
         Formating3.Alignment = StringAlignment.Far
-        Formating3.FormatFlags = StringFormatFlags.LineLimit Or StringFormatFlags.NoClip
+        Formating3.FormatFlags = StringFormatFlags.LineLimit
 
         Dim Formating2 As StringFormat = New StringFormat()
         Formating2.Alignment = StringAlignment.Center
-        Formating2.FormatFlags = StringFormatFlags.LineLimit Or StringFormatFlags.NoClip
+        Formating2.FormatFlags = StringFormatFlags.LineLimit
 
         Dim Rec As New RectangleF(80, 0, 150, 15)
         Dim Br As Pen = New Pen(Color.Black, 1.0F)

@@ -66,13 +66,13 @@ Partial Public Class FrmHouseRentReceipt
         Page = 0
         FStL = New StringFormat
         FStL.Alignment = StringAlignment.Near
-        FStL.FormatFlags = StringFormatFlags.LineLimit Or StringFormatFlags.NoClip
+        FStL.FormatFlags = StringFormatFlags.LineLimit
         FStR = New StringFormat
         FStR.Alignment = StringAlignment.Far
-        FStR.FormatFlags = StringFormatFlags.LineLimit Or StringFormatFlags.NoClip
+        FStR.FormatFlags = StringFormatFlags.LineLimit
         FSt = New StringFormat
         FSt.Alignment = StringAlignment.Center
-        FSt.FormatFlags = StringFormatFlags.LineLimit Or StringFormatFlags.NoClip
+        FSt.FormatFlags = StringFormatFlags.LineLimit
         rf = New RectangleF(80, 0, 150, 15)
         Pn = New Pen(Color.Black, 1)
         FntItem = New Font("BebasNeue-Bold", 6, FontStyle.Regular)

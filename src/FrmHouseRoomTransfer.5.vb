@@ -72,13 +72,13 @@ Partial Public Class FrmHouseRoomTransfer
         Dim RowCount As Integer = 0
         LeftpCodes = New StringFormat
         LeftpCodes.Alignment = StringAlignment.Near
-        LeftpCodes.FormatFlags = StringFormatFlags.LineLimit Or StringFormatFlags.NoClip
+        LeftpCodes.FormatFlags = StringFormatFlags.LineLimit
         RightpCodes = New StringFormat
         RightpCodes.Alignment = StringAlignment.Far
-        RightpCodes.FormatFlags = StringFormatFlags.LineLimit Or StringFormatFlags.NoClip
+        RightpCodes.FormatFlags = StringFormatFlags.LineLimit
         PrintCode = New StringFormat
         PrintCode.Alignment = StringAlignment.Center
-        PrintCode.FormatFlags = StringFormatFlags.LineLimit Or StringFormatFlags.NoClip
+        PrintCode.FormatFlags = StringFormatFlags.LineLimit
         rectPrintingArea = New RectangleF(80, 0, 150, 15)
         p = New Pen(Color.Black, 1)
         pBackFont1 = New Font("BebasNeue-Bold", 6, FontStyle.Regular)

@@ -28,7 +28,7 @@ Partial Public Class FrmMemberList
         Dim entityFont4 As Font = New Font("Times New Roman", 22, FontStyle.Bold)
         Dim entityFont5 As Font = New Font("Lucida Console", 8, FontStyle.Regular)
 
-        Dim format As New StringFormat(StringFormatFlags.NoClip) ' on Mono's printer page a layout box clips its text away
+        Dim format As New StringFormat
         format.Alignment = StringAlignment.Near
 
         Dim format1 As New StringFormat

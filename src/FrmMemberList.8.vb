@@ -20,7 +20,7 @@ Partial Public Class FrmMemberList
             cF = New Font("Lucida Console", 8, FontStyle.Regular)
             Dim X4 As Integer = -10
 
-            Dim sf As New StringFormat(StringFormatFlags.NoClip) ' on Mono's printer page a layout box clips its text away
+            Dim sf As New StringFormat
             sf.Alignment = StringAlignment.Near
             Dim sf1 As New StringFormat
             sf1.Alignment = StringAlignment.Far

@@ -19,13 +19,13 @@ Partial Public Class FrmReceiptsS
 
         Dim lAlign As New StringFormat
         lAlign.Alignment = StringAlignment.Near
-        lAlign.FormatFlags = StringFormatFlags.LineLimit Or StringFormatFlags.NoClip
+        lAlign.FormatFlags = StringFormatFlags.LineLimit
         Dim rAlign As New StringFormat
         rAlign.Alignment = StringAlignment.Far
-        rAlign.FormatFlags = StringFormatFlags.LineLimit Or StringFormatFlags.NoClip
+        rAlign.FormatFlags = StringFormatFlags.LineLimit
         Dim CenterLoc As New StringFormat
         CenterLoc.Alignment = StringAlignment.Center
-        CenterLoc.FormatFlags = StringFormatFlags.LineLimit Or StringFormatFlags.NoClip
+        CenterLoc.FormatFlags = StringFormatFlags.LineLimit
 
         Dim RL As New RectangleF(80, 0, 150, 15)
         Dim BlackPen As New Pen(Color.Black, 1)

@@ -26,9 +26,6 @@ Partial Public Class FrmSubsriptionMaster
         Dim FromDate As Date
         Dim format1 As New StringFormat
         format1.Alignment = StringAlignment.Near
-        ' Not clipped to its box: Mono's printer graphics place text beyond the box it is given,
-        ' and would clip the address away.
-        format1.FormatFlags = StringFormatFlags.NoClip
         Dim format2 As New StringFormat
         format2.Alignment = StringAlignment.Far
 
