@@ -22,10 +22,6 @@ Namespace Tests
             TestProgram.Param("CASHCODE", "", 701)
         End Sub
 
-        Private Shared Sub Press(c As Control, key As Keys)
-            GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New KeyEventArgs(key)})
-        End Sub
-
         Private Shared Function Ctl(Of T As Control)(f As Form, name As String) As T
             Return CType(f.Controls.Find(name, True)(0), T)
         End Function
@@ -392,7 +388,7 @@ Namespace Tests
             Assert.AreEqual(4, Count("select count(*) from GiftVoucher where AuditFlag='Y' and AuditDate is not null", MainCon), "GV2-GV4 join GV1")
             Assert.AreEqual(0, Count("select count(*) from GiftVoucher where VoucherNo>4 and AuditFlag='Y'", MainCon), "GV5-GV6 are not received")
             Assert.AreEqual(3, Count("select count(*) from VoucherTransAudit where RecIssNo=2 and EntryPoint='VOUCHER AUDITSS'", TranCon))
-            Assert.IsTrue(Printed(since, "CASH", "Received with thanks from"), "the audit slip is printed")
+            StringAssert.Contains("Received with thanks from", Printed(since, "CASH"), "the audit slip is printed")
 
             ' Nothing left waiting: no audit and no number is taken.
             Dim refNo = TestProgram.Scalar("select RefNo from BControl", TranCon)
@@ -435,7 +431,7 @@ Namespace Tests
             Dialogs.Answer("Yes")
             Press(f.Msf, Keys.P Or Keys.Control)
             Dialogs.Handler = Nothing
-            Assert.IsTrue(Printed(since, "Names", "JOHN PETER"), "the report is printed")
+            StringAssert.Contains("JOHN PETER", Printed(since, "Names"), "the report is printed")
             StringAssert.Contains("MARY JOSEPH", Export(f.Msf))
         End Sub
 
@@ -447,23 +443,5 @@ Namespace Tests
             Return True
         End Function
 
-        ''' <summary>Whether the printer wrote a PDF holding all the texts since the time given (the
-        ''' PDF printer of the test run writes into ~/PDF).</summary>
-        Private Shared Function Printed(since As Date, ParamArray texts As String()) As Boolean
-            Dim folder = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
-            For i = 1 To 100
-                If Directory.Exists(folder) Then
-                    For Each pdf In New DirectoryInfo(folder).GetFiles("*.pdf").Where(Function(x) x.LastWriteTime >= since.AddSeconds(-1)).OrderBy(Function(x) x.LastWriteTime)
-                        Dim p = Process.Start(New ProcessStartInfo("pdftotext", """" & pdf.FullName & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-                        Dim text = p.StandardOutput.ReadToEnd()
-                        Dim found = texts.All(Function(t) text.Contains(t))
-                        p.WaitForExit()
-                        If found Then Return True
-                    Next
-                End If
-                Dialogs.Pump(100)
-            Next
-            Return False
-        End Function
     End Class
 End Namespace

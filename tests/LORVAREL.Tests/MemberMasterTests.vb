@@ -16,11 +16,6 @@ Namespace Tests
         End Sub
 
 #Region " Helpers"
-        ''' <summary>A key pressed in a control: its KeyDown handlers run as for the user.</summary>
-        Private Shared Sub Press(c As Control, key As Keys)
-            GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New KeyEventArgs(key)})
-        End Sub
-
         Private Shared Function OpenMembers() As FrmSubsriptionMaster
             My.MyProject.Forms.MainForm.MnuSubscriptionMaster_Click(Nothing, EventArgs.Empty)
             Dialogs.Pump(100)
@@ -258,19 +253,16 @@ Namespace Tests
             ' The card is printed in Tamil unless that box is cleared.
             Dim since = Now
             f.cmdPrint.PerformClick()
-            Dim pdf = Printed(since, "7301")
-            Assert.IsNotNull(pdf, "Tamil ID card printed")
+            Assert.AreNotEqual("", Printed(since, "7301"), "Tamil ID card printed")
             f.ChkTamilPrint.Checked = False
             since = Now
             f.cmdPrint.PerformClick()
-            pdf = Printed(since, "ZACHARIAS BENEDICT")
-            Assert.IsNotNull(pdf, "ID card printed")
-            Dim text = PdfText(pdf)
-            StringAssert.Contains("7301", text)
+            Dim text = Printed(since, "ZACHARIAS BENEDICT")
+            StringAssert.Contains("7301", text, "ID card printed")
             StringAssert.Contains("12, CHURCH STREET", text)
             StringAssert.Contains("SALEM", text)
             StringAssert.Contains("9876543210", text)
-            StringAssert.Contains(" image ", Run("pdfimages", "-list """ & pdf & """"), "the barcode")
+            StringAssert.Contains(" image ", text, "the barcode")
             Dialogs.Seen.Clear()
             f.TxtMemNo.Text = "999"
             f.cmdPrint.PerformClick()
@@ -417,9 +409,7 @@ Namespace Tests
                               End Function
             Dim since = Now
             Press(a.MsfReport, Keys.P Or Keys.Control)
-            Dim pdf = Printed(since, "AREA MASTER AS ON")
-            Assert.IsNotNull(pdf, "list printed")
-            StringAssert.Contains("EAST STREET", PdfText(pdf))
+            StringAssert.Contains("EAST STREET", Printed(since, "AREA MASTER AS ON"), "list printed")
             Dialogs.Handler = Nothing
             Press(a.MsfReport, Keys.F4)
             Dim xls = File.ReadAllText(Dialogs.LastFile)
@@ -428,33 +418,5 @@ Namespace Tests
         End Sub
 #End Region
 
-#Region " Printer"
-        Private Shared Function Run(exe As String, args As String) As String
-            Dim p As New Process
-            p.StartInfo = New ProcessStartInfo(exe, args) With {.UseShellExecute = False, .RedirectStandardOutput = True}
-            p.Start()
-            Dim o = p.StandardOutput.ReadToEnd()
-            p.WaitForExit()
-            Return o
-        End Function
-
-        Private Shared Function PdfText(pdf As String) As String
-            Return Run("pdftotext", "-layout """ & pdf & """ -")
-        End Function
-
-        ''' <summary>The PDF the PDF printer wrote since the given time that holds the text.</summary>
-        Private Shared Function Printed(since As Date, text As String) As String
-            Dim folder = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
-            For i = 1 To 100
-                If Directory.Exists(folder) Then
-                    For Each pdf In Directory.GetFiles(folder, "*.pdf").Where(Function(x) File.GetLastWriteTime(x) >= since.AddSeconds(-1))
-                        If PdfText(pdf).Contains(text) Then Return pdf
-                    Next
-                End If
-                Dialogs.Pump(200)
-            Next
-            Return Nothing
-        End Function
-#End Region
     End Class
 End Namespace

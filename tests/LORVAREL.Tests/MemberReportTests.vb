@@ -43,33 +43,8 @@ Namespace Tests
             Return l.Items.Cast(Of ListViewItem).Select(Function(it) it.SubItems(i).Text).ToList()
         End Function
 
-        ''' <summary>The text (and image list) of a job the PDF printer wrote after since that holds
-        ''' expect ("" when none did within 30 seconds); other programs may print at the same time.</summary>
-        Private Function Printed(since As Date, expect As String, Optional whole As Boolean = False) As String
-            Dim until = Now.AddSeconds(30)
-            Do
-                If Directory.Exists(PdfFolder) Then
-                    For Each f In New DirectoryInfo(PdfFolder).GetFiles("*.pdf").Where(Function(x) x.LastWriteTime >= since)
-                        Dim text = Run("pdftotext", "-layout """ & f.FullName & """ -")
-                        If If(whole, Trim(text.Replace(vbFormFeed, "").Replace(vbLf, "")) = expect, text.Contains(expect)) Then Return text & Run("pdfimages", "-list """ & f.FullName & """")
-                    Next
-                End If
-                Dialogs.Pump(500)
-            Loop While Now < until
-            Return ""
-        End Function
-
         ''' <summary>Where the PDF printer (cups-pdf) puts the jobs of this user.</summary>
         Private ReadOnly PdfFolder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
-
-        Private Function Run(program As String, args As String) As String
-            Dim p As New Process
-            p.StartInfo = New ProcessStartInfo(program, args) With {.UseShellExecute = False, .RedirectStandardOutput = True}
-            p.Start()
-            Dim output = p.StandardOutput.ReadToEnd()
-            p.WaitForExit()
-            Return output
-        End Function
 
         ' ---- FrmMemberList ----
 

@@ -29,11 +29,6 @@ Namespace Tests
         End Sub
 
 #Region " Helpers "
-        ''' <summary>A key pressed on a control: its KeyDown event, as Windows raises it.</summary>
-        Private Shared Sub Press(c As Control, key As Keys)
-            GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New KeyEventArgs(key)})
-        End Sub
-
         ''' <summary>Text typed into a control, then Enter.</summary>
         Private Shared Sub Enter(c As Control, text As String)
             c.Text = text
@@ -52,30 +47,6 @@ Namespace Tests
             Return CInt(TestProgram.Scalar(sql, con, values))
         End Function
 
-        Private Shared ReadOnly PdfFolder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
-
-        Private Shared Function PdfFiles() As String()
-            Return If(Directory.Exists(PdfFolder), Directory.GetFiles(PdfFolder, "*.pdf"), New String() {})
-        End Function
-
-        ''' <summary>The text of the PDFs printed since the files listed in before, waiting for one
-        ''' that holds marker (CUPS writes it a moment after the program prints); each run of
-        ''' blanks and line ends is one space.</summary>
-        Private Shared Function Printed(before As String(), marker As String) As String
-            Dim text = ""
-            For i = 1 To 60
-                text = ""
-                For Each f In PdfFiles().Except(before)
-                    Dim p = Process.Start(New ProcessStartInfo("pdftotext", "-layout " & Chr(34) & f & Chr(34) & " -") With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
-                    text &= System.Text.RegularExpressions.Regex.Replace(p.StandardOutput.ReadToEnd(), "\s+", " ")
-                    p.StandardError.ReadToEnd()
-                    p.WaitForExit()
-                Next
-                If text.Contains(marker) Then Exit For
-                Dialogs.Pump(500)
-            Next
-            Return text
-        End Function
 #End Region
 
 #Region " FrmReceiptsS (J69-J71) "
@@ -94,7 +65,7 @@ Namespace Tests
         <Test> Public Sub J69_AReceiptIsSavedNumberedQueuedAndPrintedWithTheAmountInWords()
             Main.MnuReceipts.PerformClick()
             Dim f = My.MyProject.Forms.FrmReceiptsS
-            Dim before = PdfFiles()
+            Dim since = Now
             f.CmdAdd.PerformClick()
             Enter(f.CboFestival, "CHURCH FUND")
             Assert.AreEqual("1", f.TxtReceiptNo.Text, "the next number is shown")
@@ -122,7 +93,7 @@ Namespace Tests
             Assert.AreEqual(1, CInt(TestProgram.Scalar("select RefNo from BControl", TranCon)))
             StringAssert.Contains("Rs.500.00", CStr(TestProgram.Scalar("select Message from SMSTable where CUSCODE=101 and SEND='N' and Mobile='9876543210'", MainCon)))
             StringAssert.Contains("RecIssNo    :1", File.ReadAllText(Path.Combine(SKCurDir, "SupSalPrint.txt")))
-            Dim pdf = Printed(before, "Five Hundred")
+            Dim pdf = Printed(since, "Five Hundred")
             StringAssert.Contains("a sum of Rupees Five Hundred Only", pdf)
             StringAssert.Contains("JOHN PETER", pdf)
             StringAssert.Contains("CHURCH FUND", pdf)
@@ -217,11 +188,11 @@ Namespace Tests
             Assert.AreEqual(2, Count("select count(*) from Collection where de='Y' and RecIssNo=2", TranCon))
             Assert.AreEqual(-1, RowOf(g, "Name", "MARY JOSEPH"))
             ' D reprints the receipt of the row; F4 writes the list for Excel.
-            Dim before = PdfFiles()
+            Dim since = Now
             g.Row = RowOf(g, "Name", "JOHN PETER")
             Dialogs.Answer("YES")
             Press(g, Keys.D)
-            StringAssert.Contains("Rupees Six Hundred Fifty Only", Printed(before, "Six Hundred Fifty"))
+            StringAssert.Contains("Rupees Six Hundred Fifty Only", Printed(since, "Six Hundred Fifty"))
             Press(g, Keys.F4)
             Assert.IsTrue(File.Exists(Dialogs.LastFile))
             ' Deleting needs the SK20 right.
@@ -289,11 +260,11 @@ Namespace Tests
             Assert.AreEqual(150, Val(g.Item(RowOf(g, "Name", "MARY JOSEPH"), "Amount")))
             Enter(f.TxtSearchBillNo, "")
             ' D prints the cover receipt with the amount in words.
-            Dim before = PdfFiles()
+            Dim since = Now
             g.Row = RowOf(g, "Name", "JOHN PETER")
             Dialogs.Answer("YES")
             Press(g, Keys.D)
-            StringAssert.Contains("Two Hundred", Printed(before, "Two Hundred"))
+            StringAssert.Contains("Two Hundred", Printed(since, "Two Hundred"))
             ' E: edited under the same number, the old row kept as deleted.
             Press(g, Keys.E)
             Enter(f.TxtAmount, "250")

@@ -29,11 +29,6 @@ Namespace Tests
             End Get
         End Property
 
-        ''' <summary>A key pressed on a control, through its KeyDown event.</summary>
-        Private Shared Sub Press(c As Control, key As Keys)
-            GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New KeyEventArgs(key)})
-        End Sub
-
         ''' <summary>Enter on the grid row whose column holds the text.</summary>
         Private Shared Sub Pick(grid As C1.Win.C1FlexGrid.C1FlexGrid, col As String, text As String)
             grid.Row = RowOf(grid, col, text)
@@ -56,25 +51,6 @@ Namespace Tests
 
         Private Shared Function Count(sql As String, con As SqlConnection, ParamArray values As Object()) As Integer
             Return CInt(Val(TestProgram.Scalar(sql, con, values) & ""))
-        End Function
-
-        ''' <summary>The text of the PDFs the PDF printer wrote since the time given.</summary>
-        Private Shared Function Printed(since As Date, marker As String) As String
-            Dim folder = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
-            Dim text = ""
-            For attempt = 1 To 50
-                text = ""
-                If Directory.Exists(folder) Then
-                    For Each pdf In New DirectoryInfo(folder).GetFiles("*.pdf").Where(Function(x) x.LastWriteTime >= since)
-                        Dim p = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf.FullName & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-                        text &= p.StandardOutput.ReadToEnd()
-                        p.WaitForExit()
-                    Next
-                End If
-                If text.Contains(marker) Then Exit For
-                Dialogs.Pump(200)
-            Next
-            Return text
         End Function
 
         Private Shared Sub AddLookup(kind As String, name As String)

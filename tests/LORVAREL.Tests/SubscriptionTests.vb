@@ -83,24 +83,6 @@ Namespace Tests
             Return -1
         End Function
 
-        ''' <summary>The text of the PDF printed since a moment that holds the given words (CUPS's PDF
-        ''' printer is shared with other runs).</summary>
-        Private Shared Function Printed(after As Date, words As String) As String
-            Dim until = Now.AddSeconds(30)
-            Do While Now < until
-                For Each f In New DirectoryInfo("/root/PDF").GetFiles("*.pdf").Where(Function(x) x.LastWriteTime >= after.AddSeconds(-1))
-                    Dim p As New Process
-                    p.StartInfo = New ProcessStartInfo("pdftotext", "-layout """ & f.FullName & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
-                    p.Start()
-                    Dim t = p.StandardOutput.ReadToEnd()
-                    p.WaitForExit()
-                    If t.Contains(words) Then Return t
-                Next
-                Threading.Thread.Sleep(500)
-            Loop
-            Return ""
-        End Function
-
         ''' <summary>The print preview's print button, pressed.</summary>
         Private Shared Function PrintFromPreview(frm As Form) As Boolean
             If Not TypeOf frm Is PrintPreviewDialog Then Return False

@@ -163,6 +163,38 @@ Namespace Tests
             Return cmd
         End Function
 
+        ''' <summary>A key reaching a control as from the keyboard (its KeyDown handlers run).</summary>
+        Public Sub Press(c As Control, key As Keys)
+            GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {New KeyEventArgs(key)})
+        End Sub
+
+        ''' <summary>The text of the PDF the PDF printer (cups-pdf, ~/PDF) wrote since the time given
+        ''' that holds the words (or, whole, holds nothing else), each run of blanks and line ends one
+        ''' space, followed by its image list; "" when none came within 30 seconds.</summary>
+        Public Function Printed(since As Date, words As String, Optional whole As Boolean = False) As String
+            Dim folder = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
+            Dim until = Now.AddSeconds(30)
+            Do
+                If Directory.Exists(folder) Then
+                    For Each pdf In New DirectoryInfo(folder).GetFiles("*.pdf").Where(Function(x) x.LastWriteTime >= since.AddSeconds(-1)).OrderBy(Function(x) x.LastWriteTime)
+                        Dim content = Trim(System.Text.RegularExpressions.Regex.Replace(Run("pdftotext", "-layout """ & pdf.FullName & """ -"), "\s+", " "))
+                        If If(whole, content = words, content.Contains(words)) Then Return content & vbLf & Run("pdfimages", "-list """ & pdf.FullName & """")
+                    Next
+                End If
+                Dialogs.Pump(200)
+            Loop While Now < until
+            Return ""
+        End Function
+
+        Private Function Run(program As String, args As String) As String
+            Using p = Process.Start(New ProcessStartInfo(program, args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
+                Dim output = p.StandardOutput.ReadToEnd()
+                p.StandardError.ReadToEnd()
+                p.WaitForExit()
+                Return output
+            End Using
+        End Function
+
         ''' <summary>Closes every screen but MainForm and resets their open flags.</summary>
         Public Sub CloseScreens()
             For Each f In Application.OpenForms.Cast(Of Form).ToList()
