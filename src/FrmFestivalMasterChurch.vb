@@ -191,7 +191,7 @@ AutoGen:
 Edit_Rtn:
             If MainForm.RSS.IsClosed = False Then MainForm.RSS.Close()
             MainForm.StrSql = New SqlCommand("Select * from code", HeadMainCon)
-            MainForm.RSS = MainForm.StrSql.ExecuteReader : MainForm.RSS.Close()
+            MainForm.RSS = MainForm.StrSql.ExecuteReader
 
             MainForm.RSS = SKDATA("SELECT * FROM CODE", HeadMainCon)
             If MainForm.RSS.IsClosed = False Then MainForm.RSS.Close()

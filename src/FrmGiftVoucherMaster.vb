@@ -101,7 +101,6 @@ Public Class FrmGiftVoucherMaster
         ' Single quotes in the prefix are doubled so the SQL literal stays intact. The same prefix
         ' also builds each VoucherID.
         StrInsert = StrInsert & "'" & Replace(Trim(TxtPrefix.Text), "'", "''") & "',"
-        If Not MainForm.RSS.IsClosed Then MainForm.RSS.Close()
         MainForm.RSS = SKDATA("SELECT * FROM CODE", HeadMainCon)
 
 

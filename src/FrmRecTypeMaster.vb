@@ -162,7 +162,7 @@ Public Class FrmRecTypeMaster
             End If
             If MainForm.RSS.IsClosed = False Then MainForm.RSS.Close()
             MainForm.StrSql = New SqlCommand("Select * from code", HeadMainCon)
-            MainForm.RSS = MainForm.StrSql.ExecuteReader : MainForm.RSS.Close()
+            MainForm.RSS = MainForm.StrSql.ExecuteReader
 
             MainForm.RSS = SKDATA("SELECT * FROM CODE", HeadMainCon)
             ' All readers on HeadMainCon are closed before BeginTransaction. Both commands are
