@@ -239,7 +239,7 @@ L0:
             ImagePath = ""
             PICTPATH = TxtPictPath.Text
             If Trim(PICTPATH) <> "" Then
-                If UCase(Trim(PhotoPicture.ImageLocation)) <> UCase(Trim(SKCurDir & "\lantalor.jpg")) Then
+                If UCase(Trim(PhotoPicture.ImageLocation)) <> UCase(Trim(SKCurDir & "/lantalor.jpg")) Then
                     If Dir(PICTPATH & "\tmp.jpg") = "" Then
                         IO.Directory.CreateDirectory(PICTPATH)
                     End If

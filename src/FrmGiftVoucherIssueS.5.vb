@@ -5,7 +5,7 @@ Partial Public Class FrmGiftVoucherIssueS
     Inherits System.Windows.Forms.Form
 
     Private Sub CmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdSave.Click
-
+        TxtRemarks_KeyDown(TxtRemarks, E1)
     End Sub
 
     Private Sub RecPrint()

@@ -6,7 +6,7 @@ Partial Public Class FrmGiftVoucherReceiptS
 	Inherits System.Windows.Forms.Form
 
 	Private Sub CmdSave_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CmdSave.Click
-		
+		TxtRemarks_KeyDown(TxtRemarks, E1)
 	End Sub
 	
 	Private Sub RecPrint()

@@ -150,7 +150,7 @@ Partial Public Class FrmMemberList
         ElseIf e.KeyCode = Keys.F1 Then
             ' Cities come from the Customer table, and each gets 0 as its code, so a city carries
             ' no code of its own.
-            LstCity = conset.FillListView(LstCity, 550, "select distinct City Name,0 Code from Customer where isnull(de,'')<>'N'  Order by Name" _
+            LstCity = conset.FillListView(LstCity, 550, "select distinct City Name,0 Code from Customer where isnull(de,'')<>'Y'  Order by Name" _
                                       , conset.MainCon, "ALL CITY")
         End If
     End Sub

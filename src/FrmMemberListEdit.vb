@@ -758,7 +758,7 @@ L0:
         If e.KeyCode = Keys.Enter Then
             DtpJoinFrom.Focus()
         ElseIf e.KeyCode = Keys.F1 Then
-            LstCity = conset.FillListView(LstCity, 550, "select distinct City Name,0 Code from Customer where isnull(de,'')<>'N'  Order by Name", MainCon, "ALL CITY")
+            LstCity = conset.FillListView(LstCity, 550, "select distinct City Name,0 Code from Customer where isnull(de,'')<>'Y'  Order by Name", MainCon, "ALL CITY")
         End If
     End Sub
 

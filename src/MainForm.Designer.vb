@@ -373,6 +373,7 @@ Partial Class MainForm
         Me.PictureBox1 = New System.Windows.Forms.PictureBox
         Me.Label6 = New System.Windows.Forms.Label
         Me.LANVALIOMessages = New System.Windows.Forms.NotifyIcon(Me.components)
+        Me.SRRMessages = New System.Windows.Forms.NotifyIcon(Me.components)
         Me.CboDatabase = New System.Windows.Forms.ListView
         Me.SKOpenFileDialog = New System.Windows.Forms.OpenFileDialog
         CType(Me.PictureBox2, System.ComponentModel.ISupportInitialize).BeginInit()

@@ -195,7 +195,8 @@ Namespace Tests
             f.CboVoucher.Text = "CHRISTMAS"
             Press(f.CboVoucher, Keys.Enter)
             Assert.AreEqual("2", f.TxtReceiptNo.Text)
-            Entry(f, "PAUL DAVID`12", 6, 7)
+            ' The SAVE button saves as Enter in Remarks does.
+            Entry(f, "PAUL DAVID`12", 6, 7, bySaveButton:=True)
             StringAssert.EndsWith("IssueNo : 2", Dialogs.Said())
             Assert.AreEqual(2, Count("select count(*) from GiftVoucher where StaffCode=12 and IRecIssNo=2", MainCon))
         End Sub
@@ -297,8 +298,8 @@ Namespace Tests
             Entry(f, "", 1, 3)
             Assert.AreEqual("Please Fill ParamControl Set Cash Account Code", Dialogs.Said())
             TestProgram.Param("CASHCODE", "", 701)
-            ' The holder is found from the vouchers themselves.
-            Entry(f, "", 1, 3)
+            ' The holder is found from the vouchers themselves; SAVE saves as Enter in Remarks does.
+            Entry(f, "", 1, 3, bySaveButton:=True)
             Assert.AreEqual("Do You Want Save Final Amount = 300" & vbLf & "ReceiptNo : 1", Dialogs.Said())
             Assert.AreEqual(3, Count("select count(*) from GiftVoucher where Adjt='Y' and AdjtDated=@d and AdjtRecIssNo=1 and CusCode=11", MainCon, Today))
             Assert.AreEqual(3, Count("select count(*) from VoucherTrans where BType='VREC' and RecIss='R' and EntryPoint='VOUCHER RECEIPTSS'", TranCon))

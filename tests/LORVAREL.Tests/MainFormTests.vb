@@ -230,6 +230,9 @@ Namespace Tests
             Assert.AreEqual(CDate(TestProgram.Scalar("select getdate()", MainCon)).Date, Main.DtpServerDate.Value.Date)
             Assert.IsTrue(Main.LANVALIOMessages.Visible, "pending messages are shown in the tray")
             StringAssert.Contains("[ 2 ]", Main.LANVALIOMessages.Text)
+            ' The window taking the focus refreshes it: the picture covers the whole window.
+            Raise(Main, "OnActivated", EventArgs.Empty)
+            Assert.AreEqual(Main.Size, Main.PictureBox1.Size)
         End Sub
 
         <Test> Public Sub CashBankSummaryOfTheDay()

@@ -289,17 +289,25 @@ Namespace Tests
             Dim f = OpenMembers()
             f.TxtNameT.Text = "ஜா"
             Dim shown As String = Nothing
+            Dim typing = "ஜான் பீட்டர்"
             Dialogs.Handler = Function(d)
                                   If Not TypeOf d Is FrmTamil1 Then Return False
                                   Dim t = CType(d, FrmTamil1)
                                   shown = t.TxtNameT.Text
-                                  t.TxtNameT.Text = "ஜான் பீட்டர்"
+                                  t.TxtNameT.Text = typing
                                   t.Button1.PerformClick()
                                   Return True
                               End Function
             Press(f.TxtNameT, Keys.F2)
             Assert.AreEqual("ஜா", shown)
-            Assert.AreEqual("ஜான் பீட்டர்", f.TxtNameT.Text)
+            Assert.AreEqual("ஜான் பீட்டர்", f.TxtNameT.Text, "Unicode Tamil is kept as it is")
+            ' Keys typed in the Bamini font come back as the Tamil letters that it shows.
+            typing = "kupah"
+            Press(f.TxtNameT, Keys.F2)
+            Assert.AreEqual("மரியா", f.TxtNameT.Text)
+            typing = "Nahrg;"
+            Press(f.TxtNameT, Keys.F2)
+            Assert.AreEqual("யோசப்", f.TxtNameT.Text)
         End Sub
 #End Region
 

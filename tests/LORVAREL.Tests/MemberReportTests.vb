@@ -55,6 +55,9 @@ Namespace Tests
 
         <Test> Public Sub MemberListShowsLiveMembersByAreaInTamilAndAllMembersWithAddresses()
             Dim f = OpenMemberList()
+            ' F1 in the city list offers the cities of the live members.
+            Press(f, "LstCity_KeyDown", f.LstCity, Keys.F1)
+            Assert.That(f.LstCity.Items.Cast(Of ListViewItem).Select(Function(i) i.Text), Has.Some.StartsWith("MADURAI"))
             f.CmdView.PerformClick()
             ' As it opens: live members, area by area, Tamil names.
             Dim names = Column(f.Msf, 4)
@@ -178,6 +181,8 @@ Namespace Tests
         <Test> Public Sub EditedNumbersOfSelectedRowsAreSavedAfterABackup()
             Dim f = OpenMemberListEdit()
             Assert.AreEqual({"101", "102"}, Column(f.Msf, 1), "live members")
+            Press(f, "LstCity_KeyDown", f.LstCity, Keys.F1)
+            Assert.That(f.LstCity.Items.Cast(Of ListViewItem).Select(Function(i) i.Text), Has.Some.StartsWith("MADURAI"))
             Press(f, "Msf_KeyDown", f.Msf, Keys.F3)
             StringAssert.EndsWith("No Records Selected", Dialogs.Said())
             Dim r = Row(f.Msf, 1, "102")

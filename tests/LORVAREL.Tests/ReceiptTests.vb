@@ -558,6 +558,16 @@ Namespace Tests
             Assert.AreEqual(1, Count("select count(*) from BurialRegister where RecIssNo=1 and de='Y' and Age=81", MainCon))
             Assert.AreEqual(1, Count("select count(*) from BurialRegister where RecIssNo=1 and de='N' and Age=82", MainCon))
             Assert.AreEqual("Y", TestProgram.Scalar("select Adjt from TombMaster where TombNo='A1'", MainCon))
+            ' Once the person's photo is gone, saving the entry again leaves the placeholder out.
+            File.Delete(Path.Combine(f.TxtPictPath.Text, "101.jpg"))
+            f.CmdView.PerformClick()
+            g.Row = RowOf(g, "Name", "JOHN PETER")
+            Press(g, Keys.E)
+            Dialogs.Seen.Clear()
+            Dialogs.Answer("Yes", "OK")
+            Press(f.TxtRemarks, Keys.Enter)
+            Assert.AreEqual("Do You Want Edit Record" & vbLf & "ReceiptNo : 1", Dialogs.Said())
+            Assert.IsFalse(File.Exists(Path.Combine(f.TxtPictPath.Text, "101.jpg")))
             ' Delete with a reason of ten letters at least.
             f.CmdView.PerformClick()
             g.Row = RowOf(g, "Name", "MARY JOSEPH")
