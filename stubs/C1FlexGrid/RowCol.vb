@@ -4,29 +4,15 @@
 
 Namespace C1.Win.C1FlexGrid
 
-    Public Class Row
+    ''' <summary>What a row and a column both hold: their grid, alignment and merging.</summary>
+    Public MustInherit Class RowCol
         Friend ReadOnly Grid As C1FlexGrid
-        Friend ReadOnly Values As New List(Of Object)
-        Friend ReadOnly CellStyles As New List(Of CellStyle)
-        Friend DataRow As DataRow
-        Private _height As Integer = -1
         Private _textAlign As TextAlignEnum?
         Private _allowMerging As Boolean
 
         Friend Sub New(grid As C1FlexGrid)
             Me.Grid = grid
         End Sub
-
-        ''' <summary>Height in pixels; -1 (the default) uses Rows.DefaultSize.</summary>
-        Public Property HeightDisplay As Integer
-            Get
-                Return If(_height < 0, Grid.Rows.DefaultSize, _height)
-            End Get
-            Set(value As Integer)
-                _height = value
-                Grid.LayoutChanged()
-            End Set
-        End Property
 
         Public Property TextAlign As TextAlignEnum
             Get
@@ -52,6 +38,29 @@ Namespace C1.Win.C1FlexGrid
             Get
                 Return _textAlign.HasValue
             End Get
+        End Property
+    End Class
+
+    Public Class Row
+        Inherits RowCol
+        Friend ReadOnly Values As New List(Of Object)
+        Friend ReadOnly CellStyles As New List(Of CellStyle)
+        Friend DataRow As DataRow
+        Private _height As Integer = -1
+
+        Friend Sub New(grid As C1FlexGrid)
+            MyBase.New(grid)
+        End Sub
+
+        ''' <summary>Height in pixels; -1 (the default) uses Rows.DefaultSize.</summary>
+        Public Property HeightDisplay As Integer
+            Get
+                Return If(_height < 0, Grid.Rows.DefaultSize, _height)
+            End Get
+            Set(value As Integer)
+                _height = value
+                Grid.LayoutChanged()
+            End Set
         End Property
 
         Friend Function GetLocal(col As Integer) As Object
@@ -83,18 +92,16 @@ Namespace C1.Win.C1FlexGrid
     End Class
 
     Public Class Column
-        Friend ReadOnly Grid As C1FlexGrid
+        Inherits RowCol
         ''' <summary>The key of Item(row, name): the DataColumn name of a bound column.</summary>
         Friend Name As String = ""
         Friend DataColumn As DataColumn
         Private _width As Integer = -1
         Private _visible As Boolean = True
-        Private _textAlign As TextAlignEnum?
-        Private _allowMerging As Boolean
         Private _styleDisplay As CellStyle
 
         Friend Sub New(grid As C1FlexGrid)
-            Me.Grid = grid
+            MyBase.New(grid)
         End Sub
 
         Public Property Visible As Boolean
@@ -118,37 +125,11 @@ Namespace C1.Win.C1FlexGrid
             End Set
         End Property
 
-        Public Property TextAlign As TextAlignEnum
-            Get
-                Return _textAlign.GetValueOrDefault(TextAlignEnum.GeneralCenter)
-            End Get
-            Set(value As TextAlignEnum)
-                _textAlign = value
-                Grid.Invalidate()
-            End Set
-        End Property
-
-        Public Property AllowMerging As Boolean
-            Get
-                Return _allowMerging
-            End Get
-            Set(value As Boolean)
-                _allowMerging = value
-                Grid.Invalidate()
-            End Set
-        End Property
-
         ''' <summary>The column's own style, laid under the cell styles of its cells.</summary>
         Public ReadOnly Property StyleDisplay As CellStyle
             Get
                 If _styleDisplay Is Nothing Then _styleDisplay = New CellStyle(Grid, "")
                 Return _styleDisplay
-            End Get
-        End Property
-
-        Friend ReadOnly Property TextAlignSet As Boolean
-            Get
-                Return _textAlign.HasValue
             End Get
         End Property
 
