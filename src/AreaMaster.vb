@@ -71,7 +71,11 @@ Public Class AreaMaster
         End If
         Dim Lg As New System.Drawing.Drawing2D.LinearGradientBrush(Str.DisplayRectangle, Col1, Col2, System.Drawing.Drawing2D.LinearGradientMode.Vertical)
         G.FillRectangle(Lg, Str.DisplayRectangle)
+        Lg.Dispose()
+        G.Dispose()
+        Dim OldBmp As Image = Str.BackgroundImage
         Str.BackgroundImage = Bmp
+        If OldBmp IsNot Nothing Then OldBmp.Dispose()
         ' The image is cleared so it does not cover the gradient background.
         Str.Image = Nothing
     End Sub
@@ -144,6 +148,8 @@ Public Class AreaMaster
                 .Item(.Row, 6) = DsView.Item("Active") & ""
                 R = R + 1
             Loop
+            DsView.Close()
+            ConView.Close()
             .AutoSizeCols()
             ' The cursor goes to the first area; an empty list (a new church) has none.
             If .Rows.Count > 1 Then .Row = 1
@@ -191,7 +197,7 @@ Public Class AreaMaster
                     StrInsert += "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',"
                     StrColumn += "upstaff"
                     StrInsert += "@upstaff"
-                    On Error GoTo 0
+                    On Error GoTo L1
                     Dim dbc As New SqlConnection(MainStr)
                     dbc.Open()
                     Dim dbComm As New SqlCommand("Select * from sysobjects where 1=2", dbc)
@@ -207,16 +213,18 @@ Public Class AreaMaster
                     dbComm.Parameters.AddWithValue("@AreaNameT", Trim(TxtNameT.Text))
                     dbComm.Parameters.AddWithValue("@upstaff", Trim(frmSKSUNMAIN.LBLUSERNAME.Text))
                     dbComm.ExecuteNonQuery()
+L1:
 0:
                     If Trim(Err.Description) <> "" Then
                         MsgBox(Err.Description)
-                        Trans.Rollback()
+                        If Trans IsNot Nothing Then Trans.Rollback()
                     Else
                         Trans.Commit()
                         MsgBox("Saved", MsgBoxStyle.MsgBoxSetForeground + MsgBoxStyle.Information, "S.Solsatro")
                         CmdView_Click(CmdView, SKClick)
                         CmdAdd_Click(CmdAdd, SKClick)
                     End If
+                    If dbc IsNot Nothing Then dbc.Dispose()
                 ElseIf EntMode = 2 Then
                     StrColumn = "update AreaMaster set AreaName="
                     StrColumn += "@AreaName,"
@@ -263,13 +271,14 @@ L0:
                     ' Err.Description is non-empty only when a statement above raised an error.
                     If Trim(Err.Description) <> "" Then
                         MsgBox(Err.Description)
-                        Trans.Rollback()
+                        If Trans IsNot Nothing Then Trans.Rollback()
                     Else
                         Trans.Commit()
                         MsgBox("Edit Sucessfully", MsgBoxStyle.MsgBoxSetForeground + MsgBoxStyle.Information, "S.Solsatro")
                         CmdView_Click(CmdView, SKClick)
                         CmdAdd_Click(CmdAdd, SKClick)
                     End If
+                    If dbc IsNot Nothing Then dbc.Dispose()
                 End If
             End If
         End If
@@ -517,7 +526,7 @@ L0:
                 Exit Sub
             End If
             If MsgBox("Confirm UpDate Area Order", MsgBoxStyle.Critical + MsgBoxStyle.DefaultButton2 + MsgBoxStyle.YesNo, "S.Solsatro") = vbYes Then
-                On Error GoTo 0
+                On Error GoTo L2
                 DsSelect = SKDATA("Select * from code", MainCon)
                 If DsSelect.IsClosed = False Then DsSelect.Close()
                 Dim dbc As New SqlConnection(MainStr)
@@ -549,14 +558,16 @@ L0:
                         dbComm.ExecuteNonQuery()
                     Next I
                 End With
+L2:
 0:
                 If Trim(Err.Description) <> "" Then
                     MsgBox(Err.Description)
-                    Trans.Rollback()
+                    If Trans IsNot Nothing Then Trans.Rollback()
                 Else
                     Trans.Commit()
                     MsgBox("Area Order UpDate Success", MsgBoxStyle.MsgBoxSetForeground + MsgBoxStyle.Information, "S.Solsatro")
                 End If
+                If dbc IsNot Nothing Then dbc.Dispose()
                 Exit Sub
             End If
         ElseIf e.KeyCode = Keys.Enter Then
@@ -602,8 +613,8 @@ L0:
             fd.Filter = "(*.xls)|*.xls"
             If fd.ShowDialog = DialogResult.OK Then
                 fn = fd.FileName
-                fd.Dispose()
             End If
+            fd.Dispose()
             If Trim(fn) = "" Then
                 MsgBox("InValid File")
                 Exit Sub
@@ -613,7 +624,9 @@ L0:
                 ' Excel opens it. IncludeFixedCells also exports the header row and the SNo
                 ' column.
                 .SaveExcel(fn, "AREAMASTER", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
+                On Error Resume Next
                 Dim xls As Object = CreateObject("Excel.Application", "")
+                On Error GoTo 0
                 If xls Is Nothing Then
                     MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", vbCritical)
                     Exit Sub
