@@ -74,8 +74,8 @@ Partial Public Class FrmHouseRoomTransfer
             CboBranch = FillComboBox1(CboBranch, "Select Branch Name,BranchCode Code from Branch where isnull(active,'')<>'N' and BranchCode in(" & IIf(Trim(SKPARAMCONTROL("MULTYBRANCHCODE", "ParamText")) = "", Val(DefaultBranch), Trim(SKPARAMCONTROL("MULTYBRANCHCODE", "ParamText"))) & ") ", MainCon, "", 1)
         Else
 
-            ' Other companies get only the branch of the cash counter registered to this node.
-            CboBranch = conset.FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id='" & Replace(Trim(Node_Id), "'", "''") & "' and isnull(active,'')<>'N')", MainCon, "")
+            ' Other companies get only the branches of the cash counters registered to this node.
+            CboBranch = conset.FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode in (select branchcode from cashcounter where node_id='" & Replace(Trim(Node_Id), "'", "''") & "' and isnull(active,'')<>'N')", MainCon, "")
         End If
         CboCashCounter = conset.FillComboBox(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and node_id='" & Replace(Trim(Node_Id), "'", "''") & "'", MainCon, "")
         ' The cash counter list is already filled at this point. If the branch list is empty, the
@@ -289,6 +289,7 @@ L0:
                         HouseTran = SqlRead.Item("ParamLong")
                     End If
                 End If
+                SqlRead.Close()
                 If Val(HouseTran) = "0" Then
                     MsgBox("Please Fill ParamControl Set HOUSETRANSFER Account Code")
                     TxtBal.Focus()
@@ -344,7 +345,7 @@ L0:
                 ' Only active addresses are listed. RefNo -1 is skipped, and so is any address
                 ' whose RefNo is a BrefNo of a party not marked Deli = 'Y'.
                 Str = "Select RefNo,DoorNo,ShopNo,Street,Area,City,Advance,Rent,isnull(ACYN,'') AC,HType Types from Addre D  WHERE isnull(D.Active,'')<>'N' and ISNULL(RefNo,0)<>-1 "
-                Str = Str + " and RefNo not in(select distinct BrefNo from Party where isnull(Deli,'')<>'Y') "
+                Str = Str + " and RefNo not in(select distinct BrefNo from Party where isnull(Deli,'')<>'Y' and BrefNo is not null) "
                 Str = Str & " Order by DoorNo,Street,Area,City "
                 Dim sda As SqlDataAdapter = New SqlDataAdapter(Str, HouseCon1)
                 Dim ds As DataSet = New DataSet()
