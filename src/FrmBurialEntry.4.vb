@@ -18,11 +18,11 @@ Partial Public Class FrmBurialEntry
             DtpTranDate.Focus()
             Exit Sub
         End If
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+        If InStr(Trim(CmbParty.Text), "`") = 0 OrElse Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) = 0 Then
             MsgBox("Invalid Party Name")
             Exit Sub
         End If
-        If Val(TxtOthers.Text) <> 0 And Val(Trim(Mid(CboOthers.Text, InStr(Trim(CboOthers.Text), "`") + 1))) = 0 Then
+        If Val(TxtOthers.Text) <> 0 And Val(Trim(Mid(CboOthers.Text, InStr(CboOthers.Text, "`") + 1))) = 0 Then
             MsgBox("Invlid Other A/C Name")
             Exit Sub
         End If
@@ -77,7 +77,7 @@ Partial Public Class FrmBurialEntry
         If EntMode = 2 Then
             RecType = MsgBox("Do You Want Edit Record", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Lantalor Question?")
         End If
-        If RecType = 6 Then
+        If Val(RecType) = 6 Then
             On Error GoTo L1
             Dim BCom As New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
 L0:
@@ -130,9 +130,10 @@ L0:
             TRANS = TranCon.BeginTransaction
             TranTrue = 1
 
-            If BCom.Connection.State Then BCom.Connection.Close()
-            BCom = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
-            BCom.Connection.Open()
+            BCom = New SqlCommand("Update Bcontrol set Lok='Y' where isnull(Lok,'')<>'Y'", TranCon)
+            BCom.Transaction = TRANS
+            If BCom.ExecuteNonQuery() = 0 Then TRANS.Rollback() : GoTo L0
+            BCom.CommandText = "Select * from " & TRANDB & ".Dbo.BControl"
             BCom.ExecuteNonQuery()
             MainForm.RSS = BCom.ExecuteReader
             RecIssNo = 1
@@ -162,9 +163,9 @@ L0:
                 RecIssNo = ERecIssNo
                 MainForm.StrSqlT.CommandText = "Update Bcontrol set RefNo=" & RefNo & ""
                 MainForm.StrSqlT.ExecuteNonQuery()
-                MainForm.StrSqlT.CommandText = "Update " & MAINDB & ".Dbo.BurialRegister set Transfered='',de='Y',DESTAFF=" & Val(UserCode) & ",dedated='" & Now.ToString("dd/MMM/yyyy") & "',DEtime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where RecIssNo=" & Val(ERecIssNo) & " and RefNo=" & Val(ERefNo) & " and YearControl =" & Trim(EYearControl) & " and Rdate='" & ERDate & "'"
+                MainForm.StrSqlT.CommandText = "Update " & MAINDB & ".Dbo.BurialRegister set Transfered='',de='Y',DESTAFF=" & Val(UserCode) & ",dedated='" & Now.ToString("dd/MMM/yyyy") & "',DEtime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where RecIssNo=" & Val(ERecIssNo) & " and RefNo=" & Val(ERefNo) & " and YearControl ='" & Replace(Trim(EYearControl), "'", "''") & "' and Rdate='" & ERDate & "'"
                 MainForm.StrSqlT.ExecuteNonQuery()
-                MainForm.StrSqlT.CommandText = "update " & MAINDB & ".Dbo.TombMaster set Transfered='',Adjt='' where AdjtRecIssNo=" & Val(ERecIssNo) & " and AdjtRefNo=" & Val(ERefNo) & " and AdjtYearControl =" & Trim(EYearControl) & " and Adjtdated='" & ERDate & "'"
+                MainForm.StrSqlT.CommandText = "update " & MAINDB & ".Dbo.TombMaster set Transfered='',Adjt='' where AdjtRecIssNo=" & Val(ERecIssNo) & " and AdjtRefNo=" & Val(ERefNo) & " and AdjtYearControl ='" & Replace(Trim(EYearControl), "'", "''") & "' and Adjtdated='" & ERDate & "'"
                 MainForm.StrSqlT.ExecuteNonQuery()
                 BillNo = EBillNo
             Else
@@ -245,19 +246,19 @@ L0:
                     End If
                     ImagePath = ""
                     If Dir(PhotoPicture.ImageLocation) <> "" Then
-                        If Dir(PICTPATH & "\" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ".jpg") <> "" Then
+                        If Dir(PICTPATH & "\" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & ".jpg") <> "" Then
                             If MsgBox("Already Picture Set Are You Replace", MsgBoxStyle.YesNo, "Solsatro") = MsgBoxResult.Yes Then
-                                ImagePath = PICTPATH & "\" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & "copy" & Now.ToString("dd-MMM-yyyy") & "-" & Now.Hour & "-" & Now.Minute & "-" & Now.Second & "-" & Now.Millisecond & ".jpg"
-                                FileCopy(PICTPATH & "\" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ".jpg", ImagePath)
+                                ImagePath = PICTPATH & "\" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & "copy" & Now.ToString("dd-MMM-yyyy") & "-" & Now.Hour & "-" & Now.Minute & "-" & Now.Second & "-" & Now.Millisecond & ".jpg"
+                                FileCopy(PICTPATH & "\" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & ".jpg", ImagePath)
                                 FileCopy(PhotoPicture.ImageLocation, PICTPATH & "\tmp" & Node_Id & ".jpg")
-                                Kill(PICTPATH & "\" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ".jpg")
-                                FileCopy(PICTPATH & "\tmp" & Node_Id & ".jpg", PICTPATH & "\" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ".jpg")
+                                Kill(PICTPATH & "\" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & ".jpg")
+                                FileCopy(PICTPATH & "\tmp" & Node_Id & ".jpg", PICTPATH & "\" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & ".jpg")
                                 Kill(PICTPATH & "\tmp" & Node_Id & ".jpg")
                             End If
                         Else
-                            FileCopy(PhotoPicture.ImageLocation, PICTPATH & "\" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ".jpg")
+                            FileCopy(PhotoPicture.ImageLocation, PICTPATH & "\" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & ".jpg")
                         End If
-                        MainForm.StrSqlT.CommandText = "UpDate " & MAINDB & ".Dbo.Customer Set PictPath='" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ".jpg' where CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
+                        MainForm.StrSqlT.CommandText = "UpDate " & MAINDB & ".Dbo.Customer Set PictPath='" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & ".jpg' where CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1)))
                         MainForm.StrSqlT.ExecuteNonQuery()
                     Else
                         PhotoPicture.Load(SKCurDir & "\lantalor.jpg")
@@ -266,7 +267,7 @@ L0:
                 End If
             End If
             StrColumn = "CusCode,"
-            StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
+            StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1)))
             StrColumn = StrColumn & "RDate,"
             StrInsert = StrInsert & ",'" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "',"
             StrColumn = StrColumn & "CemeteryName,"
@@ -355,22 +356,29 @@ L0:
 
             MainForm.StrSqlT.CommandText = "insert into " & MAINDB & ".Dbo.BurialRegister(" & StrColumn & ") values (" & StrInsert & ")"
             MainForm.StrSqlT.ExecuteNonQuery()
-            MainForm.StrSqlT.CommandText = "update " & MAINDB & ".Dbo.TombMaster set Transfered='',Adjt='Y',BuriedDate='" & Format(DtpBuried.Value, "dd/MMM/yyyy") & "',AdjtCusName='" & Replace(UCase(Trim(Mid(CmbParty.Text, 1, InStr(Trim(CmbParty.Text), "`") - 1))), "'", "''") & "',AdjtCusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ",AdjtRefNo=" & RefNo & ",AdjtRecIssNo=" & RecIssNo & ",AdjtBillNo='" & BillNo & "',AdjtDated='" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "',AdjtUpDated='" & Now.ToString("dd/MMM/yyyy") & "',AdjtUpTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',AdjtStaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ",AdjtYearControl='" & YearControl & "',AdjtBranch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & ",AdjtNode_Id='" & Node_Id & "',AdjtCashCountercode='" & Replace(Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)), "'", "''") & "'  where TombNo='" & Replace(Trim(TxtTombNo.Text), "'", "''") & "' and CemeteryName='" & Replace(Trim(CboCemetery.Text), "'", "''") & "' and isnull(Adjt,'')<>'Y' "
+            MainForm.StrSqlT.CommandText = "update " & MAINDB & ".Dbo.TombMaster set Transfered='',Adjt='Y',BuriedDate='" & Format(DtpBuried.Value, "dd/MMM/yyyy") & "',AdjtCusName='" & Replace(UCase(Trim(Mid(CmbParty.Text, 1, InStr(CmbParty.Text, "`") - 1))), "'", "''") & "',AdjtCusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & ",AdjtRefNo=" & RefNo & ",AdjtRecIssNo=" & RecIssNo & ",AdjtBillNo='" & BillNo & "',AdjtDated='" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "',AdjtUpDated='" & Now.ToString("dd/MMM/yyyy") & "',AdjtUpTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',AdjtStaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ",AdjtYearControl='" & YearControl & "',AdjtBranch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & ",AdjtNode_Id='" & Node_Id & "',AdjtCashCountercode='" & Replace(Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)), "'", "''") & "'  where TombNo='" & Replace(Trim(TxtTombNo.Text), "'", "''") & "' and CemeteryName='" & Replace(Trim(CboCemetery.Text), "'", "''") & "' and isnull(Adjt,'')<>'Y' "
             MainForm.StrSqlT.ExecuteNonQuery()
             MainForm.StrSqlT.CommandText = "Update Bcontrol set Lok='N'"
             MainForm.StrSqlT.ExecuteNonQuery()
 
 L1:
             If Trim(Err.Description) <> "" Then
+                If TranTrue = 2 Then
+                    MsgBox(Err.Description)
+                    FileClose(1)
+                    Exit Sub
+                End If
                 If MsgBox(Err.Description & "Are You Continue", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                     Err.Description = ""
-                    GoTo L0
+                    If TranTrue = 1 Then TRANS.Rollback()
+                    Resume L0
                 Else
                     Err.Description = ""
-                    TRANS.Rollback()
+                    If TranTrue = 1 Then TRANS.Rollback()
                 End If
             Else
                 TRANS.Commit()
+                TranTrue = 2
                 MsgBox("ReceiptNo : " & RecIssNo, MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "S.Solsatro")
                 FileOpen(1, SKCurDir & "\SupSalPrint.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
                 PrintLine(1, "RefNo" & Space(7) & ":" & Val(RefNo))
