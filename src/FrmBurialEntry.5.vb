@@ -70,7 +70,7 @@ Partial Public Class FrmBurialEntry
         If Dst1.Read Then
             ' An empty counter starts at 1. Otherwise the search starts one past the stored value,
             ' e.g. 41 gives 42.
-            StrAcCode1 = IIf((Dst1!cuscode & "") = "", 1, Dst1!cuscode + 1)
+            StrAcCode1 = If((Dst1!cuscode & "") = "", 1, Dst1!cuscode + 1)
         End If
         If Dst1.IsClosed = False Then Dst1.Close()
 
@@ -143,6 +143,9 @@ CheckErr:
             CmbParty.Text = Trim(CmbParty.Text) & "`" & Val((StrAcCode1))
         End If
 
+        If oConnection1 IsNot Nothing Then oConnection1.Close()
+        If con IsNot Nothing Then con.Close()
+
         Return ErrMsg
     End Function
 
@@ -197,14 +200,19 @@ CheckErr:
         End If
     End Sub
 
+    Private blnProjectEmptyShown As Boolean
+
     Private Sub cboProject_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboProject.Enter
+        blnProjectEmptyShown = False
         BackColorSk(sender, 1)
     End Sub
 
     Private Sub cboProject_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboProject.GotFocus
         If cboProject.Items.Count > 0 Then
             cboProject.Text = cboProject.Items(0)
-        Else : MsgBox("Project Name Empty")
+        ElseIf Not blnProjectEmptyShown Then
+            blnProjectEmptyShown = True
+            MsgBox("Project Name Empty")
         End If
         ' F4 drops the list open, even when the project list is empty.
         SendKeys.Send("{f4}")
