@@ -23,7 +23,7 @@ Partial Public Class FrmBurialEntry
             ' "JOHN`125" gives 125. Without a backtick the whole text goes to Val, which is 0 for
             ' text starting with a letter. DealerSeal takes only the first matching row from the
             ' other database.
-            RdPartyDet = SKDATA("select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer d where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
+            RdPartyDet = SKDATA("select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer d where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))), MainCon)
             R = 0
             While RdPartyDet.Read
                 ' Clear drops both columns and items on every row, so if several rows match, only
@@ -90,7 +90,7 @@ Partial Public Class FrmBurialEntry
             If Trim(CmbParty.Text) = "" Then Exit Sub
             ' Enter accepts only a party text whose code part is non-zero. Plain typed names are
             ' rejected here.
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+            If InStr(Trim(CmbParty.Text), "`") = 0 OrElse Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) = 0 Then
                 MsgBox("Party Name Invalid")
                 CmbParty.Focus()
                 Exit Sub
@@ -119,7 +119,7 @@ Partial Public Class FrmBurialEntry
         If Trim(CmbParty.Text) = "" Then
             Exit Sub
         End If
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+        If InStr(Trim(CmbParty.Text), "`") = 0 OrElse Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) = 0 Then
             Exit Sub
         End If
         Call FillDetails(False)
@@ -239,7 +239,7 @@ Partial Public Class FrmBurialEntry
                 FillCon.Open()
                 Dim Da As SqlDataAdapter
                 Dim Ds As DataSet
-
+                Try
                 Str = "Select CusName Name,CusCode Code from Customer where isnull(de,'')<>'Y' " & Searchstr & " Order by CusName"
                 Da = New SqlDataAdapter(Str, FillCon)
                 ' The pattern is passed as a parameter, so quotes in the typed text do not change
@@ -247,7 +247,9 @@ Partial Public Class FrmBurialEntry
                 Da.SelectCommand.Parameters.AddWithValue("@Search", SearchPattern)
                 Ds = New DataSet()
                 Da.Fill(Ds, "SKSuperOutParty" & Node_Id)
+                Finally
                 FillCon.Close()
+                End Try
                 .ColumnHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.TopLeft
                 .ColumnHeadersDefaultCellStyle.Font = New Font(.ColumnHeadersDefaultCellStyle.Font.FontFamily, 10, .ColumnHeadersDefaultCellStyle.Font.Style Or FontStyle.Bold, GraphicsUnit.Point)
                 .DefaultCellStyle.Font = New Font(.DefaultCellStyle.Font.FontFamily, 10, .DefaultCellStyle.Font.Style Or FontStyle.Bold, GraphicsUnit.Point)
