@@ -471,7 +471,7 @@ Partial Public Class FrmBurialEntry
         PhotoPicture1.Refresh()
         ' PhotoPicture1 is given as the parent, so the capture window is drawn inside it as a
         ' visible child.
-        hCap = conset.capCreateCaptureWindow("Take a Camera Shot", WS_VISIBLE Or WS_CHILD, 0, 0, CInt(VB6.PixelsToTwipsX(PhotoPicture1.Width)), CInt(VB6.PixelsToTwipsY(PhotoPicture1.Height)), PhotoPicture1.Handle.ToInt32, 0)
+        hCap = conset.capCreateCaptureWindow("Take a Camera Shot", WS_VISIBLE Or WS_CHILD, 0, 0, CInt(PhotoPicture1.Width), CInt(PhotoPicture1.Height), PhotoPicture1.Handle.ToInt32, 0)
         ' A zero handle means the window was not created, so no capture messages are sent.
         If hCap Then
             conset.SendMessage(hCap, WM_CAP_DRIVER_CONNECT, 0, 0)
@@ -482,11 +482,20 @@ Partial Public Class FrmBurialEntry
     End Sub
 
 
+    Private Declare Function DestroyWindow Lib "user32" (ByVal hWnd As Integer) As Integer
+
     Private Sub cmdCloseCamara_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCloseCamara.Click
         Dim rc As Integer
         ' Disconnecting the driver stops the preview. The still photo is then shown again in place
         ' of the preview box.
         rc = conset.SendMessage(hCap, WM_CAP_DRIVER_DISCONNECT, 0, 0)
+        If hCap Then
+            Try
+                DestroyWindow(hCap)
+            Catch ex As Exception When TypeOf ex Is DllNotFoundException Or TypeOf ex Is EntryPointNotFoundException
+            End Try
+            hCap = 0
+        End If
         PhotoPicture.Visible = True
         PhotoPicture1.Visible = False
         PhotoPicture.Refresh()
