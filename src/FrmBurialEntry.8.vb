@@ -26,7 +26,7 @@ Partial Public Class FrmBurialEntry
 #Region "File Loading"
     Private Sub cmdFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdFile.Click
 
-        SKOpenFileDialog.ShowDialog()
+        If SKOpenFileDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         ' Dir returns an empty string when the chosen file does not exist, so the default picture
         ' is used.
         If Trim(SKOpenFileDialog.FileName) = "" Or Dir(SKOpenFileDialog.FileName) = "" Then
@@ -134,6 +134,7 @@ Partial Public Class FrmBurialEntry
         COMMAND.SelectCommand.Parameters.AddWithValue("@CauseOfDeath", Trim(CboDeathV.Text))
         ds = New DataSet
         COMMAND.Fill(ds, "SKBurialEntView" & Node_Id)
+        conn.Dispose()
         With MsfView
             .Cols.Fixed = 0
             ' Clearing the source first drops the previous result's columns before the new table
