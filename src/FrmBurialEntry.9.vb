@@ -13,8 +13,8 @@ Partial Public Class FrmBurialEntry
             MSS.Filter = "(*.xls)|*.xls"
             If MSS.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 Fstr = MSS.FileName
-                MSS.Dispose()
             End If
+            MSS.Dispose()
             ' A cancelled dialog leaves Fstr empty, which ends here.
             If Trim(Fstr) = "" Then
                 MsgBox("InValid File")
@@ -24,7 +24,11 @@ Partial Public Class FrmBurialEntry
             ' F4 writes the grid, header cells included, to a sheet named BurialReport, then opens
             ' that file in Excel through late-bound automation.
             Me.MsfView.SaveExcel(Fstr, "BurialReport", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            q = CreateObject("Excel.Application")
+            Try
+                q = CreateObject("Excel.Application")
+            Catch ex As Exception
+                q = Nothing
+            End Try
             If q Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
