@@ -13,7 +13,7 @@ Partial Public Class FrmCoverReceipts
         End With
         ' The customer code is the number after the first backtick in the combo text, so "RAJ
         ' TRADERS `42" queries cuscode 42.
-        A = SKDATA("select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer D where cuscode=" & Val(Trim(Mid(CmbParty1.Text, InStr(Trim(CmbParty1.Text), "`") + 1))), MainCon)
+        A = SKDATA("select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer D where cuscode=" & Val(Trim(Mid(CmbParty1.Text, InStr(CmbParty1.Text, "`") + 1))), MainCon)
 
         R = 0
         Do While A.Read
