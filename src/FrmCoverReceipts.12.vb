@@ -13,6 +13,7 @@ Partial Public Class FrmCoverReceipts
         Dim ConRep As New SqlConnection
         ConRep.ConnectionString = TranStr
         ConRep.Open()
+        Try
 
         Dim Dap As SqlDataAdapter, DsView As DataSet
         Dim Str, StrNewTable As String
@@ -521,6 +522,9 @@ Partial Public Class FrmCoverReceipts
             .AutoSizeCols()
             .Refresh()
         End With
+        Finally
+            ConRep.Dispose()
+        End Try
     End Sub
 
 End Class
