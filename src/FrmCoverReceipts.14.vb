@@ -11,7 +11,7 @@ Partial Public Class FrmCoverReceipts
         If e.KeyCode = 13 Then
             ' Items hold "name`code". A nonzero other amount needs a nonzero code after the
             ' backtick. With no backtick, the whole text is read, which a name makes zero.
-            If Val(Me.TxtOthers.Text) <> 0 And Val(Microsoft.VisualBasic.Trim(Microsoft.VisualBasic.Mid(CboOthers.Text, InStr(Trim(CboOthers.Text), "`") + 1))) = 0 Then MsgBox("Invlid Other A/C Name") : Exit Sub
+            If Val(Me.TxtOthers.Text) <> 0 And Val(Microsoft.VisualBasic.Trim(Microsoft.VisualBasic.Mid(CboOthers.Text, InStr(CboOthers.Text, "`") + 1))) = 0 Then MsgBox("Invlid Other A/C Name") : Exit Sub
             TxtTDS.Focus()
         ElseIf e.KeyCode = 112 Then
             With CboOthers
@@ -30,6 +30,7 @@ Partial Public Class FrmCoverReceipts
                     .Items.Add(IIf(Trim(MainForm.RSS("CusName") & "") = "", "", Trim(MainForm.RSS("CusName") & "") & "`" & IIf(MainForm.RSS("CusCode") & "" = "", "", MainForm.RSS("CusCode") & "")))
                     Me.R = Me.R + 1
                 End While
+                MainForm.RSS.Close()
                 If R > 0 Then
                     ' The first account is preselected so Enter can accept it at once.
                     .Text = .Items(0) : .Focus() : Exit Sub
@@ -90,12 +91,16 @@ Partial Public Class FrmCoverReceipts
                 SaveFileDialog.Filter = "(*.xls)|*.xls"
                 If SaveFileDialog.ShowDialog() = DialogResult.OK Then
                     SheetName = SaveFileDialog.FileName
-                    SaveFileDialog.Dispose()
                 End If
+                SaveFileDialog.Dispose()
                 ' A cancelled dialog leaves the name empty, and nothing is saved.
                 If Trim(SheetName) = "" Then MsgBox("InValid File") : Exit Sub
                 .SaveExcel(SheetName, "COLLETORSABSTRUCTREPORT", FileFlags.IncludeFixedCells)
-                Dim excel = CreateObject("Excel.Application", "")
+                Dim excel As Object = Nothing
+                Try
+                    excel = CreateObject("Excel.Application", "")
+                Catch ex As Exception
+                End Try
                 If excel Is Nothing Then
                     MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.[Critical])
                     Return
@@ -149,12 +154,16 @@ Partial Public Class FrmCoverReceipts
             .DataSource = Nothing
             .Refresh()
             Scon.ConnectionString = MainStr
-            Scon.Open()
-            SQL = "Select CusName Name,CusCode Code from Customer where isnull(de,'')<>'Y' " & SS & " Order by CusName"
-            DA = New SqlClient.SqlDataAdapter(SQL, Scon)
-            DA.SelectCommand.Parameters.AddWithValue("@Search", SearchPattern)
-            DS = New DataSet
-            DA.Fill(DS, "SKSuperOutParty" & Node_Id)
+            Try
+                Scon.Open()
+                SQL = "Select CusName Name,CusCode Code from Customer where isnull(de,'')<>'Y' " & SS & " Order by CusName"
+                DA = New SqlClient.SqlDataAdapter(SQL, Scon)
+                DA.SelectCommand.Parameters.AddWithValue("@Search", SearchPattern)
+                DS = New DataSet
+                DA.Fill(DS, "SKSuperOutParty" & Node_Id)
+            Finally
+                Scon.Dispose()
+            End Try
             With .ColumnHeadersDefaultCellStyle
                 .Alignment = DataGridViewContentAlignment.TopLeft
                 .Font = New Font((.Font.FontFamily), 10, .Font.Style Or FontStyle.Bold, GraphicsUnit.Point)
