@@ -143,6 +143,7 @@ Partial Public Class FrmCoverReceipts
                         If Trim(StrTemp) <> "" Then
                             CustEmailID = Trim(StrTemp)
                         End If
+                        rs.Close()
                         ' Party text is built as name, a backtick, then the code, e.g. "ABC`1042"
                         ' for code 1042.
                         CmbParty.Text = Trim(CustomerName) & "`" & Val(SMSCusCode)
@@ -158,6 +159,7 @@ Partial Public Class FrmCoverReceipts
 
                         TxtAmount.Focus()
                     Else
+                        rs.Close()
                         ' On no match the list stays cleared and focus does not move.
                         MsgBox("Invalid Member No")
                     End If
