@@ -99,6 +99,7 @@ Partial Public Class FrmCoverReceipts
             PayType = "CARD"
             ChequeNo = Trim(RS!ChqNo & "")
             AcName1 = Trim(RS!AcName & "") & " " & Trim(RS!Remarks & "")
+            RS.Close()
         Else
             RS.Close()
             RS = SKDATA("Select (Select top 1 CusName from " & MAINDB & ".Dbo.Customer where CusCode=S.CusCode) AcName,* from Collection S where refno=" & Val(MRefNo) & " and RecIssNo=" & Val(MRecIss) & " and yearcontrol='" & Replace(Trim(YearControl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & Mdate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='Q'", TranCon)
@@ -106,6 +107,7 @@ Partial Public Class FrmCoverReceipts
                 PayType = "CHEQUE"
                 ChequeNo = Trim(RS!ChqNo & "")
                 AcName1 = Trim(RS!Remarks & "")
+                RS.Close()
             Else
                 RS.Close()
                 RS = SKDATA("Select (Select top 1 CusName from " & MAINDB & ".Dbo.Customer where CusCode=S.CusCode) AcName,* from Collection S where refno=" & Val(MRefNo) & " and RecIssNo=" & Val(MRecIss) & " and yearcontrol='" & Replace(Trim(YearControl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & Mdate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='O'", TranCon)
@@ -113,6 +115,7 @@ Partial Public Class FrmCoverReceipts
                     PayType = "ONLINE"
                     ChequeNo = Trim(RS!ChqNo & "")
                     AcName1 = Trim(RS!AcName & "") & " " & Trim(RS!Remarks & "")
+                    RS.Close()
                 Else
                     RS.Close()
                     RS = SKDATA("Select (Select top 1 CusName from " & MAINDB & ".Dbo.Customer where CusCode=S.CusCode) AcName,* from Collection S where refno=" & Val(MRefNo) & " and RecIssNo=" & Val(MRecIss) & " and yearcontrol='" & Replace(Trim(YearControl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & Mdate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='CH'", TranCon)
@@ -196,6 +199,7 @@ cashexit:
             CustPhone = Trim(CmpCapt)
             SubNo = Trim(RsTmp!EmployeeNo & "")
         End If
+        RsTmp.Close()
 
         SrNo = SrNo + 2
         CmpCapt = "Received with thanks from "
@@ -277,6 +281,7 @@ cashexit:
             e.Graphics.DrawString(CmpCapt, NFmSmall, Brushes.Black, RectPrint, Ar)
             RectPrint = New RectangleF(PrnLf + 5 + 10, (SrNo + 28) * 20 + PrnTy, 625, 40)
             e.Graphics.DrawString(CmpCapt, NFmSmall, Brushes.Black, RectPrint, Ar)
+            RS.Close()
         Else
             ' With no MemberTrans rows, the heading, date and name already drawn stay on the page
             ' and no amount is printed.
@@ -311,6 +316,8 @@ cashexit:
         e.Graphics.DrawString(CmpCapt, NFm12, Brushes.Black, RectPrint, Ar)
 
         e.HasMorePages = False
+        NFm8.Dispose() : NFm8B.Dispose() : NFm9.Dispose() : NFm9B.Dispose() : NFm10.Dispose() : NFm10B.Dispose() : NFm11.Dispose() : NFm11B.Dispose() : NFm12.Dispose() : NFm12B.Dispose()
+        NFm13.Dispose() : NFm13B.Dispose() : NFm14.Dispose() : NFm14B.Dispose() : NFmP.Dispose() : NFmH.Dispose() : NFmSmall.Dispose() : PP.Dispose() : NBrush.Dispose() : Ar.Dispose() : Ar2.Dispose() : ArC.Dispose()
     End Sub
 
     Private Sub MsfView_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MsfView.Click
