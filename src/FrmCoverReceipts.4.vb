@@ -29,12 +29,12 @@ Partial Public Class FrmCoverReceipts
         End If
         ' The code follows the backtick in the combo text. Without a backtick, InStr returns 0 and
         ' the whole text is read, so a plain name evaluates to 0 and is rejected.
-        If Val(Trim(Mid(Me.CmbParty.Text, InStr(Trim(Me.CmbParty.Text), "`") + 1))) = 0 Then
+        If InStr(Trim(Me.CmbParty.Text), "`") = 0 OrElse Val(Trim(Mid(Me.CmbParty.Text, InStr(Me.CmbParty.Text, "`") + 1))) = 0 Then
             MsgBox("Invalid Party Name")
             Exit Sub
         End If
         ' An other-account name is required only when an other amount is entered.
-        If Val(Me.TxtOthers.Text) <> 0 And Val(Trim(Mid(Me.CboOthers.Text, InStr(Trim(Me.CboOthers.Text), "`") + 1))) = 0 Then
+        If Val(Me.TxtOthers.Text) <> 0 And Val(Trim(Mid(Me.CboOthers.Text, InStr(Me.CboOthers.Text, "`") + 1))) = 0 Then
             MsgBox("Invlid Other A/C Name")
             Exit Sub
         End If
@@ -172,13 +172,13 @@ L3:
                         Exit Sub
                     End If
                 End If
-                ' Only commands run through StrSqlT, which is bound to TRANS, are part of this
-                ' transaction.
+                ' Only commands bound to TRANS are part of this transaction.
                 TRANS = conset.TranCon.BeginTransaction
                 Item = 1
-                If SCmd.Connection.State Then SCmd.Connection.Close()
-                SCmd = New SqlCommand("Select * from " & conset.TRANDB & ".Dbo.BControl", conset.MainCon)
-                SCmd.Connection.Open()
+                SCmd = New SqlCommand("Update Bcontrol set Lok='Y' where isnull(Lok,'')<>'Y'", conset.TranCon)
+                SCmd.Transaction = TRANS
+                If SCmd.ExecuteNonQuery() = 0 Then TRANS.Rollback() : GoTo L3
+                SCmd.CommandText = "Select * from " & conset.TRANDB & ".Dbo.BControl"
                 SCmd.ExecuteNonQuery()
                 MainForm.RSS = SCmd.ExecuteReader()
 
@@ -208,12 +208,14 @@ L3:
                     MainForm.StrSqlT.ExecuteNonQuery()
                 End If
 
-                RSBS = conset.SKDATA("Select * from " & conset.TRANDB & ".Dbo.BillControl Where BillType='" & Replace(Trim(Me.CboFestival.Text), "'", "''") & "'", conset.MainCon)
+                MainForm.StrSqlT.CommandText = "Select * from " & conset.TRANDB & ".Dbo.BillControl Where BillType='" & Replace(Trim(Me.CboFestival.Text), "'", "''") & "'"
+                RSBS = MainForm.StrSqlT.ExecuteReader()
                 If RSBS.Read Then
                     If RSBS.IsClosed = False Then RSBS.Close()
                     ' The next receipt number is one past the highest BillNo stored for this type.
                     ' If that is null, the default of 1 is kept.
-                    RSBS = conset.SKDATA("Select max(BillNo) FestivalRecNo from " & conset.TRANDB & ".Dbo.BillControl Where isnull(BillType,'')='" & Replace(Trim(Me.CboFestival.Text), "'", "''") & "'", conset.MainCon)
+                    MainForm.StrSqlT.CommandText = "Select max(BillNo) FestivalRecNo from " & conset.TRANDB & ".Dbo.BillControl Where isnull(BillType,'')='" & Replace(Trim(Me.CboFestival.Text), "'", "''") & "'"
+                    RSBS = MainForm.StrSqlT.ExecuteReader()
 
                     If RSBS.Read Then
                         If Not RSBS("FestivalRecNo") Is System.DBNull.Value Then
@@ -235,7 +237,7 @@ L3:
                     BillNo = Me.ERecIssNo
                     MainForm.StrSqlT.CommandText = "Update Bcontrol set RefNo=" & RefnoLoadinformation
                     MainForm.StrSqlT.ExecuteNonQuery()
-                    MainForm.StrSqlT.CommandText = "Update MemberTrans set Transfered='',de='Y',DESTAFF=" & Val(conset.UserCode) & ",dedated='" & Now.ToString("dd/MMM/yyyy") & "',DEtime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where isnull(BillTypes,'') =('" & Replace(Trim(CboFestival.Text), "'", "''") & "') and RecIssNo=" & Val(Me.ERecIssNo) & " and RefNo=" & Val(Me.ERefNo) & " and YearControl =" & Val(Trim(Me.EYearControl)) & " and Rdate='" & Replace(Me.ERDate & "", "'", "''") & "'"
+                    MainForm.StrSqlT.CommandText = "Update MemberTrans set Transfered='',de='Y',DESTAFF=" & Val(conset.UserCode) & ",dedated='" & Now.ToString("dd/MMM/yyyy") & "',DEtime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where isnull(BillTypes,'') =('" & Replace(Trim(CboFestival.Text), "'", "''") & "') and RecIssNo=" & Val(Me.ERecIssNo) & " and RefNo=" & Val(Me.ERefNo) & " and YearControl ='" & Replace(Trim(Me.EYearControl), "'", "''") & "' and Rdate='" & Replace(Me.ERDate & "", "'", "''") & "'"
                     MainForm.StrSqlT.ExecuteNonQuery()
                     RecNo = EBillNo
 
@@ -305,7 +307,7 @@ L3:
                 ' the last pair has no trailing comma. Any new column needs its value at the same
                 ' position.
                 StrColumn = "CusCode,"
-                StrInsert = Val(Trim(Mid(Me.CmbParty.Text, InStr(Trim(Me.CmbParty.Text), "`") + 1))) & ","
+                StrInsert = Val(Trim(Mid(Me.CmbParty.Text, InStr(Me.CmbParty.Text, "`") + 1))) & ","
 
                 StrColumn = StrColumn & "RDate,"
                 StrInsert = StrInsert & "'" & Format(Me.DtpTranDate.Value, "dd/MMM/yyyy") & "',"
@@ -390,9 +392,9 @@ L3:
                 MainForm.StrSqlT.ExecuteNonQuery()
 
             End With
-            ' An SMS is queued only when sending is enabled and the number has at most 12
-            ' characters, which includes a blank number. The message text is built only for one
-            ' company code.
+            ' An SMS is queued only when sending is enabled, the company code is the handled one,
+            ' and the number has at most 12 characters, which includes a blank number. The
+            ' message text is built only for one company code.
             If Len(Trim(Me.TxtCellNo.Text)) <= 12 And SMSSendYN = True Then
                 Del = ""
                 Del1 = ""
@@ -431,12 +433,12 @@ L3:
                 ' The SMS row goes through the receipt transaction, so it is rolled back together
                 ' with the receipt.
                 MainForm.StrSqlT.CommandText = "insert into " & conset.MAINDB & ".Dbo.SMSTable(" & StrColumn & ") values (" & Del & ")"
-                MainForm.StrSqlT.ExecuteNonQuery()
+                If UCase(Trim(conset.compcode)) = "SRRA8" Then MainForm.StrSqlT.ExecuteNonQuery()
             End If
 
             ' Moves the member's last visit time forward only. It is written when the stored value
             ' is earlier or empty.
-            MainForm.StrSqlT.CommandText = "update " & conset.MAINDB & ".Dbo.Customer set Transfered='',LastVisitTime='" & Format(Me.DtpTranDate.Value, "dd/MMM/yyyy") & " " & Now.ToString("hh:mm tt") & "' where cuscode=" & Val(Trim(Mid(Me.CmbParty.Text, InStr(Trim(Me.CmbParty.Text), "`") + 1))) & " and (LastVisitTime<'" & Format(Me.DtpTranDate.Value, "dd/MMM/yyyy") & " " & Now.ToString("hh:mm tt") & "' or isnull(LastVisitTime,'')='')"
+            MainForm.StrSqlT.CommandText = "update " & conset.MAINDB & ".Dbo.Customer set Transfered='',LastVisitTime='" & Format(Me.DtpTranDate.Value, "dd/MMM/yyyy") & " " & Now.ToString("hh:mm tt") & "' where cuscode=" & Val(Trim(Mid(Me.CmbParty.Text, InStr(Me.CmbParty.Text, "`") + 1))) & " and (LastVisitTime<'" & Format(Me.DtpTranDate.Value, "dd/MMM/yyyy") & " " & Now.ToString("hh:mm tt") & "' or isnull(LastVisitTime,'')='')"
             MainForm.StrSqlT.ExecuteNonQuery()
 
             MainForm.StrSqlT.CommandText = "Update Bcontrol set Lok='N'"
@@ -450,13 +452,15 @@ L1:
             If Trim(Err.Description) <> "" Then
                 If MsgBox(Err.Description & "Are You Continue", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                     Err.Description = ""
-                    GoTo L0
+                    If TRANS IsNot Nothing AndAlso TRANS.Connection IsNot Nothing Then TRANS.Rollback()
+                    Resume L0
                 Else
                     Err.Description = ""
-                    TRANS.Rollback()
+                    If TRANS IsNot Nothing AndAlso TRANS.Connection IsNot Nothing Then TRANS.Rollback()
                 End If
             Else
                 TRANS.Commit()
+                On Error GoTo L2
                 ' 64 + 4096 is an information icon in a system-modal box.
                 MsgBox("ReceiptNo : " & BillNo, 64 + 4096, "S.Solsatro")
                 ' The print file is overwritten on every save, and file number 1 must be free.
@@ -473,6 +477,9 @@ L1:
         Else
             MsgBox("No Record Save")
         End If
+        Exit Sub
+L2:
+        MsgBox(Err.Description)
     End Sub
 
 End Class

@@ -696,9 +696,7 @@ VALUES (0, '20' + LEFT(RIGHT('$(TRANDB)', 4), 2), 'N', 0, 0, 0)
 GO
 
 -- Last bill number of each bill type; a type's row is inserted on its first use. No key: the
--- cover receipt save (FrmCoverReceipts.4.vb) inserts a new type's row inside its transaction
--- and checks for it again through another connection, which cannot see it yet, so it inserts it
--- twice; the numbers are read with max(BillNo) and updated by type, which two rows do not upset.
+-- numbers are read with max(BillNo) and updated by type.
 CREATE TABLE BillControl (
     BillType varchar(100),
     BillNo numeric(20,5),
