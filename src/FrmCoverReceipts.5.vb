@@ -5,7 +5,7 @@ Partial Public Class FrmCoverReceipts
     End Sub
 
     Private Sub RecPrint()
-        SKPrintDialog.ShowDialog()
+        If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         ' Only the printer name is carried over from the dialog; other dialog settings are not
         ' applied.
         SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
