@@ -40,6 +40,7 @@ Partial Public Class FrmCoverReceipts
         ' Single quotes are doubled so the year code stays inside its SQL string literal.
         Dim YearCodeLiteral As String = Replace(Trim(YearCode), "'", "''")
         FileOpen(1, SKCurDir & "\SupSales.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
+        Try
         PrintString = Trim(COM)
         ' The company name is centred in 22 columns. A 10-character name gets (22-10)/2 = 6
         ' spaces. An odd gap such as 5.5 is rounded to even before Space uses it.
@@ -140,6 +141,7 @@ Partial Public Class FrmCoverReceipts
                 Cash = "CASH"
             End If
         End If
+        RecIss.Close()
         PrintString = "Receipt"
         ' The centring gap for "Receipt" in 46 columns is 19.5, which is formatted as 20 spaces.
         PrintString = Space(Format((46 - Len(PrintString)) / 2, "0")) & PrintString
@@ -153,7 +155,7 @@ Partial Public Class FrmCoverReceipts
         ' Amount nets receipts against issues over the HARV outstanding rows of this voucher.
         ' Discount is the same net sum over its LS collection rows. A NULL from either sum becomes
         ' 0 through Val.
-        RecIss = SKDATA("Select sum(case when reciss='R' then amount else -amount end) Amount,(Select sum(case when reciss='R' then amount else -amount end) from Collection where flag='LS' and refno=" & Val(RefNo) & " and RecIssNo=" & Val(BillNo) & " and yearcontrol='" & YearCodeLiteral & "' and isnull(de,'')<>'Y' and rdate='" & Billdate.ToString("dd/MMM/yyyy") & "' ) Discount from Outstanding S where isnull(S.Flag,'') in('HARV') and refno=" & Val(RefNo) & " and RecIssNo=" & Val(BillNo) & " and yearcontrol='" & YearCodeLiteral & "' and isnull(de,'')<>'Y' and rdate='" & Billdate.ToString("dd/MMM/yyyy") & "' ", TranCon)
+        RecIss = SKDATA("Select sum(case when reciss='R' then amount else -amount end) Amount,(Select sum(case when reciss='R' then amount else -amount end) from Collection where flag='LS' and refno=" & Val(RefNo) & " and RecIssNo=" & Val(BillNo) & " and yearcontrol='" & YearCodeLiteral & "' and isnull(de,'')<>'Y' and rdate='" & Billdate.ToString("dd/MMM/yyyy") & "' ) Discount from Outstanding S where isnull(S.Flag,'') in('HARV') and refno=" & Val(RefNo) & " and RecIssNo=" & Val(BillNo) & " and yearcontrol='" & YearCodeLiteral & "' and isnull(de,'')<>'Y' and rdate='" & Billdate.ToString("dd/MMM/yyyy") & "' having count(*)>0 ", TranCon)
         If RecIss.Read Then
             ' Received is Amount plus Discount. For example, Amount 900 and Discount 100 print as
             ' "Received Rs 1000.00 /-".
@@ -224,6 +226,7 @@ Partial Public Class FrmCoverReceipts
             PrintString = ""
             PrintLine(1, Chr(27) & "!" & Chr(14) & tLine(0) & tLine(1) & tLine(2) & tLine(3) & Chr(27) & "!" & Chr(1))
         End While
+        RecIss.Close()
         PrintString = "----------------------------------------------"
         PrintLine(1, PrintString)
         tLine(0) = LSet("", 5)
@@ -270,7 +273,9 @@ Partial Public Class FrmCoverReceipts
         PrintLine(1, " ")
         PrintLine(1, " ")
         PrintLine(1, Chr(27) & "i")
-        FileClose({1})
+        Finally
+            FileClose({1})
+        End Try
         ' The batch file is written only when it does not exist yet. An existing one is run as it
         ' stands, so changes to these two lines do not reach it.
         If Dir(SKCurDir & "\SupSalPrint.Bat", FileAttribute.Normal) = "" Then
