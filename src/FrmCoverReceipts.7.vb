@@ -129,7 +129,7 @@ Partial Public Class FrmCoverReceipts
                 a = LSet(Trim(a), 46)
                 PrintLine(1, a)
             End If
-            a = rstsup!phone & "" & rstsup!cell & ""
+            a = rstsup!phone & " " & rstsup!cell & ""
             If Not (Trim(a) = "") Then
                 a = LSet(Trim(a), 46)
                 PrintLine(1, a)
@@ -143,11 +143,13 @@ Partial Public Class FrmCoverReceipts
         rstsup = SKDATA("Select * from Collection S where refno=" & Val(refno) & " and RecIssNo=" & Val(RecIssNo) & " and yearcontrol='" & Replace(Trim(cusname), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & BillDate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='R'", TranCon)
         If rstsup.Read = True Then
             PayMode = "CARD"
+            rstsup.Close()
         Else
             rstsup.Close()
             rstsup = SKDATA("Select * from Collection S where refno=" & Val(refno) & " and RecIssNo=" & Val(RecIssNo) & " and yearcontrol='" & Replace(Trim(cusname), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & BillDate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='Q'", TranCon)
             If rstsup.Read = True Then
                 PayMode = "CHEQUE"
+                rstsup.Close()
             Else
                 rstsup.Close()
                 PayMode = "CASH"
