@@ -68,12 +68,12 @@ Partial Public Class FrmCoverReceipts
         StrInsert = StrInsert & Val(DefaultBranch) & ","
 
         StrColumn = StrColumn & "Cuscode"
-        On Error GoTo 0
+        On Error GoTo SaveErr
 
         CusDr = SKDATA("Select * from code", MainCon)
         TmpValue = 1
         If CusDr.Read Then
-            TmpValue = IIf(CusDr.Item("cuscode") & "" = "", 1, CusDr.Item("cuscode") + 1)
+            TmpValue = If(CusDr.Item("cuscode") & "" = "", 1, CusDr.Item("cuscode") + 1)
         End If
         If CusDr.IsClosed = False Then CusDr.Close()
 
@@ -115,10 +115,11 @@ BACKTOPACK:
         insertcmd1.ExecuteNonQuery()
         SMSCusCode = TmpValue
         SMSCusName = UCase(Trim(CmbParty.Text))
+SaveErr:
 0:
         If Trim(Err.Description) <> "" Then
             MsgBox(Err.Description)
-            Custr.Rollback()
+            If Custr IsNot Nothing AndAlso Custr.Connection IsNot Nothing Then Custr.Rollback()
             GoTo Herr
         Else
             Custr.Commit()
@@ -126,16 +127,19 @@ BACKTOPACK:
             SaveCustomer = True
             CmbParty.Text = Trim(CmbParty.Text) & "`" & Val(TmpValue)
         End If
+        CusCon.Close()
+        connTran.Close()
         Exit Function
 Herr:
-
+        If CusCon IsNot Nothing Then CusCon.Close()
+        connTran.Close()
     End Function
 
 
     Private Sub TxtRemarks_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtRemarks.KeyDown
         Dim CusDr As SqlDataReader
         If e.KeyCode = Keys.Enter Then
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+            If InStr(Trim(CmbParty.Text), "`") = 0 OrElse Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) = 0 Then
                 If Trim(CmbParty.Text) = "" Then
                     MsgBox("Invalid Name")
                     Exit Sub
@@ -150,7 +154,7 @@ Herr:
                 End If
             Else
                 Dim btdebts As SqlDataReader
-                btdebts = SKDATA("select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer d where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
+                btdebts = SKDATA("select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer d where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))), MainCon)
                 If btdebts.Read Then
                     If Trim(btdebts.Item("BadDebts") & "") = "Y" Then
                         If MsgBox("This Member " & Trim(btdebts.Item("Salutation") & "") & "." & Trim(btdebts.Item("cusname") & "") & " With Out Live for " & Trim(btdebts.Item("BadDebtsReason") & "") & "." & vbCrLf & "Are You Allow?", MsgBoxStyle.Critical + MsgBoxStyle.YesNo, "R.Anand") = MsgBoxResult.No Then
@@ -204,7 +208,7 @@ Herr:
                         If CusDr.Item("paramlong") IsNot DBNull.Value Then DblPartyCode = CusDr.Item("ParamLong")
                     End If
                     If InStr(Trim(CboBank.Text), "`") > 0 Then
-                        DblPartyCode = InStr(Trim(CboBank.Text), "`")
+                        DblPartyCode = Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1)))
                     End If
                     If Val(DblPartyCode) = 0 Then
                         MsgBox("Please Fill ParamControl Set CREDIT CARD Account Code")
@@ -231,7 +235,7 @@ Herr:
                         If CusDr.Item("paramlong") IsNot DBNull.Value Then DblPartyCode = CusDr.Item("ParamLong")
                     End If
                     If InStr(Trim(CboBank.Text), "`") > 0 Then
-                        DblPartyCode = InStr(Trim(CboBank.Text), "`")
+                        DblPartyCode = Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1)))
                     End If
                     If Val(DblPartyCode) = 0 Then
                         MsgBox("Please Fill ParamControl Set BANK Account Code")
@@ -257,7 +261,7 @@ Herr:
                         If CusDr.Item("paramlong") IsNot DBNull.Value Then DblPartyCode = CusDr.Item("ParamLong")
                     End If
                     If InStr(Trim(CboBank.Text), "`") > 0 Then
-                        DblPartyCode = InStr(Trim(CboBank.Text), "`")
+                        DblPartyCode = Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1)))
                     End If
                     If Val(DblPartyCode) = 0 Then
                         MsgBox("Please Fill ParamControl Set BANK Account Code")
