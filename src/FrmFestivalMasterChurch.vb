@@ -62,7 +62,7 @@ Public Class FrmFestivalMasterChurch
             ' is the default branch united with every other active branch. Branches whose active
             ' is 'N' never appear.
             CboBranch = FillComboBox(CboBranch, IIf(Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) = 0, "select Branch Name,BranchCode Code from Branch where isnull(active,'')<>'N' order by Branch", "select Branch Name,BranchCode Code,1 Rno from Branch where isnull(active,'')<>'N' and branchcode in(" & Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) & ") union select Branch Name,BranchCode Code,1 Rno from Branch where isnull(active,'')<>'N' and branchcode not in(" & Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) & ") order by rno"), MainCon, "ALL")
-            If CboBranch.Items.Count >= 1 Then CboBranch.Text = CboBranch.Items.Item(1)
+            If CboBranch.Items.Count >= 2 Then CboBranch.Text = CboBranch.Items.Item(1)
         End If
     End Sub
 
@@ -125,7 +125,7 @@ Public Class FrmFestivalMasterChurch
         ' The account code is whatever follows the backtick in the combo text. For example, "ST
         ' MARY`42" gives 42. A name typed without a backtick makes InStr return 0, so Mid takes
         ' the whole text and Val of a leading word is 0, which is rejected here.
-        If (Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))) = 0 Then
+        If InStr(Trim(CmbParty.Text), "`") = 0 OrElse (Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1)))) = 0 Then
             MsgBox("Account Name Invalid")
             CmbParty.Focus()
             Exit Sub
@@ -169,7 +169,7 @@ Public Class FrmFestivalMasterChurch
             InsCount = MsgBox("Do You Want Edit Record", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Fabrikam Question?")
         End If
         Dim InsBarNo As Integer = 0
-        If InsCount = vbYes Then
+        If Val(InsCount) = vbYes Then
             Dim Coupon As Double = 1
             On Error GoTo 0
             MainForm.RSS = SKDATA("SELECT * FROM CODE", HeadMainCon)
@@ -199,6 +199,7 @@ Edit_Rtn:
             MainForm.RSS = MainForm.StrSql.ExecuteReader
             If MainForm.RSS.IsClosed = False Then MainForm.RSS.Close()
             Dim SkTrans1 As SqlTransaction = HeadMainCon.BeginTransaction
+            On Error GoTo STP
             ' Once HeadMainCon has a pending local transaction, every command executed on it must
             ' carry that transaction or ADO.NET throws. Both commands used below are joined to it.
             MainForm.StrSql.Transaction = SkTrans1
@@ -233,7 +234,7 @@ Edit_Rtn:
                     StrInsert = StrInsert & "'N',"
                 End If
                 StrColumn = StrColumn & "AccountCode,"
-                StrInsert = StrInsert & "" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrInsert = StrInsert & "" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & ","
                 StrColumn = StrColumn & "Branch,"
                 StrInsert = StrInsert & "" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & ","
                 StrColumn = StrColumn & "ProjectCode,"
@@ -268,7 +269,7 @@ Edit_Rtn:
                 Else
                     StrColumn = StrColumn & "Active='N',"
                 End If
-                StrColumn = StrColumn & "AccountCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrColumn = StrColumn & "AccountCode=" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & ","
                 StrColumn = StrColumn & "Branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & ","
                 StrColumn = StrColumn & "ProjectCode=" & Val(Trim(Mid(cboProject.Text, InStr(Trim(cboProject.Text), "`") + 1))) & ","
                 StrColumn = StrColumn & "Edistaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ","
@@ -288,6 +289,7 @@ STP:        If Trim(Err.Description) <> "" Then
                 SkTrans1.Rollback()
             Else
                 SkTrans1.Commit()
+                On Error GoTo 0
                 If EntMode = 1 Then
                     MsgBox("Saved", MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "A.Sample")
                 Else
@@ -386,6 +388,7 @@ STP:        If Trim(Err.Description) <> "" Then
             DS = New DataSet
             ' The table name carries Node_Id. DataSource is later looked up under the same name.
             SadaptD.Fill(DS, "SKFunction" & Node_Id)
+            HeadCon.Dispose()
             With Msf
                 ' Clearing DataSource before assigning the new table makes the grid rebuild its
                 ' columns from the fresh result.
@@ -470,8 +473,8 @@ STP:        If Trim(Err.Description) <> "" Then
             SaveFileDialog1.Filter = "(*.xls)|*.xls"
             If SaveFileDialog1.ShowDialog() = DialogResult.OK Then
                 path = SaveFileDialog1.FileName
-                SaveFileDialog1.Dispose()
             End If
+            SaveFileDialog1.Dispose()
             ' A cancelled dialog leaves path empty and ends the export here.
             If Trim(path) = "" Then
                 MsgBox("InValid File")
@@ -480,7 +483,11 @@ STP:        If Trim(Err.Description) <> "" Then
             ' The grid writes the file before Excel is looked for, so the file exists even if
             ' Excel is not started.
             Msf.SaveExcel(path, "FESTIVALMATER", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            xlApp = CreateObject("Excel.Application")
+            Try
+                xlApp = CreateObject("Excel.Application")
+            Catch ex As Exception
+                xlApp = Nothing
+            End Try
             If xlApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
@@ -540,13 +547,13 @@ ErrGetHoConChk:
                 MsgBox("Account Name Invalid")
                 Exit Sub
             End If
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+            If InStr(Trim(CmbParty.Text), "`") = 0 OrElse Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) = 0 Then
                 MsgBox("Account Name Invalid")
                 Exit Sub
             End If
             ' Before focus moves on, the parsed code must exist as a cuscode in Customer on
             ' MainCon.
-            MainForm.StrSql = New SqlClient.SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & "", MainCon)
+            MainForm.StrSql = New SqlClient.SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & "", MainCon)
             If (MainForm.StrSql.Connection.State) Then MainForm.StrSql.Connection.Close()
             MainForm.StrSql.Connection.Open()
             MainForm.StrSql.ExecuteNonQuery()
