@@ -19,7 +19,7 @@ Partial Public Class FrmGiftVoucherAudit
                 ' Items are built as "Name`Code", as in the F1 branch below. The code is the text
                 ' after the backtick. For "ABC`125", InStr gives 4, Mid from 5 gives "125", and
                 ' Val gives 125. With no backtick, InStr gives 0, so the whole text goes to Val.
-                rsCus1 = SKDATA("select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer D where cuscode=" & Val(Trim(Mid(CmbParty1.Text, InStr(Trim(CmbParty1.Text), "`") + 1))) & "", MainCon)
+                rsCus1 = SKDATA("select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer D where cuscode=" & Val(Trim(Mid(Trim(CmbParty1.Text), InStr(Trim(CmbParty1.Text), "`") + 1))) & "", MainCon)
                 R = 0
                 Do While rsCus1.Read
                     ' Clearing on every row means only the last matching row's details stay on
@@ -92,6 +92,7 @@ Partial Public Class FrmGiftVoucherAudit
                     .Items.Add(IIf(Trim(MainForm.RSS("CusName") & "") = "", "", Trim(MainForm.RSS("CusName") & "") & "`" & IIf(MainForm.RSS("CusCode") & "" = "", "", MainForm.RSS("CusCode") & "")))
                     R = R + 1
                 Loop
+                MainForm.RSS.Close()
                 ' Zero rows read means the list is empty, so a message is shown instead of a
                 ' selection.
                 If R > 0 Then
@@ -175,7 +176,7 @@ Partial Public Class FrmGiftVoucherAudit
         With Me.LstName
             .Items.Clear()
             .Clear()
-            rsCus1 = SKDATA("select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer D where cuscode=" & Val(Trim(Mid(CmbParty1.Text, InStr(Trim(CmbParty1.Text), "`") + 1))) & "", MainCon)
+            rsCus1 = SKDATA("select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer D where cuscode=" & Val(Trim(Mid(Trim(CmbParty1.Text), InStr(Trim(CmbParty1.Text), "`") + 1))) & "", MainCon)
             R = 0
             Do While rsCus1.Read
                 .Clear()
