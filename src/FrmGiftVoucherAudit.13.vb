@@ -8,7 +8,7 @@ Partial Public Class FrmGiftVoucherAudit
             ' List items are "Name`Code", so the text after the backtick is the account code. A
             ' nonzero amount in TxtOthers needs a code. With no backtick, InStr gives 0 and the
             ' whole text is read, which is 0 unless it starts with digits.
-            If Val(TxtOthers.Text) <> 0 And Val(Trim(Mid(CboOthers.Text, InStr(Trim(CboOthers.Text), "`") + 1))) = Nothing Then
+            If Val(TxtOthers.Text) <> 0 And Val(Trim(Mid(Trim(CboOthers.Text), InStr(Trim(CboOthers.Text), "`") + 1))) = Nothing Then
                 MsgBox("Invlid Other A/C Name") : Exit Sub
             End If
             TxtTDS.Focus()
@@ -28,6 +28,7 @@ Partial Public Class FrmGiftVoucherAudit
                     .Items.Add(IIf(Trim(MainForm.RSS("CusName") & "") = "", "", Trim(MainForm.RSS("CusName") & "") & "`" & IIf(MainForm.RSS("CusCode") & "" = "", "", MainForm.RSS("CusCode") & "")))
                     R = R + 1
                 Loop
+                MainForm.RSS.Close()
                 If R > 0 Then
                     ' The first account is preselected when the query returned any rows.
                     .Text = .Items(0)
@@ -88,8 +89,9 @@ Partial Public Class FrmGiftVoucherAudit
                 Dim fn As String = ""
                 a.Filter = ("(*.xls)|*.xls")
                 If a.ShowDialog() = DialogResult.OK Then
-                    fn = a.FileName : a.Dispose()
+                    fn = a.FileName
                 End If
+                a.Dispose()
                 ' A cancelled dialog leaves fn empty, so nothing is saved.
                 If Trim(fn) = "" Then MsgBox("InValid File") : Exit Sub
                 ' IncludeFixedCells writes the header rows into the sheet as well.
@@ -97,7 +99,11 @@ Partial Public Class FrmGiftVoucherAudit
                 Dim oExcel As Object
                 ' Excel is late bound through Object, so no Excel interop reference is needed to
                 ' compile. The saved file is then opened and shown.
-                oExcel = CreateObject("Excel.Application")
+                Try
+                    oExcel = CreateObject("Excel.Application")
+                Catch ex As Exception
+                    oExcel = Nothing
+                End Try
                 If oExcel Is Nothing Then
                     MsgBox("It appears that Excel is not installed on this machine. This operation requires" & " MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                     Exit Sub
@@ -170,7 +176,11 @@ Partial Public Class FrmGiftVoucherAudit
             DSS = New DataSet
             ' The table name carries Node_Id and must match the name used to bind DataSource
             ' below.
-            SqlAdapPara.Fill(DSS, "SKSuperOutParty" & Node_Id)
+            Try
+                SqlAdapPara.Fill(DSS, "SKSuperOutParty" & Node_Id)
+            Finally
+                ConPara.Dispose()
+            End Try
             With DataSearch.ColumnHeadersDefaultCellStyle
                 .Alignment = DataGridViewContentAlignment.TopLeft
                 .Font = New System.Drawing.Font(.Font.FontFamily, 10, .Font.Style Or FontStyle.Bold, GraphicsUnit.Point)
@@ -363,13 +373,18 @@ Partial Public Class FrmGiftVoucherAudit
             Dim fn As String = ""
             a.Filter = ("(*.xls)|*.xls")
             If a.ShowDialog() = DialogResult.OK Then
-                fn = a.FileName : a.Dispose()
+                fn = a.FileName
             End If
+            a.Dispose()
             If Trim(fn) = "" Then MsgBox("InValid File") : Exit Sub
             ' This follows the same save-then-open flow as the special grid's export.
             MsfView.SaveExcel(fn, "VoucherReturnReport", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Dim oExcel As Object
-            oExcel = CreateObject("Excel.Application")
+            Try
+                oExcel = CreateObject("Excel.Application")
+            Catch ex As Exception
+                oExcel = Nothing
+            End Try
             If oExcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires" & " MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
