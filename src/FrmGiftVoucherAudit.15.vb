@@ -176,6 +176,7 @@ Partial Public Class FrmGiftVoucherAudit
             End If
         End If
 ERRTRAN:
+        Rs.Close()
         Dim H, HH As Integer
         H = 84
         HH = 40
@@ -224,6 +225,7 @@ ERRTRAN:
             suffix = Trim(Rs1!EmployeeNo & "")
 
         End If
+        Rs1.Close()
         LineCount += 2
         s = "Received with thanks from "
         Area = New RectangleF(HH + 5 + 10, (LineCount * 20) + H, 740, 40)
@@ -325,11 +327,21 @@ ERRTRAN:
             MsgBox("Invalid Entry")
             Rs.Close()
             FileClose(1)
+            DisposeAll(P1, P2, P3, p4, p5, P6, p7, P8, P9, p10, p11, p12, p13, p14, p15, p16, bigfont, BB, BB1, strFormat, strFormatR, strFormatC)
             Exit Sub
         End If
 
+        Rs.Close()
+        DisposeAll(P1, P2, P3, p4, p5, P6, p7, P8, P9, p10, p11, p12, p13, p14, p15, p16, bigfont, BB, BB1, strFormat, strFormatR, strFormatC)
+
         ' The receipt always fits on one page.
         e.HasMorePages = False
+    End Sub
+
+    Private Sub DisposeAll(ByVal ParamArray items() As IDisposable)
+        For Each item As IDisposable In items
+            If item IsNot Nothing Then item.Dispose()
+        Next
     End Sub
 
     Private Sub TxtSubNo_TextChanged(sender As Object, e As EventArgs) Handles TxtSubNo.TextChanged
