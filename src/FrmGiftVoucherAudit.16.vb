@@ -70,8 +70,12 @@ Partial Public Class FrmGiftVoucherAudit
             End If
             Dim mCus As Double = 0
             Dim mCName As String = ""
-            ' A Double loop over Val of the text. If the end number is below the start, no voucher
-            ' is checked.
+            If Val(TxtEndNo.Text) < Val(TxtStartNo.Text) Then
+                MsgBox("Invalid End No")
+                TxtEndNo.Focus()
+                Exit Sub
+            End If
+            ' A Double loop over Val of the text. The end number is never below the start here.
             For i As Double = Val(TxtStartNo.Text) To Val(TxtEndNo.Text)
                 ' With ERefNo at 0, each voucher must be issued, already adjusted and not yet
                 ' audited.
@@ -85,7 +89,7 @@ Partial Public Class FrmGiftVoucherAudit
                     ' belong to the customer code after the backtick in CmbParty. With no
                     ' backtick, InStr gives 0 and the whole text is parsed, which yields 0 for a
                     ' name.
-                    Rs = SKDATA("Select (Select Top 1 CusName from Customer where CusCode=D.CusCode) CusName,* from GiftVoucher D where CouponCode=" & Cno & " and isnull(VoucherID,'')='" & Replace(Trim(TxtPrefix.Text), "'", "''") & Val(i) & "' and isnull(de,'')<>'Y'  and isnull(IDate,'')<>'' and (isnull(AdjtDated,'')='' or isnull(AdjtRefNo,0)=" & Val(ERefNo) & ")  and isnull(CusCode,0)=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
+                    Rs = SKDATA("Select (Select Top 1 CusName from Customer where CusCode=D.CusCode) CusName,* from GiftVoucher D where CouponCode=" & Cno & " and isnull(VoucherID,'')='" & Replace(Trim(TxtPrefix.Text), "'", "''") & Val(i) & "' and isnull(de,'')<>'Y'  and isnull(IDate,'')<>'' and (isnull(AdjtDated,'')='' or isnull(AdjtRefNo,0)=" & Val(ERefNo) & ")  and isnull(CusCode,0)=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
                 End If
                 If Rs.Read = True Then
                     ' A zero mCus means no customer is held yet, so a voucher with customer code 0
