@@ -22,10 +22,10 @@ Partial Public Class FrmGiftVoucherAudit
             MsgBox("Mis Matching Financial Year") : DtpTranDate.Focus() : Exit Sub
         End If
         ' The party code follows the backtick in the combo text and must be non-zero.
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+        If InStr(Trim(CmbParty.Text), "`") = 0 OrElse Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
             MsgBox("Invalid Party Name") : Exit Sub
         End If
-        If Val(TxtOthers.Text) <> 0 And Val(Trim(Mid(CboOthers.Text, InStr(Trim(CboOthers.Text), "`") + 1))) = 0 Then
+        If Val(TxtOthers.Text) <> 0 And Val(Trim(Mid(Trim(CboOthers.Text), InStr(Trim(CboOthers.Text), "`") + 1))) = 0 Then
             MsgBox("Invlid Other A/C Name") : Exit Sub
         End If
         If DtpTranDate.Value > MainForm.DtpServerDate.Value Then
@@ -66,7 +66,7 @@ Partial Public Class FrmGiftVoucherAudit
 
 
         ' Str stays empty when EntMode is neither 1 nor 2, which ends in "No Record Save".
-        If Str = vbYes Then
+        If Val(Str) = vbYes Then
             ' Any error jumps to L1. From there the user either restarts from L2 or rolls the
             ' transaction back.
             On Error GoTo L1
@@ -116,14 +116,14 @@ L2:
                 End If
             Loop
             ' The lock set at the Lok='Y' update and released at the Lok='N' update both go
-            ' through this transaction, so a rollback also leaves the lock as it was. Edit mode
-            ' never sets the lock.
+            ' through this transaction, so a rollback also leaves the lock as it was.
             TRANS = TranCon.BeginTransaction : Cnt = 1
-            If RsBCont.Connection.State <> ConnectionState.Closed Then RsBCont.Connection.Close()
-            RsBCont = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
-            ' RefNo is read on MainCon, outside the transaction, and raised by one. For example, a
+            RsBCont = New SqlCommand("Update Bcontrol set Lok='Y' where isnull(Lok,'')<>'Y'", TranCon) : RsBCont.Transaction = TRANS
+            If RsBCont.ExecuteNonQuery() = 0 Then TRANS.Rollback() : GoTo L2
+            RsBCont.CommandText = "Select * from " & TRANDB & ".Dbo.BControl"
+            ' RefNo is read inside the transaction and raised by one. For example, a
             ' stored 41 gives 42, and 42 is written back to BControl.
-            RsBCont.Connection.Open() : RsBCont.ExecuteNonQuery() : MainForm.RSS = RsBCont.ExecuteReader
+            RsBCont.ExecuteNonQuery() : MainForm.RSS = RsBCont.ExecuteReader
 
             Dim SalID As Long = 1
             RefNo = 0 : YearControl = ""
@@ -219,7 +219,7 @@ L2:
             ' One audit row is written per voucher number, from start to end inclusive. If end is
             ' below start, nothing is written.
             For i = Val(TxtStartNo.Text) To Val(TxtEndNo.Text)
-                StrColumn = "CusCode," : StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
+                StrColumn = "CusCode," : StrInsert = Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1)))
                 StrColumn = StrColumn & "RDate," : StrInsert = StrInsert & ",'" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "',"
                 StrColumn = StrColumn & "BillNo," : StrInsert = StrInsert & "'" & VBill & "',"
                 StrColumn = StrColumn & "BType," : StrInsert = StrInsert & "'VAUD'," : StrColumn = StrColumn & "VoucherCode,"
@@ -238,7 +238,7 @@ L2:
                     StrInsert = StrInsert & Format(Val(Val(TxtVoucherTotal.Text) / Val(TxtQty.Text)) * -1, "0.00") & ","
                 End If
                 StrColumn = StrColumn & "AgainstCusCode," : StrInsert = StrInsert & "0,"
-                StrColumn = StrColumn & "TCusCode," : StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrColumn = StrColumn & "TCusCode," : StrInsert = StrInsert & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                 StrColumn = StrColumn & "RefNo," : StrInsert = StrInsert & RefNo & ","
                 StrColumn = StrColumn & "RecIssNo," : StrInsert = StrInsert & SalID & ","
                 StrColumn = StrColumn & "YearControl," : StrInsert = StrInsert & "'" & YearControl & "',"
@@ -281,12 +281,15 @@ L1:
             ' and leads to the commit.
             If Trim(Err.Description) <> "" Then
                 If MsgBox(Err.Description & "Are You Continue", MsgBoxStyle.YesNo) = vbYes Then
-                    Err.Description = "" : GoTo L2
+                    Err.Description = ""
+                    If Cnt = 1 Then TRANS.Rollback()
+                    Resume L2
                 Else
-                    Err.Description = "" : TRANS.Rollback()
+                    Err.Description = "" : If Cnt = 1 Then TRANS.Rollback()
                 End If
             Else
                 TRANS.Commit()
+                On Error GoTo 0
                 MsgBox("ReturnNo : " & SalID, MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground + MsgBoxStyle.OkOnly, "A.Raman")
                 ' The file is overwritten on every save. Each label is padded so the colon lands
                 ' in column 13: "RefNo" is 5 characters plus 7 spaces, and "YearControl" is 11
