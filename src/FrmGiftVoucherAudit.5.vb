@@ -14,7 +14,7 @@ Partial Public Class FrmGiftVoucherAudit
     End Sub
 
     Private Sub RecPrint()
-        SKPrintDialog.ShowDialog()
+        If SKPrintDialog.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
         ' The document prints to the printer picked in the dialog.
         SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
         SKPrint.PrinterSettings.Copies = 1
