@@ -148,11 +148,13 @@ Partial Public Class FrmGiftVoucherAudit
         Rec = SKDATA("Select * from Collection S where refno=" & Val(RefNo) & " and RecIssNo=" & Val(BNo) & " and yearcontrol='" & Replace(Trim(YearControl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & RDate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='R'", TranCon)
         If Rec.Read Then
             Flag = "CARD"
+            Rec.Close()
         Else
             Rec.Close()
             Rec = SKDATA("Select * from Collection S where refno=" & Val(RefNo) & " and RecIssNo=" & Val(BNo) & " and yearcontrol='" & Replace(Trim(YearControl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & RDate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='Q'", TranCon)
             If Rec.Read Then
                 Flag = "CHEQUE"
+                Rec.Close()
             Else
                 Rec.Close()
                 Flag = "CASH"
@@ -248,6 +250,7 @@ Partial Public Class FrmGiftVoucherAudit
             PrnLine = ""
             PrintLine(1, Chr(27) & "!" & Chr(14) & COM1(0) & COM1(1) & COM1(2) & COM1(3) & Chr(27) & "!" & Chr(1))
         Loop
+        Rec.Close()
 
         PrnLine = ("----------------------------------------------")
         PrintLine(1, PrnLine)
