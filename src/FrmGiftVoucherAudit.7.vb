@@ -137,7 +137,7 @@ Partial Public Class FrmGiftVoucherAudit
                 amcode = LSet(Trim(amcode), 46) : PrintLine(1, amcode)
             End If
 
-            amcode = rs!phone & "" & rs!cell & ""
+            amcode = rs!phone & " " & rs!cell & ""
             If Not (Trim(amcode) = "") Then
                 amcode = LSet(Trim(amcode), 46) : PrintLine(1, amcode)
             End If
@@ -154,11 +154,13 @@ Partial Public Class FrmGiftVoucherAudit
         rs = SKDATA("Select * from Collection S where refno=" & Val(TQTY) & " and RecIssNo=" & Val(tot) & " and yearcontrol='" & Replace(Trim(symnumbers), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & dtmp.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='R'", TranCon)
         If rs.Read() Then
             tmppayMode = "CARD"
+            rs.Close()
         Else
             rs.Close()
             rs = SKDATA("Select * from Collection S where refno=" & Val(TQTY) & " and RecIssNo=" & Val(tot) & " and yearcontrol='" & Replace(Trim(symnumbers), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & dtmp.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='Q'", TranCon)
             If rs.Read() Then
                 tmppayMode = "CHEQUE"
+                rs.Close()
             Else
                 rs.Close()
                 tmppayMode = "CASH"
@@ -257,6 +259,7 @@ Partial Public Class FrmGiftVoucherAudit
 
             PrintLine(1, words(0) & words(1) & words(2) & words(3))
         End While
+        rs.Close()
         amcode = "----------------------------------------------"
         PrintLine(1, amcode)
         words(0) = LSet("", 5)
