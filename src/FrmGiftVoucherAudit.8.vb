@@ -50,6 +50,7 @@ Partial Public Class FrmGiftVoucherAudit
         Loop
         FileClose(1)
         FileOpen(1, SKCurDir & "\SupSales.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
+        Try
         If UCase(Trim(compcode)) = "SRR50" Then
             CompanyAdd = "SAMPLE TRADERS"
             PrintLine(1, Chr(27) + "!" + Chr(18) & Space(17) & CompanyAdd & Chr(27) & "!" & Chr(2))
@@ -140,11 +141,13 @@ Partial Public Class FrmGiftVoucherAudit
         ' only when neither exists.
         If RsPur.Read Then
             Mode = "CARD"
+            RsPur.Close()
         Else
             RsPur.Close()
             RsPur = SKDATA("Select * from Collection S where refno=" & Val(refno) & " and RecIssNo=" & Val(recissno) & " and yearcontrol='" & Replace(Trim(YearControl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & Date1.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='Q'", TranCon)
             If RsPur.Read Then
                 Mode = "CHEQUE"
+                RsPur.Close()
             Else
                 RsPur.Close()
                 Mode = "CASH"
@@ -262,6 +265,7 @@ Partial Public Class FrmGiftVoucherAudit
             ss = ""
             PrintLine(1, Space(1) & Line(0) & Line(1) & Line(2) & Line(3))
         End While
+        RsTransport.Close()
 
         CompanyAdd = " -----------------------------------------------"
         PrintLine(1, CompanyAdd)
@@ -301,6 +305,10 @@ Partial Public Class FrmGiftVoucherAudit
         PrintLine(1, ".")
         PrintLine(1, Chr(27) & "i")
         FileClose(1)
+        Catch
+            FileClose(1)
+            Throw
+        End Try
 
         ' The batch file is written only when it does not exist yet. An existing file is reused
         ' unchanged.
