@@ -70,12 +70,12 @@ Partial Public Class FrmGiftVoucherAudit
         StrColumn = StrColumn & "Branch,"
         StrInsert = StrInsert & Val(conset.DefaultBranch) & ","
         StrColumn = StrColumn & "Cuscode"
-        On Error GoTo 0
+        On Error GoTo SaveFailed
         MainRdr = SKDATA("Select * from code", MainCon)
         CusNo = 1
         If MainRdr.Read Then
             ' The next code is the stored counter plus one. A blank counter starts at 1.
-            CusNo = IIf(MainRdr.Item("cuscode") & "" = "", 1, MainRdr.Item("cuscode") + 1)
+            CusNo = If(MainRdr.Item("cuscode") & "" = "", 1, MainRdr.Item("cuscode") + 1)
         End If
         If MainRdr.IsClosed = False Then
             MainRdr.Close()
@@ -117,30 +117,33 @@ check_cuno:
         CusmainCmd.ExecuteNonQuery()
         SMSCusCode = CusNo
         SMSCusName = UCase(Trim(CmbParty.Text))
-0:
+SaveFailed:
         ' Commits only when Err has no description. Otherwise the counter updates and the insert
         ' roll back together.
         If Trim(Err.Description) <> "" Then
             MsgBox(Err.Description, MsgBoxStyle.OkOnly)
-            CusTran.Rollback()
+            If CusTran IsNot Nothing Then CusTran.Rollback()
         Else
             CusTran.Commit()
+            On Error GoTo 0
             ReturnText = CusNo
             SaveCustomer = True
             ' Appends the new code after a backtick so the code can be parsed back out of the
             ' party text, e.g. "RAMU" with code 126 becomes "RAMU`126".
             CmbParty.Text = Trim(CmbParty.Text) & "`" & Val(CusNo)
         End If
+        If CusCon IsNot Nothing Then CusCon.Close()
+        TranCon.Close()
     End Function
 
     Private Sub TxtRemarks_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtRemarks.KeyDown
         If e.KeyCode = Keys.Enter Then
+            If Val(TxtEndNo.Text) < Val(TxtStartNo.Text) Then MsgBox("Invalid End No") : TxtEndNo.Focus() : Exit Sub
             Dim ICouponCode As Integer
             Dim rdr As SqlDataReader
             ' The party code is whatever follows the backtick in the party text, e.g. "RAMU`125"
-            ' gives 125. Text without a backtick parses as a whole and gives 0 unless it starts
-            ' with digits, so a bare name is treated as a new party.
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+            ' gives 125. Text without a backtick is treated as a new party.
+            If InStr(Trim(CmbParty.Text), "`") = 0 OrElse Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
                 If Trim(CmbParty.Text) = "" Then
                     MsgBox("Invalid Name")
                     Exit Sub
@@ -169,15 +172,14 @@ check_cuno:
             Dim JStartNo, JEndNo As Double
             JStartNo = Val(TxtStartNo.Text)
             JEndNo = Val(TxtEndNo.Text)
-            ' The range is inclusive. If the end number is below the start, no voucher is checked
-            ' and SAVE still runs.
+            ' The range is inclusive.
             For i = JStartNo To JEndNo
                 ' A nonzero ERefNo leaves without checking or saving.
                 If ERefNo = 0 Then
                     ' A voucher qualifies only if it is issued, adjusted, not audited, not deleted
                     ' and held by this party. Its VoucherID is the prefix followed by the number,
                     ' e.g. prefix "GV" and 105 give "GV105".
-                    rdr = SKDATA("Select * from GiftVoucher where CouponCode=" & ICouponCode & " and isnull(VoucherID,'')='" & Replace(Trim(TxtPrefix.Text), "'", "''") & Val(i) & "' and isnull(de,'')<>'Y' and isnull(AuditDate,'')='' and isnull(AdjtDated,'')<>'' and isnull(IDate,'')<>'' and isnull(CusCode,0)=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
+                    rdr = SKDATA("Select * from GiftVoucher where CouponCode=" & ICouponCode & " and isnull(VoucherID,'')='" & Replace(Trim(TxtPrefix.Text), "'", "''") & Val(i) & "' and isnull(de,'')<>'Y' and isnull(AuditDate,'')='' and isnull(AdjtDated,'')<>'' and isnull(IDate,'')<>'' and isnull(CusCode,0)=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
                 Else
                     Exit Sub
                 End If
@@ -234,14 +236,18 @@ check_cuno:
 
     End Sub
 
+    Private projectEmptyShown As Boolean
+
     Private Sub cboProject_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboProject.Enter
+        projectEmptyShown = False
         BackColorSk(sender, 1)
     End Sub
 
     Private Sub cboProject_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboProject.GotFocus
         If cboProject.Items.Count > 0 Then
             cboProject.Text = cboProject.Items(0)
-        Else
+        ElseIf Not projectEmptyShown Then
+            projectEmptyShown = True
             MsgBox("Project Name Empty")
         End If
         ' F4 drops the project list open as soon as the box gains focus.
