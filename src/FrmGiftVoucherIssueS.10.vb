@@ -12,7 +12,7 @@ Partial Public Class FrmGiftVoucherIssueS
                 ' The party code is read from the text after the first backtick, matching the
                 ' "name`code" items built under F1. For example "RAJU STORES`1042" gives 1042. Val
                 ' yields 0 when no number follows.
-                RPARTY = SKDATA("select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer D where cuscode=" & Val(Trim(Mid(CmbParty1.Text, InStr(Trim(CmbParty1.Text), "`") + 1))) & "", MainCon)
+                RPARTY = SKDATA("select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer D where cuscode=" & Val(Trim(Mid(CmbParty1.Text, InStr(CmbParty1.Text, "`") + 1))) & "", MainCon)
                 R = 0
                 Do While RPARTY.Read
                     ' Clearing inside the loop means that when several customer rows match, only
@@ -110,6 +110,7 @@ Partial Public Class FrmGiftVoucherIssueS
                     .Items.Add(IIf(Trim((MainForm.RSS!CusName) & "") = "", "", Trim((MainForm.RSS!CusName) & "") + "`" & IIf(((MainForm.RSS!CusCode) & "") = "", "", (MainForm.RSS!CusCode) & "")))
                     R += 1
                 Loop
+                MainForm.RSS.Close()
                 ' R counts the rows read. The first party is preselected only when the list is not
                 ' empty.
                 If R > 0 Then
@@ -195,7 +196,7 @@ Partial Public Class FrmGiftVoucherIssueS
         With LstName
             .Items.Clear()
             .Clear()
-            RPARTY = SKDATA("select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer D where cuscode=" & Val(Trim(Mid(CmbParty1.Text, InStr(Trim(CmbParty1.Text), "`") + 1))) & "", MainCon)
+            RPARTY = SKDATA("select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer D where cuscode=" & Val(Trim(Mid(CmbParty1.Text, InStr(CmbParty1.Text, "`") + 1))) & "", MainCon)
             R = 0
             Do While RPARTY.Read
                 .Clear()
