@@ -11,7 +11,7 @@ Partial Public Class FrmGiftVoucherIssueS
     Private Sub CmdView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdView.Click
         MsfSpecial.Visible = False
 
-        Dim CN As New SqlClient.SqlConnection
+        Using CN As New SqlClient.SqlConnection
         CN.ConnectionString = TranStr
         CN.Open()
         Dim AdpOpening As SqlClient.SqlDataAdapter
@@ -336,6 +336,7 @@ Partial Public Class FrmGiftVoucherIssueS
 
 
 
+        End Using
     End Sub
     Private Sub LstAdd_KeyDown1(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles LstAdd.KeyDown
         Dim I As Integer = 0
