@@ -34,11 +34,11 @@ Partial Public Class FrmGiftVoucherIssueS
             Exit Sub
         End If
 
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+        If InStr(Trim(CmbParty.Text), "`") = 0 OrElse Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) = 0 Then
             MsgBox("Invalid Party Name")
             Exit Sub
         End If
-        If Val(TxtOthers.Text) <> 0 And Val(Trim(Mid(CboOthers.Text, InStr(Trim(CboOthers.Text), "`") + 1))) = 0 Then
+        If Val(TxtOthers.Text) <> 0 And Val(Trim(Mid(CboOthers.Text, InStr(CboOthers.Text, "`") + 1))) = 0 Then
             MsgBox("Invlid Other A/C Name")
             Exit Sub
         End If
@@ -159,7 +159,7 @@ Read1:
             Scm = New Data.SqlClient.SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
             Scm.Connection.Open()
             Scm.ExecuteNonQuery()
-            MainForm.RSS = Scm.ExecuteReader
+            MainForm.RSS = New Data.SqlClient.SqlCommand("Select * from " & TRANDB & ".Dbo.BControl with (updlock)", TranCon, TRANS).ExecuteReader
             Dim FestivalRecNo As Long
             FestivalRecNo = 1
             SalesNo = 0
@@ -272,7 +272,7 @@ Read1:
 
             For PieceNo = Sm To Em
                 StrColumn = "CusCode,"
-                StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
+                StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1)))
                 StrColumn = StrColumn & "RDate,"
                 StrInsert = StrInsert & ",'" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "',"
                 StrColumn = StrColumn & "BillNo,"
@@ -297,7 +297,7 @@ Read1:
                     StrInsert = StrInsert & Format(Val(Val(TxtVoucherTotal.Text) / Val(TxtQty.Text)) * -1, "0.00") & ","
                 End If
                 StrColumn = StrColumn & "TCusCode,"
-                StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & ","
                 StrColumn = StrColumn & "RefNo,"
                 StrInsert = StrInsert & SalesNo & ","
                 StrColumn = StrColumn & "RecIssNo,"
@@ -327,7 +327,7 @@ Read1:
                 StrColumn = StrColumn & "de,"
                 StrInsert = StrInsert & "'N',"
                 StrColumn = StrColumn & "StaffCode,"
-                StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & ","
                 StrColumn = StrColumn & "ProjectCode,"
                 StrInsert = StrInsert & SeleProjectCode & ","
                 StrColumn = StrColumn & "EntryPoint,"
@@ -341,7 +341,7 @@ Read1:
                 End If
                 MainForm.StrSqlT.CommandText = "insert into VoucherTrans(" & StrColumn & ") values (" & StrInsert & ")"
                 MainForm.StrSqlT.ExecuteNonQuery()
-                MainForm.StrSqlT.CommandText = "UpDate " & MAINDB & ".Dbo.GiftVoucher Set Transfered='',StaffCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ",CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ",IRefNo=" & SalesNo & ",IRecIssNo=" & FestivalRecNo & ",IDate='" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "',IYearControl='" & StrSqlYear & "',IBranch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & ",IBillNo='" & BlNo & "' where CouponCode=" & VoucherCode & " and isnull(VoucherID,'')='" & Replace(Trim(TxtPrefix.Text), "'", "''") & Val(PieceNo) & "' and isnull(de,'')<>'Y' "
+                MainForm.StrSqlT.CommandText = "UpDate " & MAINDB & ".Dbo.GiftVoucher Set Transfered='',StaffCode=" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & ",CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & ",IRefNo=" & SalesNo & ",IRecIssNo=" & FestivalRecNo & ",IDate='" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "',IYearControl='" & StrSqlYear & "',IBranch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & ",IBillNo='" & BlNo & "' where CouponCode=" & VoucherCode & " and isnull(VoucherID,'')='" & Replace(Trim(TxtPrefix.Text), "'", "''") & Val(PieceNo) & "' and isnull(de,'')<>'Y' "
                 MainForm.StrSqlT.ExecuteNonQuery()
             Next
             MainForm.StrSqlT.CommandText = "Update Bcontrol set Lok='N'"
@@ -350,21 +350,25 @@ L1:
             If Trim(Err.Description) <> "" Then
                 If MsgBox(Err.Description & "Are You Continue", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                     Err.Description = ""
-                    GoTo LLL
+                    If TRANS IsNot Nothing AndAlso TRANS.Connection IsNot Nothing Then TRANS.Rollback()
+                    Resume LLL
                 Else
                     Err.Description = ""
-                    TRANS.Rollback()
+                    If TRANS IsNot Nothing AndAlso TRANS.Connection IsNot Nothing Then TRANS.Rollback()
                 End If
             Else
                 TRANS.Commit()
+                On Error Resume Next
                 MsgBox("IssueNo : " & FestivalRecNo, MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "S.Solsatro")
-                FileOpen(1, (SKCurDir & "\SupSalPrint.txt"), OpenMode.Output, OpenAccess.Write, , Len(1))
-                PrintLine(1, "RefNo" & Space(7) & ":" & Val(SalesNo))
-                PrintLine(1, "RecIssNo" & Space(4) & ":" & Val(FestivalRecNo))
-                PrintLine(1, "BillType" & Space(4) & ":" & "J")
-                PrintLine(1, "YearControl" & Space(1) & ":" & Trim(StrSqlYear))
-                PrintLine(1, "BillDate" & Space(4) & ":" & Format(DtpTranDate.Value, "dd/MMM/yyyy"))
-                FileClose(1)
+                Dim FNo As Integer = FreeFile()
+                FileOpen(FNo, (SKCurDir & "\SupSalPrint.txt"), OpenMode.Output, OpenAccess.Write, , Len(1))
+                PrintLine(FNo, "RefNo" & Space(7) & ":" & Val(SalesNo))
+                PrintLine(FNo, "RecIssNo" & Space(4) & ":" & Val(FestivalRecNo))
+                PrintLine(FNo, "BillType" & Space(4) & ":" & "J")
+                PrintLine(FNo, "YearControl" & Space(1) & ":" & Trim(StrSqlYear))
+                PrintLine(FNo, "BillDate" & Space(4) & ":" & Format(DtpTranDate.Value, "dd/MMM/yyyy"))
+                FileClose(FNo)
+                On Error GoTo 0
                 cls()
                 CmdAdd_Click(CmdAdd, SKClick)
             End If
