@@ -9,7 +9,7 @@ Partial Public Class FrmGiftVoucherIssueS
     End Sub
 
     Private Sub RecPrint()
-        SKPrintDialog.ShowDialog()
+        If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         ' Only the chosen printer's name is carried over to the document.
         SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
         ' One copy is printed whatever count was picked in the dialog.
