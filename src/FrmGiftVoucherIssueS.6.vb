@@ -138,6 +138,7 @@ Partial Public Class FrmGiftVoucherIssueS
                 Disp = "CASH"
             End If
         End If
+        DR.Close()
         str = "Receipt"
         ' The title is centred in 46 columns. (46 - 7) / 2 = 19.5, which formats as 20 spaces.
         str = Space(Format$(((46 - Len(str)) / 2), "0")) & str
