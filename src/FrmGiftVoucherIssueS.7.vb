@@ -146,6 +146,7 @@ Partial Public Class FrmGiftVoucherIssueS
                 PayMode = "CASH"
             End If
         End If
+        okk.Close()
         Str = "Receipt"
         ' Format rounds the half up: (46 - 7) / 2 = 19.5 becomes 20 spaces.
         Str = Space(Format((46 - Len(Str)) / 2, "0")) + Str
@@ -237,6 +238,7 @@ Partial Public Class FrmGiftVoucherIssueS
             Str = ""
             PrintLine(1, DesAmount(0) & DesAmount(1) & DesAmount(2) & DesAmount(3))
         Loop
+        okk.Close()
         Str = "----------------------------------------------"
         PrintLine(1, Str)
         DesAmount(0) = LSet("", 5)
