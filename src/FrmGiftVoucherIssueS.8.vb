@@ -157,6 +157,7 @@ Partial Public Class FrmGiftVoucherIssueS
                 SA1 = "CASH"
             End If
         End If
+        dRes.Close()
         FS = "Receipt"
         If UCase(Trim(compcode)) = "SRR50" Then
             FS = "Receipt No : " & Trim(SBILLNO)
@@ -254,6 +255,7 @@ Partial Public Class FrmGiftVoucherIssueS
             PrintLine(1, Space(1) & SA(0) & SA(1) & SA(2) & SA(3))
 
         End While
+        dRes.Close()
 
         FS = " -----------------------------------------------"
         PrintLine(1, FS)
