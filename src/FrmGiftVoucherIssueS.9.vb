@@ -65,7 +65,7 @@ Partial Public Class FrmGiftVoucherIssueS
         DrTmp = SKDATA("Select * from code", MainCon)
         MCuscode = 1
         If DrTmp.Read Then
-            MCuscode = IIf((DrTmp.Item("cuscode") & "") = "", 1, DrTmp.Item("cuscode") + 1)
+            MCuscode = IIf((DrTmp.Item("cuscode") & "") = "", 1, Val(DrTmp.Item("cuscode") & "") + 1)
         End If
         If DrTmp.IsClosed = False Then DrTmp.Close()
         SqlConTmp = New SqlConnection(MainStr)
@@ -101,13 +101,16 @@ Partial Public Class FrmGiftVoucherIssueS
 Err1:
         If Trim(Err.Description) <> "" Then
             MsgBox(Err.Description)
-            Trns.Rollback()
+            If Not Trns Is Nothing Then Trns.Rollback()
         Else
             Trns.Commit()
+            On Error GoTo 0
             ReturnText = MCuscode
             SaveCustomer = True
             CmbParty.Text = Trim(CmbParty.Text) & "`" & Val(MCuscode)
         End If
+        If Not SqlConTmp Is Nothing Then SqlConTmp.Dispose()
+        connect.Dispose()
         Exit Function
 Err2:
         MsgBox(Err.Description)
@@ -118,7 +121,8 @@ Err2:
             Dim CouponCode As Integer
             Dim DrTmp As SqlDataReader
             Dim Stno, Endno, tmpno As Double
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+            If Val(TxtEndNo.Text) < Val(TxtStartNo.Text) Then MsgBox("End No is less than Start No") : TxtEndNo.Focus() : Exit Sub
+            If InStr(Trim(CmbParty.Text), "`") = 0 OrElse Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) = 0 Then
                 If Trim(CmbParty.Text) = "" Then
                     MsgBox("Invalid Name")
                     Exit Sub
@@ -199,13 +203,17 @@ Err2:
         End If
     End Sub
 
+    Private projectEmptyShown As Boolean
+
     Private Sub cboProject_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboProject.Enter
+        projectEmptyShown = False
         BackColorSk(sender, 1)
     End Sub
     Private Sub cboProject_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboProject.GotFocus
         If cboProject.Items.Count > 0 Then
             cboProject.Text = cboProject.Items(0)
-        Else
+        ElseIf Not projectEmptyShown Then
+            projectEmptyShown = True
             MsgBox("Project Name Empty")
         End If
         SendKeys.Send("{f4}")
