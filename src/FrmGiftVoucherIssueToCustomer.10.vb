@@ -61,6 +61,8 @@ Partial Public Class FrmGiftVoucherIssueToCustomer
         MobileNo = ""
         SMSCusCode = 0
         SMSSendYN = True
+        TxtSubNo.Text = ""
+        TxtCellNo.Text = ""
         With LstName
             Dim LstView1 As ListView = LstName
             LstView1.Items.Clear()
@@ -68,7 +70,7 @@ Partial Public Class FrmGiftVoucherIssueToCustomer
             ' The code is the text after the first backtick, e.g. "ANNE`1234" gives 1234. With no
             ' backtick InStr returns 0, Mid starts at position 1, and Val of a plain name gives 0.
             ' DealerSeal comes from the first matching AcHeadMaster row in the TRANDB database.
-            MQry = "select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer d where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ""
+            MQry = "select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer d where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & ""
             SqlConn = SKDATA(MQry, MainCon)
             ' R counts the rows read. It stays 0 when no customer has this code.
             R = 0
@@ -145,7 +147,7 @@ Partial Public Class FrmGiftVoucherIssueToCustomer
             If Trim(CmbParty.Text) = "" Then Exit Sub
             ' Val gives 0 when no number follows the backtick, and a code of 0 is rejected the
             ' same way.
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+            If InStr(Trim(CmbParty.Text), "`") = 0 OrElse Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) = 0 Then
                 MsgBox("Party Name Invalid") : CmbParty.Focus() : Exit Sub
             End If
             Call FillDetails(True)
@@ -165,7 +167,7 @@ Partial Public Class FrmGiftVoucherIssueToCustomer
         Else
             ' This is the same check as on Enter, but here an invalid entry is skipped without a
             ' message.
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+            If InStr(Trim(CmbParty.Text), "`") = 0 OrElse Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) = 0 Then
             Else
                 Call FillDetails(False)
             End If
