@@ -10,7 +10,7 @@ Partial Public Class FrmGiftVoucherIssueToCustomer
             ' Combo items have the form "Name`Code". An amount in TxtOthers needs a nonzero code
             ' after the backtick. Text with no backtick is read from its first character, and a
             ' plain name gives Val 0.
-            If Val(Me.TxtOthers.Text) <> 0 And Val(Trim(Mid(CboOthers.Text, InStr(Trim(Me.CboOthers.Text), "`") + 1))) = 0 Then
+            If Val(Me.TxtOthers.Text) <> 0 And Val(Trim(Mid(CboOthers.Text, InStr(Me.CboOthers.Text, "`") + 1))) = 0 Then
                 MsgBox("Invlid Other A/C Name")
                 Exit Sub
             End If
@@ -33,6 +33,7 @@ Partial Public Class FrmGiftVoucherIssueToCustomer
                     .Items.Add(IIf(Trim(MainForm.RSS.Item("CusName") & "") = "", "", Trim(MainForm.RSS.Item("CusName") & "") & "`" & IIf(MainForm.RSS.Item("CusCode") & "" = "", "", MainForm.RSS.Item("CusCode") & "")))
                     R = R + 1
                 End While
+                MainForm.RSS.Close()
                 ' R counts the rows read. With none, the user is told instead of getting an empty
                 ' list.
                 If R > 0 Then
@@ -104,8 +105,8 @@ Partial Public Class FrmGiftVoucherIssueToCustomer
                 SaveFileDialog1.Filter = "(*.xls)|*.xls"
                 If SaveFileDialog1.ShowDialog() = DialogResult.OK Then
                     strFile = SaveFileDialog1.FileName
-                    SaveFileDialog1.Dispose()
                 End If
+                SaveFileDialog1.Dispose()
                 ' A cancelled dialog leaves strFile empty, so nothing is saved.
                 If Trim(strFile) = "" Then
                     MsgBox("InValid File")
@@ -115,7 +116,11 @@ Partial Public Class FrmGiftVoucherIssueToCustomer
                 .SaveExcel(strFile, "COLLETORSABSTRUCTREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
 
                 ' Create a instance of MS Excel
-                objExcel = CreateObject("Excel.Application")
+                Try
+                    objExcel = CreateObject("Excel.Application")
+                Catch
+                    objExcel = Nothing
+                End Try
                 ' Check whether MS excel is installed in the system or not
                 If objExcel Is Nothing Then
                     MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
@@ -187,6 +192,7 @@ Partial Public Class FrmGiftVoucherIssueToCustomer
             ' The table name must match the one used for DataSource below, or the grid binds to
             ' nothing.
             Da.Fill(Ds, "SKSuperOutParty" & Node_Id)
+            Con.Dispose()
             With DataSearch.ColumnHeadersDefaultCellStyle
                 .Alignment = DataGridViewContentAlignment.TopLeft
                 .Font = New Font(.Font.FontFamily, 10, .Font.Style Or FontStyle.Bold, GraphicsUnit.Point)
