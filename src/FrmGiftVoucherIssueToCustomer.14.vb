@@ -138,6 +138,7 @@ Partial Public Class FrmGiftVoucherIssueToCustomer
             End If
         End If
 LSPrint:
+        Rs.Close()
         Dim YStart As Integer, XStart As Integer, fontRecNameSmall As Font = New Font("Times New Roman", 20, FontStyle.Bold)
         Dim nH As Double
         ' Layout works in 20-unit rows starting at YStart. For example, the card row at nSNo = 1
@@ -182,6 +183,7 @@ LSPrint:
             MobNo = Trim(strPrint)
             SubEMP = Trim((Rs1("EmployeeNo") & ""))
         End If
+        Rs1.Close()
         nSNo = nSNo + 2
         strPrint = "Received with thanks from "
         FRect = New System.Drawing.RectangleF(XStart + 5 + 10, (nSNo * 20) + YStart, 740, 40)
@@ -281,10 +283,19 @@ LSPrint:
             MsgBox("Invalid Entry")
             Rs.Close()
             FileClose(1)
+            DisposeAll(sFormat, sRight, ACenter, bPen, solidBrush, fontRecName, fontAck, fontRecNameSmall, fontAddress6, fontAddressB6, fontAddress8, fontAddressB8, fontAddress9, fontAddressB9, fontAddress10, fontAddressB10, fontAddress11, fontAddressB11, fontAddress12, fontAddressB12, fontAddress14, fontAddressB14)
             Exit Sub
         End If
+        Rs.Close()
         ' The receipt always fits on one page.
         e.HasMorePages = False
+        DisposeAll(sFormat, sRight, ACenter, bPen, solidBrush, fontRecName, fontAck, fontRecNameSmall, fontAddress6, fontAddressB6, fontAddress8, fontAddressB8, fontAddress9, fontAddressB9, fontAddress10, fontAddressB10, fontAddress11, fontAddressB11, fontAddress12, fontAddressB12, fontAddress14, fontAddressB14)
+    End Sub
+
+    Private Sub DisposeAll(ByVal ParamArray items() As IDisposable)
+        For Each item As IDisposable In items
+            If item IsNot Nothing Then item.Dispose()
+        Next
     End Sub
 
     Private Sub TxtSubNo_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtSubNo.TextChanged
