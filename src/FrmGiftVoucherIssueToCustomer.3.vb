@@ -30,12 +30,12 @@ Partial Public Class FrmGiftVoucherIssueToCustomer
             Exit Sub
         End If
         'PartyName Check
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+        If InStr(Trim(CmbParty.Text), "`") = 0 OrElse Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) = 0 Then
             MsgBox("Invalid Party Name")
             Exit Sub
         End If
         'Other AcCode Check
-        If Val(TxtOthers.Text) <> 0 And Val(Trim(Mid(CboOthers.Text, InStr(Trim(CboOthers.Text), "`") + 1))) = 0 Then
+        If Val(TxtOthers.Text) <> 0 And Val(Trim(Mid(CboOthers.Text, InStr(CboOthers.Text, "`") + 1))) = 0 Then
             MsgBox("Invlid Other A/C Name")
             Exit Sub
         End If
@@ -180,7 +180,7 @@ baca:
             cmdfy = New SqlCommand("Select * from " & conset.TRANDB & ".Dbo.BControl", conset.MainCon)
             cmdfy.Connection.Open()
             cmdfy.ExecuteNonQuery()
-            MainForm.RSS = cmdfy.ExecuteReader()
+            MainForm.RSS = New SqlCommand("Select * from " & conset.TRANDB & ".Dbo.BControl with (updlock)", conset.TranCon, TRANS).ExecuteReader()
             billno = 1
             irec = 0
             yearvalue = ""
@@ -302,7 +302,7 @@ baca:
             ' the end number, nothing is written, but the counters above are still updated.
             For si10 = Val(TxtStartNo.Text) To Val(TxtEndNo.Text)
                 StrColumn = "CusCode,"
-                StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
+                StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1)))
                 StrColumn = StrColumn & "RDate,"
                 StrInsert = StrInsert & ",'" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "',"
                 StrColumn = StrColumn & "BillNo,"
@@ -331,7 +331,7 @@ baca:
                     StrInsert = StrInsert & Format(Val(Val(TxtVoucherTotal.Text) / Val(TxtQty.Text)) * -1, "0.00") & ","
                 End If
                 StrColumn = StrColumn & "TCusCode,"
-                StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & ","
                 StrColumn = StrColumn & "RefNo,"
                 StrInsert = StrInsert & irec & ","
                 StrColumn = StrColumn & "RecIssNo,"
@@ -385,7 +385,7 @@ baca:
 
                 ' If no GiftVoucher row matches this VoucherID and coupon code, nothing is updated
                 ' and no error is raised. The VoucherTrans row above is still inserted.
-                MainForm.StrSqlT.CommandText = "UpDate " & conset.MAINDB & ".Dbo.GiftVoucher Set Transfered='',CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ",CIRefNo=" & irec & ",CIRecIssNo=" & billno & ",CIDate='" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "',CIYearControl='" & yearvalue & "',CIBranch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & ",CIBillNo='" & NewReceiptNo & "' where CouponCode=" & vouchercode & " and isnull(VoucherID,'')='" & Replace(Trim(TxtPrefix.Text), "'", "''") & Val(si10) & "' and isnull(de,'')<>'Y' "
+                MainForm.StrSqlT.CommandText = "UpDate " & conset.MAINDB & ".Dbo.GiftVoucher Set Transfered='',CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & ",CIRefNo=" & irec & ",CIRecIssNo=" & billno & ",CIDate='" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "',CIYearControl='" & yearvalue & "',CIBranch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & ",CIBillNo='" & NewReceiptNo & "' where CouponCode=" & vouchercode & " and isnull(VoucherID,'')='" & Replace(Trim(TxtPrefix.Text), "'", "''") & Val(si10) & "' and isnull(de,'')<>'Y' "
                 MainForm.StrSqlT.ExecuteNonQuery()
             Next
             ' Clears the busy flag inside the same transaction, before the commit.
@@ -399,13 +399,15 @@ error_frm:
             If Trim(Err.Description) <> "" Then
                 If MsgBox(Err.Description & "Are You Continue", MsgBoxStyle.YesNo) = vbYes Then
                     Err.Description = ""
-                    GoTo baca
+                    If updf = 1 AndAlso Not TRANS.Connection Is Nothing Then TRANS.Rollback()
+                    Resume baca
                 Else
                     Err.Description = ""
-                    TRANS.Rollback()
+                    If updf = 1 AndAlso Not TRANS.Connection Is Nothing Then TRANS.Rollback()
                 End If
             Else
                 TRANS.Commit()
+                On Error Resume Next
                 MsgBox("IssueNo : " & billno, MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "S.Solsatro")
                 ' The print-control file is overwritten on every save. The padding puts every
                 ' colon at column 13: "RefNo" is 5 characters plus 7 spaces, and "YearControl" is
@@ -417,6 +419,7 @@ error_frm:
                 PrintLine(1, "YearControl" & Space(1) & ":" & Trim(yearvalue))
                 PrintLine(1, "BillDate" & Space(4) & ":" & Format(DtpTranDate.Value, "dd/MMM/yyyy"))
                 FileClose(1)
+                On Error GoTo 0
                 Call cls()
                 Call CmdAdd_Click(CmdAdd, conset.SKClick)
             End If
