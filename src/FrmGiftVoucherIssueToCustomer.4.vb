@@ -25,7 +25,7 @@ Partial Public Class FrmGiftVoucherIssueToCustomer
             Exit Sub
         End If
         ' An empty first row means nothing was entered.
-        If FGrid.Item(1, ColEnum.ColId) = "" Then
+        If FGrid.Item(1, ColEnum.ColGVId) = "" Then
             MessageBox.Show("No Entry Found", "SK Church", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Me.Cursor = Cursors.Default
             Exit Sub
@@ -82,7 +82,9 @@ Partial Public Class FrmGiftVoucherIssueToCustomer
 
     End Sub
     Private Sub RecPrint()
-        SKPrintDialog.ShowDialog()
+        If SKPrintDialog.ShowDialog() <> Windows.Forms.DialogResult.OK Then
+            Exit Sub
+        End If
         SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
         SKPrint.PrinterSettings.Copies = 1
         SKPrint.Print()
