@@ -39,6 +39,7 @@ Partial Public Class FrmGiftVoucherIssueToCustomer
         FileClose(1)
         ' Output mode overwrites the previous slip, so a reprint only ever sends this receipt.
         FileOpen(1, SKCurDir & "\SupSales.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
+        Try
         x = Trim(COM)
         If Len(x) <= 20 Then
             ' Centres the name in 22 columns. CInt rounds halves to even: 11 characters give 5.5,
@@ -122,11 +123,13 @@ Partial Public Class FrmGiftVoucherIssueToCustomer
         custor = SKDATA("Select * from Collection S where refno=" & Val(Receiptno) & " and RecIssNo=" & Val(RecIssNo) & " and yearcontrol='" & Replace(Trim(YearCtrl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & RDate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='R'", TranCon)
         If custor.Read Then
             Rmode = "CARD"
+            custor.Close()
         Else
             custor.Close()
             custor = SKDATA("Select * from Collection S where refno=" & Val(Receiptno) & " and RecIssNo=" & Val(RecIssNo) & " and yearcontrol='" & Replace(Trim(YearCtrl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & RDate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='Q'", TranCon)
             If custor.Read Then
                 Rmode = "CHEQUE"
+                custor.Close()
             Else
                 custor.Close()
                 Rmode = "CASH"
@@ -220,6 +223,7 @@ Partial Public Class FrmGiftVoucherIssueToCustomer
             x = ""
             PrintLine(1, Chr(27) & "!" & Chr(14) & v(0) & v(1) & v(2) & v(3) & Chr(27) & "!" & Chr(1))
         End While
+        custor.Close()
         x = "----------------------------------------------"
         PrintLine(1, x)
         v(0) = LSet("", 5)
@@ -260,6 +264,10 @@ Partial Public Class FrmGiftVoucherIssueToCustomer
         PrintLine(1, " ")
         PrintLine(1, " ")
         PrintLine(1, Chr(27) & "i")
+        Catch
+            FileClose(1)
+            Throw
+        End Try
         FileClose(1)
         ' The batch file is written only when absent. An existing file is run as it stands, even
         ' if it names a different directory.
