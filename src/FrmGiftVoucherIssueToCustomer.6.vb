@@ -139,11 +139,13 @@ Lp:
         Rs = SKDATA("Select * from Collection S where refno=" & Val(SOBillno) & " and RecIssNo=" & Val(SRecissno) & " and yearcontrol='" & Replace(Trim(Sryear), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & rdate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='R'", TranCon)
         If Rs.Read Then
             Rmode = "CARD"
+            Rs.Close()
         Else
             Rs.Close()
             Rs = SKDATA("Select * from Collection S where refno=" & Val(SOBillno) & " and RecIssNo=" & Val(SRecissno) & " and yearcontrol='" & Replace(Trim(Sryear), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & rdate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='Q'", TranCon)
             If Rs.Read Then
                 Rmode = "CHEQUE"
+                Rs.Close()
             Else
                 Rs.Close()
                 Rmode = "CASH"
