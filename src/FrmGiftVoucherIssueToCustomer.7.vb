@@ -75,7 +75,7 @@ Partial Public Class FrmGiftVoucherIssueToCustomer
         If Mydatatableread2.Read Then
             ' The next code is the stored counter plus one, or 1 when the counter is empty. For
             ' example, a stored 41 gives 42.
-            cuscode = IIf((Mydatatableread2.Item("cuscode") & "") = "", 1, Mydatatableread2.Item("cuscode") + 1)
+            cuscode = IIf((Mydatatableread2.Item("cuscode") & "") = "", 1, Val(Mydatatableread2.Item("cuscode") & "") + 1)
         End If
         If Mydatatableread2.IsClosed = False Then Mydatatableread2.Close()
         Con = New SqlConnection(MainStr)
@@ -112,15 +112,18 @@ Partial Public Class FrmGiftVoucherIssueToCustomer
         SMSCusName = UCase(Trim(CmbParty.Text))
 0:      If Trim(Err.Description) <> "" Then
             MsgBox(Err.Description)
-            Tran.Rollback()
+            If Not Tran Is Nothing Then Tran.Rollback()
         Else
             Tran.Commit()
+            On Error GoTo 0
             ReturnText = cuscode
             SaveCustomer = True
             ' The "`" and code suffix is how TxtRemarks_KeyDown recognises a known customer. For
             ' example, "RAVI`44" yields 44, so this name is not created again.
             CmbParty.Text = Trim(CmbParty.Text) & "`" & Val(cuscode)
         End If
+        If Not Con Is Nothing Then Con.Close()
+        TranCon.Close()
         Exit Function
 Err_Part:
         Resume 0
@@ -128,10 +131,11 @@ Err_Part:
 
     Private Sub TxtRemarks_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtRemarks.KeyDown
         If e.KeyCode = Keys.Enter Then
-            ' Val of the text after "`" is the customer code. With no "`", InStr returns 0 and the
-            ' whole name is read, which gives 0 for a plain name. A code of 0 means the customer
+            If Val(TxtEndNo.Text) < Val(TxtStartNo.Text) Then MsgBox("End No is less than Start No") : TxtEndNo.Focus() : Exit Sub
+            ' Val of the text after "`" is the customer code. With no "`", the name is treated as
+            ' a plain name. A plain name or a code of 0 means the customer
             ' must be created first.
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+            If InStr(Trim(CmbParty.Text), "`") = 0 OrElse Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) = 0 Then
                 If Trim(CmbParty.Text) = "" Then
                     MsgBox("Invalid Name", MsgBoxStyle.OkOnly)
                     Exit Sub
@@ -162,8 +166,6 @@ Err_Part:
             Dim StartNo As Double = Val(TxtStartNo.Text)
             Dim EndNo As Double = Val(TxtEndNo.Text)
 
-            ' If the start number is greater than the end number, the loop does not run and SAVE
-            ' is reached with no voucher checked.
             For I = StartNo To EndNo
                 ' The voucher ID is the prefix followed by the number, e.g. prefix "GV" and 105
                 ' give "GV105". A voucher passes only if it exists under this coupon, is not
@@ -230,14 +232,18 @@ Err_Part:
         End If
     End Sub
 
+    Private projectEmptyShown As Boolean
+
     Private Sub cboProject_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboProject.Enter
+        projectEmptyShown = False
         BackColorSk(sender, 1)
     End Sub
 
     Private Sub cboProject_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboProject.GotFocus
         If cboProject.Items.Count > 0 Then
             cboProject.Text = cboProject.Items(0)
-        Else
+        ElseIf Not projectEmptyShown Then
+            projectEmptyShown = True
             MsgBox("Project Name Empty")
         End If
         ' F4 opens the combo's drop-down as soon as it gets focus.
