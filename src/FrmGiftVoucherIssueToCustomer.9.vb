@@ -81,6 +81,7 @@ Partial Public Class FrmGiftVoucherIssueToCustomer
 
         If conset.SKCREATE(strCon2, conset.TranCon) = False Then
             MsgBox("Create Error Kindly ReTry")
+            ConTra.Close()
             Exit Sub
         End If
 
@@ -163,6 +164,7 @@ Partial Public Class FrmGiftVoucherIssueToCustomer
         DSTra = New DataSet
         ' The DataSet table name includes Node_Id, and the grid binds by that same name below.
         SqlTra.Fill(DSTra, "SKSuperOutView" & conset.Node_Id)
+        ConTra.Close()
         With MsfView
             ' With no fixed columns, grid column indexes match the DataTable's column positions
             ' used below.
@@ -196,7 +198,7 @@ Partial Public Class FrmGiftVoucherIssueToCustomer
             .Cols(20).Visible = False
             .Cols(21).Visible = False
             .Cols(22).Visible = False
-            .Cols(22).Visible = False
+            .Cols(23).Visible = False
             .Cols(24).Visible = False
             .Refresh()
             .AutoSizeCols()
