@@ -57,7 +57,7 @@ Public Class FrmGiftVoucherMaster
         StrColumn = StrColumn & "CusCode,"
         ' CusCode is 0 when no customer is chosen. The report's third branch counts only those
         ' CusCode 0 vouchers.
-        StrInsert = StrInsert & "" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+        StrInsert = StrInsert & "" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & ","
 
         StrColumn = StrColumn & "upstaff,"
         StrInsert = StrInsert & "" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ","
@@ -101,6 +101,7 @@ Public Class FrmGiftVoucherMaster
         ' Single quotes in the prefix are doubled so the SQL literal stays intact. The same prefix
         ' also builds each VoucherID.
         StrInsert = StrInsert & "'" & Replace(Trim(TxtPrefix.Text), "'", "''") & "',"
+        If Not MainForm.RSS.IsClosed Then MainForm.RSS.Close()
         MainForm.RSS = SKDATA("SELECT * FROM CODE", HeadMainCon)
 
 
@@ -122,6 +123,7 @@ Public Class FrmGiftVoucherMaster
         MainForm.StrSql.Transaction = TRANS
 
         MainForm.StrSqlT.Transaction = TRANS
+        On Error GoTo L0
 
         ' VoucherNo and VoucherID are last in the column list because each row appends its own
         ' number and ID after the shared values in StrInsert. Any new column must be added before
@@ -145,7 +147,7 @@ Public Class FrmGiftVoucherMaster
         Next i
 
 
-0:
+L0:
         ' A recorded error rolls back the whole batch, so no partial range of numbers stays in
         ' GiftVoucher.
         If Trim(Err.Description) <> "" Then
@@ -155,6 +157,7 @@ Public Class FrmGiftVoucherMaster
         End If
 
         TRANS.Commit()
+        On Error GoTo 0
         MsgBox("Voucher Generate Success", MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "R.Anand")
 
         CmdAdd_Click(CmdAdd, E1)
@@ -379,8 +382,8 @@ L0:
             If Val(Trim(Mid(CboGiftVoucher.Text, InStr(Trim(CboGiftVoucher.Text), "`") + 1))) > 0 Then
                 Qur = Qur & " and isnull(CouponCode,0)=" & Val(Trim(Mid(CboGiftVoucher.Text, InStr(Trim(CboGiftVoucher.Text), "`") + 1)))
             End If
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) > 0 Then
-                Qur = Qur & " and isnull(CusCode,0)=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
+            If Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) > 0 Then
+                Qur = Qur & " and isnull(CusCode,0)=" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1)))
             End If
             If Val(Trim(Mid(CboStaff.Text, InStr(Trim(CboStaff.Text), "`") + 1))) > 0 Then
                 Qur = Qur & " and isnull(StaffCode,0)=" & Val(Trim(Mid(CboStaff.Text, InStr(Trim(CboStaff.Text), "`") + 1)))
@@ -396,6 +399,7 @@ L0:
         DS = New DataSet
         ' The table name includes the node id, matching the per-node naming of the report tables.
         DA.Fill(DS, "SKGiftVoucher" & Node_Id)
+        CN.Dispose()
         With Msf
             ' Clearing DataSource first makes the grid rebuild its columns from the new table.
             .DataSource = Nothing
@@ -523,11 +527,11 @@ L0:
         Dim RSCUS As SqlDataReader
         Dim Str As String
         If e.KeyCode = Keys.Enter Then
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) <= 0 Then
+            If InStr(Trim(CmbParty.Text), "`") = 0 OrElse Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) <= 0 Then
                 MsgBox("Invalid Customer")
                 Exit Sub
             End If
-            RSCUS = SKDATA("Select * from customer where CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " and isnull(de,'')<>'Y' and category='CUSTOMER'", MainCon)
+            RSCUS = SKDATA("Select * from customer where CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & " and isnull(de,'')<>'Y' and category='CUSTOMER'", MainCon)
             If RSCUS.Read Then
                 TxtCell.Text = Trim(RSCUS.Item("Cell") & "")
                 With LstAddress
@@ -585,8 +589,8 @@ L0:
     Private Sub CmbParty_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmbParty.SelectedIndexChanged
         Dim RSCUS As SqlDataReader
         Dim Str As String
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) > 0 Then
-            RSCUS = SKDATA("Select * from customer where CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " and isnull(de,'')<>'Y' and category='CUSTOMER'", MainCon)
+        If InStr(Trim(CmbParty.Text), "`") > 0 AndAlso Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) > 0 Then
+            RSCUS = SKDATA("Select * from customer where CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & " and isnull(de,'')<>'Y' and category='CUSTOMER'", MainCon)
             If RSCUS.Read Then
                 TxtCell.Text = Trim(RSCUS.Item("Cell") & "")
                 With LstAddress
@@ -786,6 +790,7 @@ L0:
         ' TranCon yet creates the table there.
         If SKCREATE(Qur, TranCon) = False Then
             MsgBox("Create Error, Kindly ReTry")
+            CN.Close()
             Exit Sub
         End If
 
@@ -840,6 +845,7 @@ L0:
             .Cols(16).Visible = False
             .Focus()
             .AutoSizeCols()
+            CN.Close()
             Dim TitleFont As Font = New Font("BebasNeue-Bold", 12, FontStyle.Bold)
             Dim TitleFont1 As Font = New Font("BebasNeue-Bold", 12, FontStyle.Regular)
             Dim TitleFont4 As Font = New Font("BebasNeue-Bold", 14, FontStyle.Bold)
@@ -1023,15 +1029,20 @@ L0:
             q.Filter = "(*.xls)|*.xls"
             If q.ShowDialog() = DialogResult.OK Then
                 f = q.FileName
-                q.Dispose()
             End If
+            q.Dispose()
             ' A cancelled dialog leaves f empty, and the export stops with a message.
             If Trim(f) = "" Then MsgBox("InValid File") : Exit Sub
             ' Fixed cells are included, so the header row goes into the file. The workbook is then
             ' opened in Excel through late-bound COM.
             Msf.SaveExcel(f, "VoucherReport", FileFlags.IncludeFixedCells)
 
-            Dim ap As Object = CreateObject("Excel.Application")
+            Dim ap As Object
+            Try
+                ap = CreateObject("Excel.Application")
+            Catch ex As Exception
+                ap = Nothing
+            End Try
             If ap Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This " _
                 & "operation requires MS Excel to be installed on this machine.", _
