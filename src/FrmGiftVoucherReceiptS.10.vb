@@ -28,6 +28,7 @@ Partial Public Class FrmGiftVoucherReceiptS
         Dim trnew As SqlClient.SqlTransaction
         Dim cmnew, cmview As SqlClient.SqlCommand
         Dim cn As New SqlClient.SqlConnection
+        Dim ErrText As String = Nothing
         ' Doubling single quotes keeps the name valid inside the SQL string literal.
         StrColumn = "cusname," : StrInsert = "'" & Replace(UCase(Trim(CmbParty.Text)), "'", "''") & "',"
         StrColumn = StrColumn & "cell," : StrInsert = StrInsert & "'" & Replace(UCase(Trim(TxtCellNo.Text)), "'", "''") & "',"
@@ -48,7 +49,7 @@ Partial Public Class FrmGiftVoucherReceiptS
         If cn1.Read Then
             ' A null or empty cuscode starts at 1; otherwise the next code is one more, so 124
             ' gives 125.
-            StrCuscode = IIf(cn1("cuscode") & "" = "", 1, cn1("cuscode") + 1)
+            StrCuscode = If(cn1("cuscode") & "" = "", 1, cn1("cuscode") + 1)
         End If
         If Not cn1.IsClosed Then cn1.Close()
         coname = New SqlClient.SqlConnection(MainStr)
@@ -83,10 +84,11 @@ Partial Public Class FrmGiftVoucherReceiptS
 0:
         ' Commits only when no error description is set; any recorded error rolls the transaction
         ' back.
-        If Trim(Err().Description) <> "" Then
-            MsgBox(Err().Description) : trnew.Rollback()
+        If ErrText IsNot Nothing Then
+            MsgBox(ErrText) : If trnew IsNot Nothing Then trnew.Rollback()
         Else
             trnew.Commit()
+            On Error GoTo 0
             ReturnText = StrCuscode
             SaveCustomer = True
             ' Appends the backtick and new code so the same parsing finds the code for the voucher
@@ -94,9 +96,12 @@ Partial Public Class FrmGiftVoucherReceiptS
             CmbParty.Text = Trim(CmbParty.Text) & "`" & Val(StrCuscode)
 
         End If
+        If coname IsNot Nothing Then coname.Close()
+        If cn IsNot Nothing Then cn.Close()
         Exit Function
 Err:
         MsgBox(Trim(Err.Description))
+        ErrText = Trim(Err.Description)
         Resume 0
     End Function
     ''' <summary>
@@ -105,10 +110,11 @@ Err:
     ''' </summary>
     Private Sub TxtRemarks_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles TxtRemarks.KeyDown
         If e.KeyCode = Keys.Enter Then
+            If Val(TxtEndNo.Text) < Val(TxtStartNo.Text) Then MsgBox("End No is less than Start No") : TxtEndNo.Focus() : Exit Sub
             ' The customer code is the number after the backtick in CmbParty.Text; "ABC`125" gives
             ' 125. With no backtick InStr returns 0, Mid starts at 1 and Val of a plain name is 0,
             ' which means a new customer.
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+            If InStr(Trim(CmbParty.Text), "`") = 0 OrElse Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) = 0 Then
                 If Trim(CmbParty.Text) = "" Then
                     MsgBox("Invalid Name") : Exit Sub
                 End If
@@ -133,17 +139,16 @@ Err:
             SNO = Val(TxtStartNo.Text)
             ENO = Val(TxtEndNo.Text)
             ' The range includes both ends: prefix "GV" with 101 to 103 checks GV101, GV102 and
-            ' GV103. Val(B) writes the number without leading zeros. If the end number is below
-            ' the start number, the loop runs zero times.
+            ' GV103. Val(B) writes the number without leading zeros.
             For B As Double = SNO To ENO
                 ' With ERefNo at 0 only vouchers not yet adjusted pass. Otherwise vouchers already
                 ' adjusted under this same ERefNo also pass.
                 If ERefNo = 0 Then
                     ' A voucher passes only if it is not deleted, has an issue date and belongs to
                     ' the parsed customer code.
-                    dr2 = SKDATA("Select * from GiftVoucher where CouponCode=" & VoucherCouponCodeCode & " and isnull(VoucherID,'')='" & Replace(Trim(TxtPrefix.Text), "'", "''") & Val(B) & "' and isnull(de,'')<>'Y' and isnull(AdjtDated,'')='' and isnull(IDate,'')<>'' and isnull(CusCode,0)=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
+                    dr2 = SKDATA("Select * from GiftVoucher where CouponCode=" & VoucherCouponCodeCode & " and isnull(VoucherID,'')='" & Replace(Trim(TxtPrefix.Text), "'", "''") & Val(B) & "' and isnull(de,'')<>'Y' and isnull(AdjtDated,'')='' and isnull(IDate,'')<>'' and isnull(CusCode,0)=" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))), MainCon)
                 Else
-                    dr2 = SKDATA("Select * from GiftVoucher where CouponCode=" & VoucherCouponCodeCode & " and isnull(VoucherID,'')='" & Replace(Trim(TxtPrefix.Text), "'", "''") & Val(B) & "' and isnull(de,'')<>'Y'  and isnull(IDate,'')<>'' and (isnull(AdjtDated,'')='' or isnull(AdjtRefNo,0)=" & Val(ERefNo) & ")  and isnull(CusCode,0)=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
+                    dr2 = SKDATA("Select * from GiftVoucher where CouponCode=" & VoucherCouponCodeCode & " and isnull(VoucherID,'')='" & Replace(Trim(TxtPrefix.Text), "'", "''") & Val(B) & "' and isnull(de,'')<>'Y'  and isnull(IDate,'')<>'' and (isnull(AdjtDated,'')='' or isnull(AdjtRefNo,0)=" & Val(ERefNo) & ")  and isnull(CusCode,0)=" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))), MainCon)
                 End If
                 If dr2.Read Then
 
@@ -203,7 +208,7 @@ Err:
                         If Not dr.Item("paramlong") Is DBNull.Value Then Code = dr("ParamLong")
                     End If
                     If InStr(Trim(CboBank.Text), "`") > 0 Then
-                        Code = InStr(Trim(CboBank.Text), "`")
+                        Code = Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1)))
                     End If
                     If Val(Code) = 0 Then
                         MsgBox("Please Fill ParamControl Set CREDIT CARD Account Code") : TxtBal.Focus() : Exit Sub
@@ -230,7 +235,7 @@ Err:
                         If Not dr.Item("paramlong") Is DBNull.Value Then Code = dr("ParamLong")
                     End If
                     If InStr(Trim(CboBank.Text), "`") > 0 Then
-                        Code = InStr(Trim(CboBank.Text), "`")
+                        Code = Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1)))
                     End If
                     If Val(Code) = 0 Then
                         MsgBox("Please Fill ParamControl Set BANK Account Code") : TxtBal.Focus() : Exit Sub
@@ -255,7 +260,7 @@ Err:
                         If Not dr.Item("paramlong") Is DBNull.Value Then Code = dr("ParamLong")
                     End If
                     If InStr(Trim(CboBank.Text), "`") > 0 Then
-                        Code = InStr(Trim(CboBank.Text), "`")
+                        Code = Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1)))
                     End If
                     If Val(Code) = 0 Then
                         MsgBox("Please Fill ParamControl Set BANK Account Code") : TxtBal.Focus() : Exit Sub
