@@ -53,7 +53,9 @@ Partial Public Class FrmGiftVoucherReceiptS
             End If
         End If
     End Sub
+    Private projectEmptyShown As Boolean
     Private Sub cboProject_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboProject.Enter
+        projectEmptyShown = False
         BackColorSk(sender, 1)
     End Sub
     ''' <summary>
@@ -63,7 +65,8 @@ Partial Public Class FrmGiftVoucherReceiptS
     Private Sub cboProject_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboProject.GotFocus
         If cboProject.Items.Count > 0 Then
             cboProject.Text = cboProject.Items(0)
-        Else
+        ElseIf Not projectEmptyShown Then
+            projectEmptyShown = True
             MsgBox("Project Name Empty")
         End If
         SendKeys.Send("{f4}")
@@ -96,7 +99,7 @@ Partial Public Class FrmGiftVoucherReceiptS
             ' fills items as "Name`Code". For example, "John`42" gives InStr 5, Mid from 6 gives
             ' "42", and Val gives 42. Text with no backtick makes InStr return 0, so Mid takes the
             ' whole text and Val of a name gives 0.
-            RSSFellowShip = conset.SKDATA("select *,(select Top 1 DealerSeal from " & conset.TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer D where cuscode=" & Val(Trim(Mid(CmbParty1.Text, InStr(Trim(CmbParty1.Text), "`") + 1))), conset.MainCon)
+            RSSFellowShip = conset.SKDATA("select *,(select Top 1 DealerSeal from " & conset.TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer D where cuscode=" & Val(Trim(Mid(CmbParty1.Text, InStr(CmbParty1.Text, "`") + 1))), conset.MainCon)
             R = 0
             Do While RSSFellowShip.Read
                 ' Clear removes both columns and items on every row, so if several rows came back,
@@ -190,6 +193,7 @@ Partial Public Class FrmGiftVoucherReceiptS
                 cboparty.Items.Add(IIf(Trim(CStr(MainForm.RSS("CusName") & "")) = "", "", Trim(CStr(MainForm.RSS("CusName") & "")) & "`" & IIf(MainForm.RSS("CusCode") & "" = "", "", MainForm.RSS("CusCode") & "")))
                 R = R + 1
             Loop
+            MainForm.RSS.Close()
             ' R counts the rows read. With at least one party, the first is preselected.
             If R > 0 Then
                 cboparty.Text = cboparty.Items(0)
