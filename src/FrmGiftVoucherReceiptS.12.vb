@@ -10,7 +10,7 @@ Partial Public Class FrmGiftVoucherReceiptS
             .Clear()
             ' The customer code is the number after the first backtick in the combo text, e.g.
             ' "John `125" gives 125. Val yields 0 for text that is not numeric.
-            DRTO = SKDATA("select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer D where cuscode=" & Val(Trim(Mid(CmbParty1.Text, InStr(Trim(CmbParty1.Text), "`") + 1))) & "", MainCon)
+            DRTO = SKDATA("select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer D where cuscode=" & Val(Trim(Mid(CmbParty1.Text, InStr(CmbParty1.Text, "`") + 1))) & "", MainCon)
             R = 0
             Do While DRTO.Read
                 ' Clearing inside the loop leaves only the last row read when several rows match.
