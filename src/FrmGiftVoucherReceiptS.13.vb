@@ -58,6 +58,7 @@ Partial Public Class FrmGiftVoucherReceiptS
         ' On a failed create the method stops here, and the grid keeps whatever it showed before.
         If SKCREATE(SSQL, TranCon) = False Then
             MsgBox("Create Error Kindly ReTry")
+            cn.Dispose()
             Exit Sub
         End If
 
@@ -132,6 +133,7 @@ Partial Public Class FrmGiftVoucherReceiptS
         adpsum = New SqlClient.SqlDataAdapter(SSQL, cn)
         ds = New DataSet
         adpsum.Fill(ds, "SKSuperOutView" & Node_Id)
+        cn.Dispose()
         With MsfView
             ' With no fixed columns, Cols(n) is the nth query column counting from zero, which the
             ' indexes below rely on.
