@@ -10,7 +10,7 @@ Partial Public Class FrmGiftVoucherReceiptS
         If e.KeyCode = Keys.Enter Then
             ' Other account entries have the form "Name`Code". A non-zero amount in TxtOthers is
             ' rejected unless the part after the backtick gives a non-zero number.
-            If Not Val(TxtOthers.Text) = 0 And Val(Trim(Mid(CboOthers.Text, InStr(Trim(CboOthers.Text), "`") + 1))) = 0 Then MsgBox("Invlid Other A/C Name") : Exit Sub
+            If Not Val(TxtOthers.Text) = 0 And Val(Trim(Mid(CboOthers.Text, InStr(CboOthers.Text, "`") + 1))) = 0 Then MsgBox("Invlid Other A/C Name") : Exit Sub
             TxtTDS.Focus()
 
         ElseIf e.KeyCode = Keys.F1 Then
@@ -31,6 +31,7 @@ Partial Public Class FrmGiftVoucherReceiptS
                     .Items.Add(IIf(Trim(MainForm.RSS!CusName & "") = "", "", Trim(MainForm.RSS!CusName & "") & "`" & IIf(MainForm.RSS!CusCode & "" = "", "", MainForm.RSS!CusCode & "")))
                     R = R + 1
                 Loop
+                MainForm.RSS.Close()
                 ' R counts every row read, including blank-name items, so an empty message appears
                 ' only when the query returns no rows.
                 If R > 0 Then .Text = .Items(0) : .Focus() Else MsgBox("Account Name Empty")
@@ -103,8 +104,8 @@ Partial Public Class FrmGiftVoucherReceiptS
                 Sfd.Filter = "(*.xls)|*.xls"
                 If Sfd.ShowDialog = Windows.Forms.DialogResult.OK Then
                     Fname = Sfd.FileName
-                    Sfd.Dispose()
                 End If
+                Sfd.Dispose()
                 ' A cancelled dialog leaves Fname empty and stops here, before anything is
                 ' written.
                 If Trim(Fname) = "" Then MsgBox("InValid File") : Exit Sub
@@ -112,7 +113,11 @@ Partial Public Class FrmGiftVoucherReceiptS
                 Dim app As Object
                 ' Excel is bound late, so the project needs no Excel reference. The file is
                 ' already saved before this point, even if Excel cannot be started.
-                app = CreateObject("Excel.Application")
+                Try
+                    app = CreateObject("Excel.Application")
+                Catch ex As Exception
+                    app = Nothing
+                End Try
                 If app Is Nothing Then
                     MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                     Exit Sub
@@ -186,6 +191,7 @@ Partial Public Class FrmGiftVoucherReceiptS
             rs = New DataSet
             ' The table name carries Node_Id. The same name must be used when binding below.
             Adapt.Fill(rs, "SKSuperOutParty" & Node_Id)
+            MyCon.Dispose()
             With .ColumnHeadersDefaultCellStyle
                 .Alignment = DataGridViewContentAlignment.TopLeft
                 .Font = New Font(.Font.FontFamily, 10, .Font.Style Or FontStyle.Bold, GraphicsUnit.Point)
