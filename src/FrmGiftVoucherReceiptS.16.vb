@@ -25,8 +25,8 @@ Partial Public Class FrmGiftVoucherReceiptS
             SFD.Filter = "(*.xls)|*.xls"
             If SFD.ShowDialog() = DialogResult.OK Then
                 FilePath = SFD.FileName
-                SFD.Dispose()
             End If
+            SFD.Dispose()
             ' FilePath stays empty when the dialog is cancelled, so this also ends a cancelled
             ' export.
             If Trim(FilePath) = "" Then
@@ -36,7 +36,12 @@ Partial Public Class FrmGiftVoucherReceiptS
             ' IncludeFixedCells writes the header row along with the data.
             MsfView.SaveExcel(FilePath, "VoucherReceiptReport", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
 
-            Dim xlApp As Object = CreateObject("Excel.Application", "")
+            Dim xlApp As Object = Nothing
+            Try
+                xlApp = CreateObject("Excel.Application", "")
+            Catch ex As Exception
+                xlApp = Nothing
+            End Try
             If xlApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical) : Exit Sub
             End If
@@ -66,8 +71,10 @@ Partial Public Class FrmGiftVoucherReceiptS
 
                 Rs = SKDATA(SqlStr, MainCon)
                 If Rs.Read Then
+                    Rs.Close()
                     MsgBox("Not Allow Delete.Because This Transaction Already Audited") : Exit Sub
                 End If
+                Rs.Close()
 
                 If MsgBox("Confirm Delete", MsgBoxStyle.YesNo, "T.Ramesh") = MsgBoxResult.Yes Then
                     Dim Bok As Boolean = False, ResSt As String = ""
