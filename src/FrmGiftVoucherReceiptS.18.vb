@@ -157,6 +157,7 @@ Partial Public Class FrmGiftVoucherReceiptS
             End If
         End If
 lst:
+        rs.Close()
 
 
         ' Each copy starts 84 units down and 40 across. The second copy is drawn 28 lines of 20
@@ -213,6 +214,7 @@ lst:
             MobNo = Trim(dumstr(6))
             SubScrb = Trim(rs!EmployeeNo & "")
         End If
+        rs.Close()
 
         LinSp = LinSp + 2
         dumstr(6) = "Received with thanks from "
@@ -313,17 +315,26 @@ lst:
             e.Graphics.DrawString(dumstr(6), pR11, Brushes.Black, rec, pm)
             rec = New RectangleF(xcordSt + 5 + 10 + 0, ((LinSp + 28) * 20) + (ycordSt - 8), 500, 80)
             e.Graphics.DrawString(dumstr(6), pR11, Brushes.Black, rec, pm)
+            rs.Close()
         Else
             ' No MemberTrans row for these keys means nothing beyond the header lines is drawn.
             MsgBox("Invalid Entry")
             rs.Close()
             FileClose(1)
+            DisposeAll(pm, pf, padd, myPen, pRpt6, pRpt6B, pRpt8, pRpt8B, pRpt9, pRpt9B, pR10, pR10B, pR11, pR11B, pR12, pR12B, pR14, pR14B, TmRom16B, pR10Nor, blackBrush, pR20B)
             Exit Sub
         End If
 
 
         ' The receipt always fits on a single page.
         e.HasMorePages = False
+        DisposeAll(pm, pf, padd, myPen, pRpt6, pRpt6B, pRpt8, pRpt8B, pRpt9, pRpt9B, pR10, pR10B, pR11, pR11B, pR12, pR12B, pR14, pR14B, TmRom16B, pR10Nor, blackBrush, pR20B)
+    End Sub
+
+    Private Sub DisposeAll(ParamArray items() As IDisposable)
+        For Each item As IDisposable In items
+            If item IsNot Nothing Then item.Dispose()
+        Next
     End Sub
 
     Private Sub TxtSubNo_TextChanged(sender As Object, e As EventArgs) Handles TxtSubNo.TextChanged
