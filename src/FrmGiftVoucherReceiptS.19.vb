@@ -72,6 +72,7 @@ Partial Public Class FrmGiftVoucherReceiptS
             Dim CusName As String = ""
             Dim FNo As Double = Val(TxtStartNo.Text)
             Dim LNo As Double = Val(TxtEndNo.Text)
+            If LNo < FNo Then MsgBox("End No is less than Start No") : TxtEndNo.Focus() : Exit Sub
             Dim i As Double
             ' Each number from start to end inclusive is checked. The first voucher that is
             ' missing, already used or issued to a different customer stops the whole fill-in.
@@ -86,7 +87,7 @@ Partial Public Class FrmGiftVoucherReceiptS
                     ' also passes. It must also belong to the customer whose code follows the
                     ' backtick in CmbParty.
                     GRe = SKDATA("Select (Select Top 1 CusName from Customer where CusCode=D.CusCode) CusName,* from GiftVoucher D where CouponCode=" & CouponCode & " and isnull(VoucherID,'')='" & Replace(Trim(TxtPrefix.Text), "'", "''") & "" & Val(i) & "' and isnull(de,'')<>'Y'  and isnull(IDate,'')<>'' and (isnull(AdjtDated,'')='' or isnull(AdjtRefNo,0)=" & Val(ERefNo) & ") " & _
-                     " and isnull(CusCode,0)=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & "", conset.MainCon)
+                     " and isnull(CusCode,0)=" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & "", conset.MainCon)
                 End If
                 If GRe.Read Then
                     ' A customer code of 0 means no customer has been seen yet, so the first
