@@ -24,8 +24,8 @@ Partial Public Class FrmGiftVoucherReceiptS
         ' Party text is "name`code". Only the part after the backtick is read as a number. With no
         ' backtick, InStr gives 0 and the whole text goes to Val, which gives 0 for a plain name,
         ' so the entry is rejected.
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then MsgBox("Invalid Party Name") : Exit Sub
-        If Not Val(TxtOthers.Text) = 0.0 And Val(Trim(Mid(CboOthers.Text, InStr(Trim(CboOthers.Text), "`") + 1))) = 0 Then MsgBox("Invlid Other A/C Name") : Exit Sub
+        If InStr(Trim(CmbParty.Text), "`") = 0 OrElse Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) = 0 Then MsgBox("Invalid Party Name") : Exit Sub
+        If Not Val(TxtOthers.Text) = 0.0 And Val(Trim(Mid(CboOthers.Text, InStr(CboOthers.Text, "`") + 1))) = 0 Then MsgBox("Invlid Other A/C Name") : Exit Sub
 
         If DtpTranDate.Value > MainForm.DtpServerDate.Value Then MsgBox("Not Accept Future Date ") : Exit Sub
         Dvoucher = 0
@@ -116,11 +116,10 @@ TranStart:
             ' outside it.
             TRANS = TranCon.BeginTransaction()
             Tran = 1
-            ' The command's connection is closed if it is already open, so the Open below does not
-            ' fail when the connection is reused on a retry.
-            If TCmd.Connection.State Then TCmd.Connection.Close()
-            TCmd = New SqlClient.SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
-            TCmd.Connection.Open()
+            TCmd = New SqlClient.SqlCommand("Update Bcontrol set Lok='Y' where isnull(Lok,'')<>'Y'", TranCon)
+            TCmd.Transaction = TRANS
+            If TCmd.ExecuteNonQuery() = 0 Then TRANS.Rollback() : Tran = 0 : GoTo hReTry
+            TCmd.CommandText = "Select * from " & TRANDB & ".Dbo.BControl"
             TCmd.ExecuteNonQuery()
             MainForm.RSS = TCmd.ExecuteReader
             ChkRecNo = 1
@@ -175,7 +174,7 @@ TranStart:
                 End If
                 If RS1.IsClosed = False Then RS1.Close()
                 ' Sets the lock that other saves poll for. It is cleared at the end of the
-                ' transaction and is never set in edit mode.
+                ' transaction.
                 MainForm.StrSqlT.CommandText = "Update Bcontrol set Lok='Y',RefNo=" & CashRefF0nt : MainForm.StrSqlT.ExecuteNonQuery()
                 ' A manual receipt number replaces the computed one and is also written back as
                 ' the new BillNo.
@@ -222,7 +221,7 @@ TranStart:
                 MainForm.StrSqlT.Parameters.AddWithValue("@YearControl", TxtYearCont)
                 MainForm.StrSqlT.Parameters.AddWithValue("@BillNo", Struniquebillno)
                 MainForm.StrSqlT.Parameters.AddWithValue("@NodeId", Node_Id)
-                StrColumn = "CusCode," : StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
+                StrColumn = "CusCode," : StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1)))
                 StrColumn = StrColumn & "RDate," : StrInsert = StrInsert & ",'" & Format(Me.DtpTranDate.Value, "dd/MMM/yyyy") & "',"
                 StrColumn = StrColumn & "BillNo," : StrInsert = StrInsert & "@BillNo,"
                 StrColumn = StrColumn & "BType," : StrInsert = StrInsert & "'VREC',"
@@ -244,7 +243,7 @@ TranStart:
                 StrColumn = StrColumn & "AgainstCusCode," : StrInsert = StrInsert & Val(Trim(LstAdd.Items(0).SubItems(1).Text)) & ","
                 If Not Trim(LstAdd.Items(0).SubItems(7).Text) = "" Then StrColumn = StrColumn & "ChqNo," : StrInsert = StrInsert & "'" & Replace(Trim(LstAdd.Items(0).SubItems(7).Text), "'", "''") & "',"
                 If Not Trim(LstAdd.Items(0).SubItems(8).Text) = "" Then StrColumn = StrColumn & "ChqDate," : StrInsert = StrInsert & "'" & Replace(Trim(LstAdd.Items(0).SubItems(8).Text), "'", "''") & "',"
-                StrColumn = StrColumn & "TCusCode," : StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrColumn = StrColumn & "TCusCode," : StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & ","
                 StrColumn = StrColumn & "RefNo," : StrInsert = StrInsert & CashRefF0nt & ","
                 StrColumn = StrColumn & "RecIssNo," : StrInsert = StrInsert & ChkRecNo & ","
                 StrColumn = StrColumn & "YearControl," : StrInsert = StrInsert & "@YearControl,"
@@ -273,12 +272,12 @@ TranStart:
                 MainForm.StrSqlT.CommandText = "insert into VoucherTrans(" & StrColumn & ") values (" & StrInsert & ")" : MainForm.StrSqlT.ExecuteNonQuery()
 
                 ' Here only vouchers with no staff code are marked.
-                MainForm.StrSqlT.CommandText = "UpDate " & MAINDB & ".Dbo.GiftVoucher Set Transfered='',CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ",Adjt='Y',AdjtRefNo=" & CashRefF0nt & ",AdjtRecIssNo=" & ChkRecNo & ",AdjtDated='" & Format(Me.DtpTranDate.Value, "dd/MMM/yyyy") & "',AdjtYearControl=@YearControl,AdjtBranch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & ",AdjtBillNo=@BillNo where CouponCode=" & VouchID & " and isnull(VoucherID,'')='" & Replace(Trim(TxtPrefix.Text), "'", "''") & Val(IntVno) & "' and isnull(de,'')<>'Y' and isnull(StaffCode,0)=0 "
+                MainForm.StrSqlT.CommandText = "UpDate " & MAINDB & ".Dbo.GiftVoucher Set Transfered='',CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & ",Adjt='Y',AdjtRefNo=" & CashRefF0nt & ",AdjtRecIssNo=" & ChkRecNo & ",AdjtDated='" & Format(Me.DtpTranDate.Value, "dd/MMM/yyyy") & "',AdjtYearControl=@YearControl,AdjtBranch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & ",AdjtBillNo=@BillNo where CouponCode=" & VouchID & " and isnull(VoucherID,'')='" & Replace(Trim(TxtPrefix.Text), "'", "''") & Val(IntVno) & "' and isnull(de,'')<>'Y' and isnull(StaffCode,0)=0 "
                 MainForm.StrSqlT.ExecuteNonQuery()
 
                 ' This marks every non-deleted voucher with this ID whatever its StaffCode, and
                 ' also sets AdjtFlag from the first list row.
-                MainForm.StrSqlT.CommandText = "UpDate " & MAINDB & ".Dbo.GiftVoucher Set Transfered='',AdjtFlag='" & Replace(Trim(LstAdd.Items(0).SubItems(3).Text), "'", "''") & "',CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ",Adjt='Y',AdjtRefNo=" & CashRefF0nt & ",AdjtRecIssNo=" & ChkRecNo & ",AdjtDated='" & Format(Me.DtpTranDate.Value, "dd/MMM/yyyy") & "',AdjtYearControl=@YearControl,AdjtBranch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & ",AdjtBillNo=@BillNo where CouponCode=" & VouchID & " and isnull(VoucherID,'')='" & Replace(Trim(TxtPrefix.Text), "'", "''") & Val(IntVno) & "' and isnull(de,'')<>'Y' "
+                MainForm.StrSqlT.CommandText = "UpDate " & MAINDB & ".Dbo.GiftVoucher Set Transfered='',AdjtFlag='" & Replace(Trim(LstAdd.Items(0).SubItems(3).Text), "'", "''") & "',CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & ",Adjt='Y',AdjtRefNo=" & CashRefF0nt & ",AdjtRecIssNo=" & ChkRecNo & ",AdjtDated='" & Format(Me.DtpTranDate.Value, "dd/MMM/yyyy") & "',AdjtYearControl=@YearControl,AdjtBranch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & ",AdjtBillNo=@BillNo where CouponCode=" & VouchID & " and isnull(VoucherID,'')='" & Replace(Trim(TxtPrefix.Text), "'", "''") & Val(IntVno) & "' and isnull(de,'')<>'Y' "
                 MainForm.StrSqlT.ExecuteNonQuery()
             Next
             MainForm.StrSqlT.Parameters.Clear()
@@ -291,14 +290,17 @@ TranStart:
 L1:
             If Trim(Err.Description) = "" Then GoTo L2
             If MsgBox(Err.Description & "Are You Continue", MsgBoxStyle.YesNo) = vbYes Then
+                If Tran = 1 Then TRANS.Rollback()
                 Err.Description = ""
-                GoTo ReSave
+                Resume ReSave
             Else
-                Err.Description = "" : TRANS.Rollback() : Exit Sub
+                Err.Description = "" : If Tran = 1 Then TRANS.Rollback()
+                Exit Sub
             End If
 L2:
 
             TRANS.Commit()
+            On Error GoTo L3
             MsgBox("ReceiptNo : " & ChkRecNo, MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "S.Solsatro")
             '''''to print
             Const FileNumPv As Integer = 1
@@ -313,6 +315,8 @@ L2:
             PrintLine(FileNumPv, "BillDate" & Space(4) & ":" & Format(DtpTranDate.Value, "dd/MMM/yyyy"))
 
             FileClose(FileNumPv)
+L3:
+            If Trim(Err.Description) <> "" Then MsgBox(Err.Description) : Err.Description = ""
             '''''to print end
 
             Call cls()
