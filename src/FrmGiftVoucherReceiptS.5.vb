@@ -10,7 +10,7 @@ Partial Public Class FrmGiftVoucherReceiptS
 	End Sub
 	
 	Private Sub RecPrint()
-		SKPrintDialog.ShowDialog()
+		If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
 		' Only the printer name is copied onto SKPrint here.
 		SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
 		' Set after the dialog closes, so one copy prints whatever count the user chose.
