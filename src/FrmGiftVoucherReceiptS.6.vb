@@ -48,6 +48,7 @@ Partial Public Class FrmGiftVoucherReceiptS
         Loop
         FileClose(1)
         FileOpen(1, SKCurDir & "\SupSales.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
+        Try
         COM = Trim(conset.COM)
         ' The name is centred in 22 columns, so a 10-character name gets 6 leading spaces. Names
         ' over 20 characters print unpadded.
@@ -153,6 +154,7 @@ Partial Public Class FrmGiftVoucherReceiptS
                 CasFlag = "CASH"
             End If
         End If
+        MYDATA.Close()
 
 
         COM = "Receipt"
@@ -283,6 +285,10 @@ Partial Public Class FrmGiftVoucherReceiptS
         PrintLine(1, " ")
         PrintLine(1, Chr(27) & "i")
         FileClose(1)
+        Catch
+            FileClose(1)
+            Throw
+        End Try
         ' The batch file is written only when it does not exist yet. An existing file is reused
         ' unchanged, so edits to these lines do not reach it.
         If Dir(SKCurDir & "\SupSalPrint.Bat", FileAttribute.Normal) = "" Then
