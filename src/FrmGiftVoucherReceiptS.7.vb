@@ -239,6 +239,7 @@ Partial Public Class FrmGiftVoucherReceiptS
             BillNo = ""
             PrintLine(1, ark(0) & ark(1) & ark(2) & ark(3))
         Loop
+        Cmd.Close()
         BillNo = "----------------------------------------------"
         PrintLine(1, BillNo)
         ark(0) = LSet("", 5)
