@@ -66,6 +66,7 @@ Partial Public Class FrmGiftVoucherReceiptS
         FileClose(1)
 
         FileOpen(1, SKCurDir & "\SupSales.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
+        Try
         Printstr = Trim(COM)
         ' The heading sits between escape sequences and is centred over 18 columns, not 46.
         ' Division binds first, so a 10-character name gives 18 - 5 = 13 spaces. A name longer
@@ -350,6 +351,7 @@ Partial Public Class FrmGiftVoucherReceiptS
         Do While Rs.Read = True
             TotAmount = Val(TotAmount) + Val(Rs!Amount & "")
         Loop
+        Rs.Close()
 
         If Val(TotAmount) <> 0 Then
             PrintLine(1, "")
@@ -372,6 +374,10 @@ Partial Public Class FrmGiftVoucherReceiptS
         PrintLine(1, ".")
         PrintLine(1, Chr(27) & Chr(105))
         FileClose(1)
+        Catch ex As Exception
+            FileClose(1)
+            Throw
+        End Try
         ' The batch file is written only when absent, so an existing one is reused unchanged even
         ' if SKCurDir differs.
         If Dir(SKCurDir & "\SupSalPrint.Bat") = "" Then
