@@ -14,6 +14,7 @@ Partial Public Class FrmGiftVoucherReturnS
         Dim STR As String = ""
         CN.ConnectionString = TranStr
         CN.Open()
+        Try
 
         ' This runs first because the SELECT ... INTO below creates the table SKVOUOV plus the
         ' trimmed Node_Id, and that statement fails if a table of that name still exists. The
@@ -390,6 +391,9 @@ Partial Public Class FrmGiftVoucherReturnS
                 End If
             Next
         End With
+        Finally
+            CN.Close()
+        End Try
     End Sub
 
 
