@@ -17,7 +17,7 @@ Partial Public Class FrmGiftVoucherReturnS
             ' Account entries have the form "Name`Code". A nonzero amount needs a nonzero code
             ' after the backtick, e.g. "CASH`1203" gives 1203. Text with no backtick is read from
             ' its first character, so a plain name gives 0 and is rejected.
-            If Val(TxtOthers.Text) <> 0 And Val(Trim(Mid(CboOthers.Text, InStr(Trim(CboOthers.Text), "`") + 1))) = 0 Then
+            If Val(TxtOthers.Text) <> 0 And Val(Trim(Mid(CboOthers.Text, InStr(CboOthers.Text, "`") + 1))) = 0 Then
                 MsgBox("Invlid Other A/C Name")
                 Exit Sub
             End If
@@ -38,6 +38,7 @@ Partial Public Class FrmGiftVoucherReturnS
                     .Items.Add(IIf(Trim(MainForm.RSS("CusName") & "") = "", "", Trim(MainForm.RSS("CusName") & "") & "`" & IIf(MainForm.RSS("CusCode") & "" = "", "", MainForm.RSS("CusCode") & "")))
                     R += 1
                 Loop
+                MainForm.RSS.Close()
                 ' R counts the rows read. The first account is preselected only when at least one
                 ' was found.
                 If R > 0 Then
@@ -106,8 +107,8 @@ Partial Public Class FrmGiftVoucherReturnS
 
                 If fileDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
                     FilePath = fileDialog.FileName
-                    fileDialog.Dispose()
                 End If
+                fileDialog.Dispose()
 
                 ' A cancelled dialog leaves the path empty, so nothing is saved.
                 If Trim(FilePath) = "" Then MsgBox("InValid File") : Exit Sub
@@ -116,7 +117,11 @@ Partial Public Class FrmGiftVoucherReturnS
                 .SaveExcel(FilePath, "COLLETORSABSTRUCTREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
 
                 Dim objApp As Object
-                objApp = CreateObject("Excel.Application")
+                Try
+                    objApp = CreateObject("Excel.Application")
+                Catch ex As Exception
+                    objApp = Nothing
+                End Try
 
                 ' If objApp is empty then Excel is not installed on the machine
                 If objApp Is Nothing Then
@@ -391,14 +396,18 @@ Partial Public Class FrmGiftVoucherReturnS
             fileDialog.Filter = "(*.xls)|*.xls"
             If fileDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 FilePath = fileDialog.FileName
-                fileDialog.Dispose()
             End If
+            fileDialog.Dispose()
 
             If Trim(FilePath) = "" Then MsgBox("InValid File") : Exit Sub
             MsfView.SaveExcel(FilePath, "VoucherReturnReport", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
 
             Dim objApp As Object
-            objApp = CreateObject("Excel.Application")
+            Try
+                objApp = CreateObject("Excel.Application")
+            Catch ex As Exception
+                objApp = Nothing
+            End Try
 
             ' If objApp is empty then Excel is not installed on the machine
             If objApp Is Nothing Then
