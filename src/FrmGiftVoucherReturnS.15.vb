@@ -153,6 +153,7 @@ Partial Class FrmGiftVoucherReturnS
             End If
         End If
 AA:
+        Dr1.Close()
         FrontLeftWidth = 40
         FrontHead = 84
         Dim FntCopy As New Font("Times New Roman", 20, FontStyle.Bold)
@@ -204,6 +205,7 @@ AA:
             vMobile = Trim(vSupNo)
             vEmployeeNo = Trim(Dr2.Item("EmployeeNo") & "")
         End If
+        Dr2.Close()
         vPNo = vPNo + 2
         vSupNo = "Received with thanks from "
         RectF = New RectangleF(FrontLeftWidth + 5 + 10, vPNo * 20 + FrontHead, 740, 40)
@@ -319,10 +321,19 @@ AA:
             MsgBox("Invalid Entry")
             Dr1.Close()
             FileClose(1)
+            DisposeAll(myPen, gBrush, Fnt8, Fnt8B, Fnt9, Fnt9B, Fnt10, Fnt10B, Fnt11, Fnt11B, Fnt12, Fnt12B, Fnt14, Fnt14B, Fnt16, Fnt16B, FntTx6, FLucidaConsoleB10, FntCopy)
             Exit Sub
         End If
+        Dr1.Close()
+        DisposeAll(myPen, gBrush, Fnt8, Fnt8B, Fnt9, Fnt9B, Fnt10, Fnt10B, Fnt11, Fnt11B, Fnt12, Fnt12B, Fnt14, Fnt14B, Fnt16, Fnt16B, FntTx6, FLucidaConsoleB10, FntCopy)
         ' The receipt always fits on a single page.
         e.HasMorePages = False
+    End Sub
+
+    Private Sub DisposeAll(ByVal ParamArray items() As IDisposable)
+        For Each item As IDisposable In items
+            If item IsNot Nothing Then item.Dispose()
+        Next
     End Sub
 
     Private Sub TxtSubNo_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtSubNo.TextChanged
