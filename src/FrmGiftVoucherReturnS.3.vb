@@ -81,9 +81,9 @@ Partial Public Class FrmGiftVoucherReturnS
             ' which is 0 if DefaultBranch is not numeric.
             CboBranch = FillComboBox1(CboBranch, "Select Branch Name,BranchCode Code from Branch where isnull(active,'')<>'N' and BranchCode in(" & IIf(Trim(SKPARAMCONTROL("MULTYBRANCHCODE", "ParamText")) = "", Val(DefaultBranch), Trim(SKPARAMCONTROL("MULTYBRANCHCODE", "ParamText"))) & ") ", MainCon, "", 1)
         Else
-            ' In SQL Server, "=" against a subquery fails if more than one active cash counter row
-            ' matches this node.
-            CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id='" & Replace(Trim(Node_Id), "'", "''") & "' and isnull(active,'')<>'N')", MainCon, "")
+            ' IN against the subquery still matches when more than one active cash counter row
+            ' belongs to this node.
+            CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode in (select branchcode from cashcounter where node_id='" & Replace(Trim(Node_Id), "'", "''") & "' and isnull(active,'')<>'N')", MainCon, "")
         End If
 
         ' Quotes in Node_Id are doubled so they stay inside the string literal.
@@ -193,14 +193,14 @@ Partial Public Class FrmGiftVoucherReturnS
         DataAll.DataSource = Nothing
         DataAll.Refresh()
 
-        Dim ToolTip2 As New ToolTip()
+        Static ToolTip2 As New ToolTip()
         ToolTip2.SetToolTip(Me.CboCashCounter, "Cash Counter Name")
 
         If UCase(Trim(compcode)) = "SRR95" Or Trim(UCase(compcode)) = "SRR96" Or Trim(UCase(compcode)) = "SRR97" Or Trim(UCase(compcode)) = "SRRAJ" Or _
             Trim(UCase(compcode)) = "SRRAS" Or Trim(UCase(compcode)) = "SRR99" Or Trim(UCase(compcode)) = "SRRAA" Or Trim(UCase(compcode)) = "SRR09" Or Trim(UCase(compcode)) = "SRR15" Or Trim(UCase(compcode)) = "SRR20" Or Trim(UCase(compcode)) = "SRR21" Or Trim(UCase(compcode)) = "SRR22" Or Trim(UCase(compcode)) = "SRR23" Or Trim(UCase(compcode)) = "SRR72" Or Trim(UCase(compcode)) = "SRRAT" Or Trim(UCase(compcode)) = "SRR18" Then
             CboBranch = FillComboBox1(CboBranch, "Select Branch Name,BranchCode Code from Branch where isnull(active,'')<>'N' and BranchCode in(" & IIf(Trim(SKPARAMCONTROL("MULTYBRANCHCODE", "ParamText")) = "", Val(DefaultBranch), Trim(SKPARAMCONTROL("MULTYBRANCHCODE", "ParamText"))) & ") ", MainCon, "", 1)
         Else
-            CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id='" & Replace(Trim(Node_Id), "'", "''") & "' and isnull(active,'')<>'N')", MainCon, "")
+            CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode in (select branchcode from cashcounter where node_id='" & Replace(Trim(Node_Id), "'", "''") & "' and isnull(active,'')<>'N')", MainCon, "")
         End If
 
         Dim CmdStr As String = ""
