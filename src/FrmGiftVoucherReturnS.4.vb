@@ -38,12 +38,12 @@ Partial Public Class FrmGiftVoucherReturnS
             Exit Sub
         End If
 
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+        If InStr(Trim(CmbParty.Text), "`") = 0 OrElse Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) = 0 Then
             MsgBox("Invalid Party Name")
             Exit Sub
         End If
 
-        If Val(TxtOthers.Text) <> 0 And Val(Trim(Mid(CboOthers.Text, InStr(Trim(CboOthers.Text), "`") + 1))) = 0 Then
+        If Val(TxtOthers.Text) <> 0 And Val(Trim(Mid(CboOthers.Text, InStr(CboOthers.Text, "`") + 1))) = 0 Then
             MsgBox("Invlid Other A/C Name")
             Exit Sub
         End If
@@ -188,9 +188,10 @@ TODAYR1:
             TRANS = TranCon.BeginTransaction
             aa = 1
 
-            If CMD.Connection.State <> ConnectionState.Closed Then CMD.Connection.Close()
-            CMD = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
-            CMD.Connection.Open()
+            CMD = New SqlCommand("Update Bcontrol set Lok='Y' where isnull(Lok,'')<>'Y'", TranCon)
+            CMD.Transaction = TRANS
+            If CMD.ExecuteNonQuery() = 0 Then TRANS.Rollback() : GoTo TODAYR1
+            CMD.CommandText = "Select * from " & TRANDB & ".Dbo.BControl"
             CMD.ExecuteNonQuery()
             MainForm.RSS = CMD.ExecuteReader
             FestivalRecNo = 1
@@ -310,7 +311,7 @@ TODAYR1:
             End If
             For sno = Val(TxtStartNo.Text) To Val(TxtEndNo.Text)
                 StrColumn = "CusCode,"
-                StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
+                StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1)))
                 StrColumn = StrColumn & "RDate,"
                 StrInsert = StrInsert & ",'" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "',"
                 StrColumn = StrColumn & "BillNo,"
@@ -344,7 +345,7 @@ TODAYR1:
                 StrInsert = StrInsert & "" & 0 & ","
 
                 StrColumn = StrColumn & "TCusCode,"
-                StrInsert = StrInsert & "" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrInsert = StrInsert & "" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & ","
 
                 StrColumn = StrColumn & "RefNo,"
                 StrInsert = StrInsert & "" & FestivalNoNew & ","
@@ -420,13 +421,15 @@ L1:
             If Trim(Err.Description) <> "" Then
                 If MsgBox(Err.Description & "Are You Continue", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                     Err.Description = ""
-                    GoTo L
+                    If Not TRANS Is Nothing AndAlso Not TRANS.Connection Is Nothing Then TRANS.Rollback()
+                    Resume L
                 Else
                     Err.Description = ""
                 End If
-                TRANS.Rollback()
+                If Not TRANS Is Nothing AndAlso Not TRANS.Connection Is Nothing Then TRANS.Rollback()
             Else
                 TRANS.Commit()
+                On Error Resume Next
                 MsgBox("ReturnNo : " & FestivalRecNo, MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "S.Solsatro")
                 FileOpen(1, SKCurDir & "\SupSalPrint.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
                 PrintLine(1, "RefNo" & Space(7) & ":" & Val(FestivalNoNew))
@@ -435,6 +438,7 @@ L1:
                 PrintLine(1, "YearControl" & Space(1) & ":" & Trim(yearcontrol))
                 PrintLine(1, "BillDate" & Space(4) & ":" & Format(DtpTranDate.Value, "dd/MMM/yyyy"))
                 FileClose(1)
+                On Error GoTo 0
                 cls()
                 CmdAdd_Click(CmdAdd, SKClick)
             End If
