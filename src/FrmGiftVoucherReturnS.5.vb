@@ -64,6 +64,12 @@ Partial Public Class FrmGiftVoucherReturnS
         End If
 
 
+        ' CDbl throws on blank or non-numeric text, which stops the save before the recordset is
+        ' opened or anything is written.
+        Dim TotalAmt As Double = CDbl(TxtTotalAmount.Text)
+        Dim TotalQtyVal As Double = CDbl(TxtTotalQty.Text)
+        Dim RecAmt As Double = CDbl(TxtReceivedAmount.Text)
+
         RsTrans = New ADODB.Recordset
         ' Receipt number plus financial year identify one return; doubled quotes keep a quote in
         ' the text from ending the SQL string.
@@ -82,11 +88,9 @@ Partial Public Class FrmGiftVoucherReturnS
         RsTrans.Fields("TransDate").Value = Format(VDate, "MM/dd/yyyy")
         RsTrans.Fields("Accode").Value = Trim(LblLedCode.Text)
         RsTrans.Fields("Name").Value = Trim(TxtLedName.Text)
-        ' CDbl throws on blank or non-numeric text, which stops the save before Update writes
-        ' anything.
-        RsTrans.Fields("Amount").Value = CDbl(TxtTotalAmount.Text)
-        RsTrans.Fields("TotalQty").Value = CDbl(TxtTotalQty.Text)
-        RsTrans.Fields("AmtRec").Value = CDbl(TxtReceivedAmount.Text)
+        RsTrans.Fields("Amount").Value = TotalAmt
+        RsTrans.Fields("TotalQty").Value = TotalQtyVal
+        RsTrans.Fields("AmtRec").Value = RecAmt
 
         RsTrans.Fields("ENTFROM").Value = CmbCompany.Text
         RsTrans.Fields("EDATE").Value = Format(EDate, "MM/dd/yyyy")
@@ -139,6 +143,7 @@ Partial Public Class FrmGiftVoucherReturnS
             RsTrans.Fields("AuditFlag").Value = "0"
             RsTrans.Update()
         Else
+            RsTrans.Close()
             Exit Sub
         End If
         RsTrans.Close()
@@ -150,7 +155,7 @@ Partial Public Class FrmGiftVoucherReturnS
     Private Sub RecPrint()
 
 
-        SKPrintDialog.ShowDialog()
+        If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
         ' Always one copy, whatever count was picked in the dialog.
         SKPrint.PrinterSettings.Copies = 1
