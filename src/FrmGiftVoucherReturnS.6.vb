@@ -239,6 +239,7 @@ Partial Public Class FrmGiftVoucherReturnS
             ssmain = ""
             PrintLine(1, Chr(27) & "!" & Chr(14) & STR(0) & STR(1) & STR(2) & STR(3) & Chr(27) & "!" & Chr(1))
         Loop
+        XREcd.Close()
         ssmain = "----------------------------------------------"
         PrintLine(1, ssmain)
         STR(0) = LSet("", 5)
