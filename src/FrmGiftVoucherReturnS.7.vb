@@ -129,6 +129,7 @@ Partial Public Class FrmGiftVoucherReturnS
             " and yearcontrol='" & Replace(Trim(YearCo), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & tRDate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='R'", TranCon)
         If RecI.Read Then
             tcardname = "CARD"
+            RecI.Close()
             GoTo DDs
         End If
         RecI.Close()
@@ -137,6 +138,7 @@ Partial Public Class FrmGiftVoucherReturnS
             " and yearcontrol='" & Replace(Trim(YearCo), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & tRDate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='Q'", TranCon)
         If RecI.Read Then
             tcardname = "CHEQUE"
+            RecI.Close()
             GoTo DDs
         End If
         RecI.Close()
@@ -214,6 +216,7 @@ DDs:
             CNAME = ""
             PrintLine(1, pri(0) & pri(1) & pri(2) & pri(3))
         Loop
+        RecI.Close()
         CNAME = "----------------------------------------------"
         PrintLine(1, CNAME)
         pri(0) = LSet("", 5)
@@ -258,12 +261,12 @@ DDs:
         FileClose(1)
         If Dir(SKCurDir & "\SupSalPrint.Bat") = "" Then
             FileOpen(1, SKCurDir & "\SupSalPrint.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-            PrintLine(1, "type " & SKCurDir & "\SupSales.txt>Prn")
+            PrintLine(1, "type """ & SKCurDir & "\SupSales.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If
 ReTy:
-        Shell(SKCurDir & "\SupSalPrint.Bat", AppWinStyle.MinimizedFocus, False)
+        Shell("""" & SKCurDir & "\SupSalPrint.Bat""", AppWinStyle.MinimizedFocus, False)
         If MsgBox("Do You Want Another Print", MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "P.Raman") = MsgBoxResult.Yes Then
             GoTo ReTy
         End If
