@@ -154,12 +154,14 @@ Partial Public Class FrmGiftVoucherReturnS
         rs = SKDATA("Select * from Collection S where refno=" & Val(aqty) & " and RecIssNo=" & Val(asup) & " and yearcontrol='" & Replace(Trim(billyear), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & billdate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='R'", TranCon)
         If rs.Read Then
             ptype = "CARD"
+            rs.Close()
         Else
             ' The reader must be closed before SKDATA runs another query and replaces it.
             rs.Close()
             rs = SKDATA("Select * from Collection S where refno=" & Val(aqty) & " and RecIssNo=" & Val(asup) & " and yearcontrol='" & Replace(Trim(billyear), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & billdate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='Q'", TranCon)
             If rs.Read Then
                 ptype = "CHEQUE"
+                rs.Close()
             Else
                 rs.Close()
                 ptype = "CASH"
@@ -263,6 +265,7 @@ Partial Public Class FrmGiftVoucherReturnS
             front = ""
             PrintLine(1, Space(1) & ast(0) & ast(1) & ast(2) & ast(3))
         Loop
+        rs.Close()
         front = " -----------------------------------------------"
         PrintLine(1, front)
         ast(0) = LSet("", 5)
