@@ -64,7 +64,7 @@ Partial Public Class FrmGiftVoucherReturnS
         Reader = SKDATA("Select * from code", MainCon) : NewSlno = 1
         ' The starting candidate is the stored counter plus one, or 1 when Code has no row or an
         ' empty cuscode.
-        If Reader.Read Then NewSlno = IIf((Reader.Item("cuscode") & "") = "", 1, Reader.Item("cuscode") + 1)
+        If Reader.Read Then NewSlno = If((Reader.Item("cuscode") & "") = "", 1, Reader.Item("cuscode") + 1)
         If Not Reader.IsClosed Then Reader.Close()
         OleCon = New SqlClient.SqlConnection(MainStr)
         PubTran = New SqlClient.SqlConnection(TranStr)
@@ -104,22 +104,26 @@ ErrorGotoPoint:
         ' success from failure.
         If Trim(Err.Description) <> "" Then
             MsgBox(Err.Description)
-            SkTransaction.Rollback()
+            If SkTransaction IsNot Nothing Then SkTransaction.Rollback()
         Else
             SkTransaction.Commit()
+            On Error GoTo 0
             ReturnText = NewSlno
             SaveCustomer = True
             ' The "`code" suffix is how TxtRemarks_KeyDown recognises that the name already has a
             ' customer code.
             CmbParty.Text = Trim(CmbParty.Text) & "`" & Val(NewSlno)
         End If
+        If OleCon IsNot Nothing Then OleCon.Close()
+        If PubTran IsNot Nothing Then PubTran.Close()
     End Function
     Private Sub TxtRemarks_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtRemarks.KeyDown
         If e.KeyCode = Keys.Enter Then
+            If Val(TxtEndNo.Text) < Val(TxtStartNo.Text) Then MsgBox("End No is less than Start No") : TxtEndNo.Focus() : Exit Sub
 
             ' Reads the number after the backtick; "RAVI`125" gives 125. Zero means no customer
             ' code is attached, so the name must be created first.
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+            If InStr(Trim(CmbParty.Text), "`") = 0 OrElse Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) = 0 Then
                 If Trim(CmbParty.Text) = "" Then MsgBox("Invalid Name") : Exit Sub
                 ' The default button is No, so pressing Enter does not create a customer.
                 If MsgBox("Are You Create New Name", vbDefaultButton2 + vbQuestion + vbYesNo, "K.Ramesh") = vbYes Then
@@ -142,8 +146,7 @@ ErrorGotoPoint:
             Start = Val(TxtStartNo.Text)
             Endcode = Val(TxtEndNo.Text)
             ' Every number from start to end inclusive must pass, and the first failure exits
-            ' before SAVE. If the end is below the start, the loop never runs and SAVE is reached
-            ' with nothing checked.
+            ' before SAVE.
             For CodeNo = Start To Endcode
                 Dim Str As String = ""
                 If ERefNo = 0 Then
@@ -205,7 +208,7 @@ ErrorGotoPoint:
     Private Sub cboProject_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboProject.Enter
         BackColorSk(sender, 1)
     End Sub
-    Private Sub cboProject_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboProject.GotFocus
+    Private Sub cboProject_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboProject.Enter
         ' Entering the box picks the first project and sends F4 to drop the list open.
         If cboProject.Items.Count > 0 Then cboProject.Text = cboProject.Items(0) Else MsgBox("Project Name Empty")
         SendKeys.Send("{f4}")
