@@ -288,7 +288,7 @@ L0:
                 ' match after trimming. Null columns compare as empty strings.
                 Reader = SKDATA("select * from Addre  with (nolock)  where isnull(DoorNo,'')='" & SqlStr(Trim(TxtDoorNo.Text)) & "' and isnull(ShopNo,'')='" & SqlStr(Trim(TxtShopNo.Text)) & "' and isnull(Street,'')='" & SqlStr(Trim(CboStreet.Text)) & "' and isnull(Area,'')='" & SqlStr(Trim(CboArea.Text)) & "' and isnull(City,'')='" & SqlStr(Trim(CboCity.Text)) & "'", HouseCon)
                 If Reader.Read Then
-                    MsgBox("This Address Already Exist") : SaveTrans.Rollback() : Exit Sub
+                    MsgBox("This Address Already Exist") : SaveTrans.Rollback() : ConTorbelix.Close() : Exit Sub
                 Else
                     Do
                         ' Steps past any RefNo that is already taken. For example, if max was 41
@@ -359,6 +359,7 @@ L0:
                 CmdAdd_Click(CmdAdd, SKClick)
                 CmdView_Click(CmdView, SKClick)
             End If
+            If ConTorbelix IsNot Nothing Then ConTorbelix.Close()
         End If
     End Sub
     Private Sub TxtRent_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtRent.Leave
@@ -390,7 +391,7 @@ L0:
         ElseIf RadioVacant.Checked Then
             ' Available means no Party row with Deli other than Y refers to the unit. The next
             ' branch lists the opposite set, and ALL adds no condition.
-            StrCmd = StrCmd & " and RefNo not in(select distinct BrefNo from Party where isnull(Deli,'')<>'Y') "
+            StrCmd = StrCmd & " and RefNo not in(select distinct BrefNo from Party where isnull(Deli,'')<>'Y' and BrefNo is not null) "
         ElseIf RadioVacantNo.Checked Then
             StrCmd = StrCmd & " and RefNo in(select distinct BrefNo from Party where isnull(Deli,'')<>'Y') "
         End If
