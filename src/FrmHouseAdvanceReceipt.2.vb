@@ -60,16 +60,16 @@ Partial Public Class FrmHouseAdvanceReceipt
         DtpChqdate.Value = Now.ToString("dd/MMM/yyyy")
         Call cls()
 
-        Dim TTip As New ToolTip
+        Static TTip As New ToolTip
         TTip.SetToolTip(CboCashCounter, "Cash Counter Name")
 
         ' Only the listed company codes may pick from several branches: the branch codes come from
         ' the MULTYBRANCHCODE parameter, or DefaultBranch when that is blank. Every other company
-        ' gets only the branch of this node's active cash counter.
+        ' gets only the branches of this node's active cash counters.
         If UCase(Trim(compcode)) = "SRR95" Or UCase(Trim(compcode)) = "SRR96" Or UCase(Trim(compcode)) = "SRR97" Or UCase(Trim(compcode)) = "SRRAJ" Or UCase(Trim(compcode)) = "SRRAS" Or UCase(Trim(compcode)) = "SRR99" Or UCase(Trim(compcode)) = "SRRAA" Or UCase(Trim(compcode)) = "SRR09" Or UCase(Trim(compcode)) = "SRR15" Or UCase(Trim(compcode)) = "SRR20" Or UCase(Trim(compcode)) = "SRR21" Or UCase(Trim(compcode)) = "SRR22" Or UCase(Trim(compcode)) = "SRR23" Or UCase(Trim(compcode)) = "SRR72" Or UCase(Trim(compcode)) = "SRRAT" Or UCase(Trim(compcode)) = "SRR18" Then
             Me.CboBranch = FillComboBox1(Me.CboBranch, "Select Branch Name,BranchCode Code from Branch where isnull(active,'')<>'N' and BranchCode in(" & IIf(Trim(SKPARAMCONTROL("MULTYBRANCHCODE", "ParamText")) = "", Val(DefaultBranch), Trim(SKPARAMCONTROL("MULTYBRANCHCODE", "ParamText"))) & ") ", MainCon, "", 1)
         Else
-            Me.CboBranch = FillComboBox(Me.CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id='" & Trim(Node_Id) & "' and isnull(active,'')<>'N')", MainCon, "")
+            Me.CboBranch = FillComboBox(Me.CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode in(select branchcode from cashcounter where node_id='" & Trim(Node_Id) & "' and isnull(active,'')<>'N')", MainCon, "")
         End If
 
         Dim SqlCashCounter As String = ""
