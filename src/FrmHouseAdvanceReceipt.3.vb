@@ -37,6 +37,7 @@ Partial Public Class FrmHouseAdvanceReceipt
                                 S = DRCtlMain.Item("ParamLong")
                             End If
                         End If
+                        DRCtlMain.Close()
                         ' With no account code the handler leaves before Save, so nothing is
                         ' written.
                         If Val(S) = 0 Then
@@ -52,6 +53,7 @@ Partial Public Class FrmHouseAdvanceReceipt
                                 S = DRCtlMain.Item("ParamLong")
                             End If
                         End If
+                        DRCtlMain.Close()
                         If Val(S) = 0 Then
                             MsgBox("Please Fill ParamControl Set Cash Account Code")
                             TxtBal.Focus()
@@ -84,10 +86,11 @@ Partial Public Class FrmHouseAdvanceReceipt
                             S = DRCtlMain.Item("ParamLong")
                         End If
                     End If
-                    ' When the bank entry has a backtick, S takes the backtick's position, which
-                    ' is never 0. The check below then passes whatever paramcontrol holds.
+                    DRCtlMain.Close()
+                    ' When the bank entry has a backtick, S takes the number after it, so the
+                    ' check below tests that code instead of what paramcontrol holds.
                     If InStr(Trim(CboBank.Text), "`") > 0 Then
-                        S = InStr(Trim(CboBank.Text), "`")
+                        S = Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1)))
                     End If
                     If Val(S) = 0 Then
                         MsgBox("Please Fill ParamControl Set CREDIT CARD Account Code")
@@ -120,8 +123,9 @@ Partial Public Class FrmHouseAdvanceReceipt
                             S = DRCtlMain.Item("ParamLong")
                         End If
                     End If
+                    DRCtlMain.Close()
                     If InStr(Trim(CboBank.Text), "`") > 0 Then
-                        S = InStr(Trim(CboBank.Text), "`")
+                        S = Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1)))
                     End If
                     If Val(S) = 0 Then
                         MsgBox("Please Fill ParamControl Set BANK Account Code")
@@ -151,8 +155,9 @@ Partial Public Class FrmHouseAdvanceReceipt
                             S = DRCtlMain.Item("ParamLong")
                         End If
                     End If
+                    DRCtlMain.Close()
                     If InStr(Trim(CboBank.Text), "`") > 0 Then
-                        S = InStr(Trim(CboBank.Text), "`")
+                        S = Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1)))
                     End If
                     If Val(S) = 0 Then
                         MsgBox("Please Fill ParamControl Set BANK Account Code")
