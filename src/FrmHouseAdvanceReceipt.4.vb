@@ -144,9 +144,10 @@ FIND_AVAILABLE_REFNO:
             TRANS = conset.TranCon.BeginTransaction
 
             I1 = 1
-            If CMD.Connection.State <> 0 Then CMD.Connection.Close()
-            CMD = New SqlClient.SqlCommand("Select * from " & conset.TRANDB & ".Dbo.BControl", conset.MainCon)
-            CMD.Connection.Open()
+            CMD = New SqlClient.SqlCommand("Update Bcontrol set Lok='Y' where isnull(Lok,'')<>'Y'", conset.TranCon)
+            CMD.Transaction = TRANS
+            If CMD.ExecuteNonQuery() = 0 Then TRANS.Rollback() : GoTo FIND_AVAILABLE_REFNO
+            CMD.CommandText = "Select * from " & conset.TRANDB & ".Dbo.BControl"
             CMD.ExecuteNonQuery()
             MainForm.RSS = CMD.ExecuteReader
 
@@ -502,11 +503,11 @@ FIND_AVAILABLE_REFNO:
             STRINSERT = STRINSERT & "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',"
             STRCOLUMN = STRCOLUMN & "Deli"
             STRINSERT = STRINSERT & "'N'"
-            CMD.Parameters.Clear()
-            CMD.Parameters.AddWithValue("@ChqNo", Trim(TxtChqNo.Text))
-            CMD.CommandText = "insert into Trans(" & STRCOLUMN & ") values (" & STRINSERT & ")"
-            CMD.ExecuteNonQuery()
-            CMD.Parameters.Clear()
+            MainForm.StrSqlT.Parameters.Clear()
+            MainForm.StrSqlT.Parameters.AddWithValue("@ChqNo", Trim(TxtChqNo.Text))
+            MainForm.StrSqlT.CommandText = "insert into " & conset.MAINDB & ".Dbo.Trans(" & STRCOLUMN & ") values (" & STRINSERT & ")"
+            MainForm.StrSqlT.ExecuteNonQuery()
+            MainForm.StrSqlT.Parameters.Clear()
 
             STRCOLUMN = "M_Date,"
             STRINSERT = "'" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "',"
@@ -581,13 +582,13 @@ FIND_AVAILABLE_REFNO:
             STRINSERT = STRINSERT & "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',"
             STRCOLUMN = STRCOLUMN & "Deli"
             STRINSERT = STRINSERT & "'N'"
-            CMD.Parameters.Clear()
-            CMD.Parameters.AddWithValue("@ChqNo", Trim(TxtChqNo.Text))
-            CMD.CommandText = "insert into Trans(" & STRCOLUMN & ") values (" & STRINSERT & ")"
-            CMD.ExecuteNonQuery()
-            CMD.Parameters.Clear()
+            MainForm.StrSqlT.Parameters.Clear()
+            MainForm.StrSqlT.Parameters.AddWithValue("@ChqNo", Trim(TxtChqNo.Text))
+            MainForm.StrSqlT.CommandText = "insert into " & conset.MAINDB & ".Dbo.Trans(" & STRCOLUMN & ") values (" & STRINSERT & ")"
+            MainForm.StrSqlT.ExecuteNonQuery()
+            MainForm.StrSqlT.Parameters.Clear()
             lview = Nothing
-            If (Len(Trim(MobileNo)) <= 12) And (SMSSendYN = True) Then
+            If (Len(Trim(MobileNo)) > 0) And (Len(Trim(MobileNo)) <= 12) And (SMSSendYN = True) Then
                 Dim sscode As String = ""
                 Dim sstag As String = ""
 
@@ -623,8 +624,10 @@ FIND_AVAILABLE_REFNO:
                 STRCOLUMN = STRCOLUMN & ",Mobile"
                 sscode = sscode & "," & Val(StrCusCode)
                 sscode = sscode & ",'" & Trim(MobileNo) & "'"
-                MainForm.StrSqlT.CommandText = "insert into " & conset.MAINDB & ".Dbo.SMSTable(" & STRCOLUMN & ") values (" & sscode & ")"
-                MainForm.StrSqlT.ExecuteNonQuery()
+                If Trim(sstag) <> "" Then
+                    MainForm.StrSqlT.CommandText = "insert into " & conset.MAINDB & ".Dbo.SMSTable(" & STRCOLUMN & ") values (" & sscode & ")"
+                    MainForm.StrSqlT.ExecuteNonQuery()
+                End If
             End If
             MainForm.StrSqlT.CommandText = "update " & conset.MAINDB & ".Dbo.Customer set Transfered='',LastVisitTime='" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & " " & Now.ToString("hh:mm tt") & "' where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " and (LastVisitTime<'" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & " " & Now.ToString("hh:mm tt") & "' or isnull(LastVisitTime,'')='')"
             MainForm.StrSqlT.ExecuteNonQuery()
@@ -636,14 +639,16 @@ ERRORCHECK:
             If (Trim(Err.Description) <> "") Then
                 If MsgBox(Err.Description + "Are You Continue", MsgBoxStyle.YesNo) = vbYes Then
                     Err.Description = ""
-                    GoTo GENERATENEWREFNO
+                    If TRANS IsNot Nothing AndAlso TRANS.Connection IsNot Nothing Then TRANS.Rollback()
+                    Resume GENERATENEWREFNO
                 Else
                     Err.Description = ""
-                    TRANS.Rollback()
+                    If TRANS IsNot Nothing AndAlso TRANS.Connection IsNot Nothing Then TRANS.Rollback()
                     GoTo ENDDS
                 End If
             End If
             TRANS.Commit()
+            On Error GoTo 0
             MsgBox("ReceiptNo : " & RRECISSNO, MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "S.Solsatro")
 
             FileOpen(1, SKCurDir & "\SupSalPrint.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
