@@ -101,7 +101,7 @@ Partial Public Class FrmHouseAdvanceReceipt
                 End If
                 StrRno = CLng(Val(.Item(.Row, "RefNo") & ""))
                 StrCusCode = Val(.Item(.Row, "CusCode") & "")
-                MobileNo = Val(.Item(.Row, "Cell") & "")
+                MobileNo = Trim(.Item(.Row, "Cell") & "")
                 TxtPhone.Text = MobileNo
                 SMSSendYN = True
                 TxtParty.Text = Trim(.Item(.Row, "PartyName") & "")
@@ -227,6 +227,7 @@ Partial Public Class FrmHouseAdvanceReceipt
                 If Trim(CmbParty.Text) = "" Then
                     MsgBox("Account Name Invalid")
                     CmbParty.Focus()
+                    Exit Sub
                 End If
                 ' Only negative amounts are refused; zero passes.
                 If Val(TxtAmount.Text) < 0 Then
@@ -298,13 +299,16 @@ Partial Public Class FrmHouseAdvanceReceipt
             ' "RefNo" plus 7 spaces or "YearControl" plus 1. Output mode replaces the previous
             ' receipt's file, and file number 1 must not already be open.
             FileOpen(1, SKCurDir & "\SupSalPrint.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
+            Try
             PrintLine(1, "RefNo" & Space(7) & ":" & Val(Msf.Item(Msf.Row, "RefNo") & ""))
             ' The receipt number comes from the BillNo column, which is BRefNo under an alias.
             PrintLine(1, "RecIssNo" & Space(4) & ":" & Val(Msf.Item(Msf.Row, "BillNo") & ""))
             PrintLine(1, "BillType" & Space(4) & ":" & "I")
             PrintLine(1, "YearControl" & Space(1) & ":" & Trim(Msf.Item(Msf.Row, "YearControl") & ""))
             PrintLine(1, "BillDate" & Space(4) & ":" & Format(Msf.Item(Msf.Row, "M_Date"), "dd/MMM/yyyy"))
-            FileClose(1)
+            Finally
+                FileClose(1)
+            End Try
             ' The file is closed first so the receipt printer reads complete contents.
             RecPrint()
         ElseIf e.KeyCode = Keys.F4 Then
@@ -314,8 +318,8 @@ Partial Public Class FrmHouseAdvanceReceipt
             SaveExcel.Filter = "(*.xls)|*.xls" 'User can view Only Excel Files
             If SaveExcel.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 StrExcelFile = SaveExcel.FileName
-                SaveExcel.Dispose()
             End If
+            SaveExcel.Dispose()
             ' A cancelled dialog leaves the name blank and stops the export here.
             If Trim(StrExcelFile) = "" Then
                 MsgBox("InValid File")
@@ -325,7 +329,12 @@ Partial Public Class FrmHouseAdvanceReceipt
             Msf.SaveExcel(StrExcelFile, "ADVANCERECEIPTREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             ' Excel is late-bound, so no Excel reference is needed to compile. The saved file is
             ' opened in a visible Excel window.
-            Dim oExcel As Object = CreateObject("Excel.Application")
+            Dim oExcel As Object = Nothing
+            Try
+                oExcel = CreateObject("Excel.Application")
+            Catch ex As Exception
+                oExcel = Nothing
+            End Try
             If oExcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
@@ -336,7 +345,7 @@ Partial Public Class FrmHouseAdvanceReceipt
     End Sub
 
     Private Sub RecPrint()
-        SKPrintDialog.ShowDialog()
+        If SKPrintDialog.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
         SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
         SKPrint.PrinterSettings.Copies = 1
         SKPrint.Print()
