@@ -174,6 +174,7 @@ Partial Public Class FrmHouseAdvanceReceipt
                 End If
             End If
         End If
+        ST.Close()
 CHTCNT:
         Dim YVal As Integer
         Dim xAxis As Integer
@@ -226,6 +227,7 @@ CHTCNT:
             Tamizhname = Trim(Bill)
             Masterid = Trim(RS!EmployeeNo & "")
         End If
+        RS.Close()
         rptXRow = rptXRow + 2  'for page numbers
         Bill = "Received with thanks from "
         Myrectangle = New RectangleF(xAxis + 5 + 10, (rptXRow * 20) + YVal, 740, 40)
@@ -349,8 +351,11 @@ CHTCNT:
             MsgBox("Invalid Entry")
             ST.Close()
             FileClose(1)
+            DisposeAll(printPen, printFont8, printFont8B, printFont9, printFont9B, printFont10, printFont10B, printFont, printFont1, printFont1a, printFont2, FontM, FontMB, printFontM, PrintFontM1, printFontG, printFontH, printFontK, myBrush, StrFmt, StrFmt1, StrFmt2)
             Exit Sub
         End If
+        ST.Close()
+        DisposeAll(printPen, printFont8, printFont8B, printFont9, printFont9B, printFont10, printFont10B, printFont, printFont1, printFont1a, printFont2, FontM, FontMB, printFontM, PrintFontM1, printFontG, printFontH, printFontK, myBrush, StrFmt, StrFmt1, StrFmt2)
         ' The receipt always fits on one page.
         e.HasMorePages = False
     End Sub
@@ -358,6 +363,12 @@ CHTCNT:
 
     Private Sub CboColl_Enter(sender As System.Object, e As System.EventArgs) Handles CboColl.Enter
         BackColorSk(sender, 1)
+    End Sub
+
+    Private Sub DisposeAll(ByVal ParamArray items() As IDisposable)
+        For Each item As IDisposable In items
+            If item IsNot Nothing Then item.Dispose()
+        Next
     End Sub
 
 End Class
