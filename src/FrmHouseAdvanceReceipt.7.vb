@@ -151,14 +151,17 @@ Partial Public Class FrmHouseAdvanceReceipt
             If CboBranch.Items.Count > 0 Then CboBranch.Text = CboBranch.Items(0)
         End If
     End Sub
+    Private projectEmptyShown As Boolean
     Private Sub cboProject_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboProject.Enter
+        projectEmptyShown = False
         BackColorSk(sender, 1)
     End Sub
     Private Sub cboProject_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboProject.GotFocus
         ' The first project is selected on every focus. This replaces any project chosen earlier.
         If cboProject.Items.Count > 0 Then
             cboProject.Text = cboProject.Items(0)
-        Else
+        ElseIf Not projectEmptyShown Then
+            projectEmptyShown = True
             MsgBox("Project Name Empty")
         End If
         ' F4 opens the dropdown. It is sent even when the list is empty.
