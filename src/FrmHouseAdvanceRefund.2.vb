@@ -1,6 +1,12 @@
 Partial Public Class FrmHouseAdvanceRefund
     Inherits System.Windows.Forms.Form
 
+    Private CounterToolTip As New ToolTip
+
+    Private Sub FrmHouseAdvanceRefund_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        CounterToolTip.Dispose()
+    End Sub
+
     Private Sub FrmHouseAdvanceRefund_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         Me.Width = 1024
         Me.Height = 768
@@ -42,10 +48,9 @@ Partial Public Class FrmHouseAdvanceRefund
         DtpTranDate.Value = Now.ToString("dd/MMM/yyyy")
         DtpChqdate.Value = Now.ToString("dd/MMM/yyyy")
         cls()
-        Dim ToolTip1 As New ToolTip
-        ToolTip1.SetToolTip(CboCashCounter, "Cash Counter Name")
+        CounterToolTip.SetToolTip(CboCashCounter, "Cash Counter Name")
         ' Only these company codes may choose among several branches. All others get just the
-        ' branch of this node's active cash counter.
+        ' branches of this node's active cash counters.
         If UCase(Trim(compcode)) = "SRR95" _
         Or UCase(Trim(compcode)) = "SRR96" _
         Or UCase(Trim(compcode)) = "SRR97" _
@@ -67,7 +72,7 @@ Partial Public Class FrmHouseAdvanceRefund
             CboBranch = FillComboBox1(CboBranch, "Select Branch Name,BranchCode Code from Branch where isnull(active,'')<>'N' and BranchCode in(" & IIf(Trim(SKPARAMCONTROL("MULTYBRANCHCODE", "ParamText")) = "", Val(DefaultBranch), Trim(SKPARAMCONTROL("MULTYBRANCHCODE", "ParamText"))) & ") ", MainCon, "", 1)
         Else
             ' Single quotes are doubled so Node_Id can sit inside the SQL string literal.
-            CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id='" & Replace(Trim(Node_Id), "'", "''") & "' and isnull(active,'')<>'N')", MainCon, "")
+            CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode in(select branchcode from cashcounter where node_id='" & Replace(Trim(Node_Id), "'", "''") & "' and isnull(active,'')<>'N')", MainCon, "")
         End If
         Dim a As String
         a = ""
