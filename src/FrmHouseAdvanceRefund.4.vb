@@ -35,6 +35,7 @@ Partial Public Class FrmHouseAdvanceRefund
                                 PartyCode = DR("ParamLong")
                             End If
                         End If
+                        DR.Close()
                         If Val(PartyCode) = 0 Then
                             MsgBox("Please Fill ParamControl Set Petty Cash Account Code")
                             ' Focus goes to the balance box before leaving, so the user can
@@ -50,6 +51,7 @@ Partial Public Class FrmHouseAdvanceRefund
                                 PartyCode = DR("ParamLong")
                             End If
                         End If
+                        DR.Close()
                         If Val(PartyCode) = 0 Then
                             MsgBox("Please Fill ParamControl Set Cash Account Code")
                             TxtBal.Focus()
@@ -85,10 +87,11 @@ Partial Public Class FrmHouseAdvanceRefund
                             PartyCode = DR("ParamLong")
                         End If
                     End If
-                    ' A backtick in the bank text sets PartyCode to the backtick's position, which
-                    ' is never zero, so the missing-setting message is skipped. The real account
-                    ' code is read from the bank text further down.
-                    If InStr(Trim(CboBank.Text), "`") > 0 Then PartyCode = InStr(Trim(CboBank.Text), "`")
+                    DR.Close()
+                    ' A backtick in the bank text sets PartyCode to the number after it, so the
+                    ' missing-setting message is skipped when that number is not zero. The account
+                    ' code is read from the bank text again further down.
+                    If InStr(Trim(CboBank.Text), "`") > 0 Then PartyCode = Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1)))
                     If Val(PartyCode) = 0 Then
                         MsgBox("Please Fill ParamControl Set CREDIT CARD Account Code")
                         TxtBal.Focus()
@@ -116,9 +119,10 @@ Partial Public Class FrmHouseAdvanceRefund
                             PartyCode = DR("ParamLong")
                         End If
                     End If
+                    DR.Close()
                     ' Same rule as the credit card branch. A bank entry with a backtick bypasses
                     ' the BANKCODE check.
-                    If InStr(Trim(CboBank.Text), "`") > 0 Then PartyCode = InStr(Trim(CboBank.Text), "`")
+                    If InStr(Trim(CboBank.Text), "`") > 0 Then PartyCode = Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1)))
                     If Val(PartyCode) = 0 Then
                         MsgBox("Please Fill ParamControl Set BANK Account Code")
                         TxtBal.Focus()
@@ -143,9 +147,10 @@ Partial Public Class FrmHouseAdvanceRefund
                             PartyCode = DR("ParamLong")
                         End If
                     End If
+                    DR.Close()
                     ' Online uses the same BANKCODE setting and backtick rule as cheque. Only the
                     ' flag letter differs.
-                    If InStr(Trim(CboBank.Text), "`") > 0 Then PartyCode = InStr(Trim(CboBank.Text), "`")
+                    If InStr(Trim(CboBank.Text), "`") > 0 Then PartyCode = Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1)))
                     If Val(PartyCode) = 0 Then
                         MsgBox("Please Fill ParamControl Set BANK Account Code")
                         TxtBal.Focus()
