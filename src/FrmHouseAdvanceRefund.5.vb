@@ -145,11 +145,10 @@ RetryNo:
 
             TRANS = TranCon.BeginTransaction
             reco = 1
-            If TrnCmd.Connection.State Then
-                TrnCmd.Connection.Close()
-            End If
-            TrnCmd = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
-            TrnCmd.Connection.Open()
+            TrnCmd = New SqlCommand("Update Bcontrol set Lok='Y' where isnull(Lok,'')<>'Y'", TranCon)
+            TrnCmd.Transaction = TRANS
+            If TrnCmd.ExecuteNonQuery() = 0 Then TRANS.Rollback() : reco = 0 : GoTo RetryNo
+            TrnCmd.CommandText = "Select * from " & TRANDB & ".Dbo.BControl"
             TrnCmd.ExecuteNonQuery()
             MainForm.RSS = TrnCmd.ExecuteReader
 
@@ -489,8 +488,8 @@ RetryNo:
             StrColumn = StrColumn & "Deli"
             StrInsert = StrInsert & "'N'"
 
-            TrnCmd.CommandText = "insert into Trans(" & StrColumn & ") values (" & StrInsert & ")"
-            TrnCmd.ExecuteNonQuery()
+            MainForm.StrSqlT.CommandText = "insert into " & MAINDB & ".Dbo.Trans(" & StrColumn & ") values (" & StrInsert & ")"
+            MainForm.StrSqlT.ExecuteNonQuery()
 
             StrColumn = "M_Date,"
             StrInsert = "'" & Format(Me.DtpTranDate.Value, "dd/MMM/yyyy") & "',"
@@ -565,15 +564,15 @@ RetryNo:
             StrColumn = StrColumn & "Deli"
             StrInsert = StrInsert & "'N'"
 
-            TrnCmd.CommandText = "insert into Trans(" & StrColumn & ") values (" & StrInsert & ")"
-            TrnCmd.ExecuteNonQuery()
+            MainForm.StrSqlT.CommandText = "insert into " & MAINDB & ".Dbo.Trans(" & StrColumn & ") values (" & StrInsert & ")"
+            MainForm.StrSqlT.ExecuteNonQuery()
 
-            TrnCmd.CommandText = "update TRANS set deli='Y' WHERE ShopRefNo=" & Val(StrRno)
-            TrnCmd.ExecuteNonQuery()
-            TrnCmd.CommandText = "update party set deli='Y',DeliDate='" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "' WHERE isnull(Deli,'')<>'Y' and BRefNo=" & Val(StrRno)
-            TrnCmd.ExecuteNonQuery()
+            MainForm.StrSqlT.CommandText = "update " & MAINDB & ".Dbo.TRANS set deli='Y' WHERE ShopRefNo=" & Val(StrRno)
+            MainForm.StrSqlT.ExecuteNonQuery()
+            MainForm.StrSqlT.CommandText = "update " & MAINDB & ".Dbo.party set deli='Y',DeliDate='" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "' WHERE isnull(Deli,'')<>'Y' and BRefNo=" & Val(StrRno)
+            MainForm.StrSqlT.ExecuteNonQuery()
             Cmdkeep = Nothing
-            If Len(Trim(MobileNo)) <= 12 And SMSSendYN = True Then
+            If Len(Trim(MobileNo)) > 0 And Len(Trim(MobileNo)) <= 12 And SMSSendYN = True Then
                 Dim SMSstring As String
                 Dim TmpTempLate As String
                 SMSstring = ""
@@ -602,8 +601,10 @@ RetryNo:
                 StrColumn = StrColumn & ",Mobile"
                 SMSstring = SMSstring & "," & Val(StrCusCode)
                 SMSstring = SMSstring & ",'" & Trim(MobileNo) & "'"
-                MainForm.StrSqlT.CommandText = "insert into " & MAINDB & ".Dbo.SMSTable(" & StrColumn & ") values (" & SMSstring & ")"
-                MainForm.StrSqlT.ExecuteNonQuery()
+                If UCase(Trim(compcode)) = "SRRA8" Then
+                    MainForm.StrSqlT.CommandText = "insert into " & MAINDB & ".Dbo.SMSTable(" & StrColumn & ") values (" & SMSstring & ")"
+                    MainForm.StrSqlT.ExecuteNonQuery()
+                End If
             End If
 
             MainForm.StrSqlT.CommandText = "update " & MAINDB & ".Dbo.Customer set Transfered='',LastVisitTime='" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & " " & Now.ToString("hh:mm tt") & "' where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " and (LastVisitTime<'" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & " " & Now.ToString("hh:mm tt") & "' or isnull(LastVisitTime,'')='')"
@@ -617,13 +618,19 @@ L1:
                 Result = MsgBox(Err.Description & "Are You Continue", MsgBoxStyle.YesNo)
                 If Result = vbYes Then
                     Err.Description = ""
-                    GoTo StartNo
+                    If reco = 1 Then
+                        TRANS.Rollback()
+                    End If
+                    Resume StartNo
                 Else
                     Err.Description = ""
-                    TRANS.Rollback()
+                    If reco = 1 Then
+                        TRANS.Rollback()
+                    End If
                 End If
             Else
                 TRANS.Commit()
+                On Error GoTo 0
                 Result = MsgBox("Refund No : " & RecNo, MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "M.Ravi")
                 FileOpen(1, SKCurDir & "\SupSalPrint.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
                 PrintLine(1, Trim("RefNo") & Space(7) & ":" & Val(Brno))
