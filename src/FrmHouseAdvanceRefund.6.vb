@@ -229,6 +229,7 @@ L2:
             Phone = Trim(Txt)
             EmpNo = Trim(SK1("EmployeeNo") & "")
         End If
+        SK1.Close()
         I = I + 1
         Txt = "Date : " & Format(CDate(tDate), "dd.MM.yyyy")
         Rec = New RectangleF(DoorNo1 + 5 + 500, I * 20 + R1 + 5, 250, 20)
@@ -263,6 +264,7 @@ L2:
         Dim SerTaxCharge As Double = 0
         Dim Discount_Round As Double = 0
 
+        Sk.Close()
         Sk = SKDATA("Select D.HType,D.DoorNo,D.ShopNo,D.Street,D.Area,D.City,due," _
                  & "sum(Case when RecIss='I' then amount else -amount end) Amount,'ADVANCE REFUND' BillTypes," _
                  & "(Select sum(case when reciss='R' then amount else -amount end) from Collection where flag='LS' and refno=" & Val(lastno) & " and RecIssNo=" & Val(Vno) & " and yearcontrol='" & Trim(yearcontrol) & "' and isnull(de,'')<>'Y' and rdate='" & tDate.ToString("dd/MMM/yyyy") & "' ) Discount " _
@@ -317,7 +319,7 @@ L2:
             I = I + 3
             ' For CHIT, SqlStr holds the joined SavNo values, so they print after the "Chq.No"
             ' label.
-            Txt = IIf(Trim(SqlStr) = "", "", "Chq.No : " & Trim(SqlStr)) & Trim(remarks)
+            Txt = IIf(Trim(SqlStr) = "", "", "Chq.No : " & IIf(PayMode = "CHIT", "", Trim(SqlStr) & " ")) & Trim(remarks)
             Rec = New RectangleF(DoorNo1 + 5 + 10 + 25, I * 20 + (R1 - 8), 625, 80)
             e.Graphics.DrawString(Txt, FA20B, Brushes.Black, Rec, Formating1)
 
@@ -335,11 +337,19 @@ L2:
             MsgBox("Invalid Entry")
             Sk.Close()
             FileClose(1)
+            DisposeAll(Br, Fa, FaB, FA10, FA10B, FA11, FA11B, FA12, FA12B, FA13, FA13B, FA14, FA14B, FA20, FA20B, FA1, FA2, Brush, PFont)
             Exit Sub
         End If
+        Sk.Close()
+        DisposeAll(Br, Fa, FaB, FA10, FA10B, FA11, FA11B, FA12, FA12B, FA13, FA13B, FA14, FA14B, FA20, FA20B, FA1, FA2, Brush, PFont)
 
         e.HasMorePages = False
 
+    End Sub
+    Private Sub DisposeAll(ByVal ParamArray items() As IDisposable)
+        For Each item As IDisposable In items
+            item.Dispose()
+        Next
     End Sub
     Private Sub CboColl_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboColl.Enter
         BackColorSk(sender, 1)
