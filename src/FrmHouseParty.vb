@@ -46,9 +46,9 @@ Public Class FrmHouseParty
             Strsql = ""
             ' RefNo -1 and Active 'N' are excluded, while a NULL Active still counts as active.
             Strsql = "Select RefNo,DoorNo,ShopNo,Street,Area,City,Advance,Rent,ACYN AC from Addre D  WHERE isnull(D.Active,'')<>'N' and ISNULL(RefNo,0)<>-1 "
-            ' Units with any Party row whose Deli is not 'Y' are left out. If this subquery
-            ' returns a NULL BrefNo, NOT IN matches no row and the picker comes up empty.
-            Strsql = Strsql & " and RefNo not in(select distinct BrefNo from Party where isnull(Deli,'')<>'Y') "
+            ' Units with any Party row whose Deli is not 'Y' are left out. A NULL BrefNo is
+            ' skipped, since NOT IN against a NULL matches no row.
+            Strsql = Strsql & " and RefNo not in(select distinct BrefNo from Party where isnull(Deli,'')<>'Y' and BrefNo is not null) "
             Strsql = Strsql & " Order by DoorNo,Street,Area,City "
             cmdsearch = New SqlClient.SqlDataAdapter(Strsql, CONHOUSESEARCH)
             dssearch = New DataSet
@@ -294,7 +294,7 @@ L0:
             ' this takes the part after the first backtick. For "SHOP A`125", InStr gives 7, Mid
             ' starts at 8 and Val yields 125. With no backtick InStr is 0, so the whole text goes
             ' to Val, which gives 0 unless the text starts with digits.
-            SetVal = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
+            SetVal = Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1)))
             oConPlEntry = New SqlClient.SqlConnection(HouseStr)
             oConPlEntry.Open()
             CmdSave = New SqlClient.SqlCommand("Select * from sysobjects where 1=2", oConPlEntry)
@@ -345,7 +345,7 @@ L0:
                 ' becomes -1, which Mid rejects. That error lands in Err_Message and rolls the
                 ' insert back. TxtIDProof_KeyDown checks that the code part is nonzero before Save
                 ' runs.
-                CmdSave.Parameters.AddWithValue("@PartyName", UCase(Trim(Mid(CmbParty.Text, 1, InStr(Trim(CmbParty.Text), "`") - 1))))
+                CmdSave.Parameters.AddWithValue("@PartyName", UCase(Trim(Mid(CmbParty.Text, 1, InStr(CmbParty.Text, "`") - 1))))
                 StrColumn = StrColumn & "phone,"
                 StrInsert = StrInsert & "@Phone,"
                 CmdSave.Parameters.AddWithValue("@Phone", UCase(Trim(TxtPhone.Text)))
@@ -382,7 +382,7 @@ L0:
                 StrColumn = StrColumn & "shopno=@ShopNo,"
                 CmdSave.Parameters.AddWithValue("@ShopNo", Trim(TxtShopNo.Text))
                 StrColumn = StrColumn & "partyname=@PartyName,"
-                CmdSave.Parameters.AddWithValue("@PartyName", UCase(Trim(Mid(CmbParty.Text, 1, InStr(Trim(CmbParty.Text), "`") - 1))))
+                CmdSave.Parameters.AddWithValue("@PartyName", UCase(Trim(Mid(CmbParty.Text, 1, InStr(CmbParty.Text, "`") - 1))))
 
                 StrColumn = StrColumn & "phone=@Phone,"
                 CmdSave.Parameters.AddWithValue("@Phone", UCase(Trim(TxtPhone.Text)))
@@ -404,7 +404,8 @@ Err_Message:
             If Trim(Err.Description) <> "" Then
                 MsgBox(Err.Description)
 L1:
-                TRAN.Rollback()
+                If rs9 IsNot Nothing AndAlso Not rs9.IsClosed Then rs9.Close()
+                If TRAN IsNot Nothing Then TRAN.Rollback()
                 GoTo vendvv
             End If
             TRAN.Commit()
@@ -414,6 +415,7 @@ L1:
             CmdAdd_Click(CmdAdd, SKClick) : CmdView_Click(CmdView, SKClick)
         End If
 vendvv:
+        If oConPlEntry IsNot Nothing Then oConPlEntry.Close()
     End Sub
 
     Private Sub TxtRent_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtRent.Leave
@@ -428,7 +430,7 @@ vendvv:
         Strsql = ""
         ' The inner join lists assignments with their unit, so a unit with no Party row never
         ' appears here.
-        Strsql = "Select D.RefNo,PartyName,Phone,D.DoorNo,D.ShopNo,D.Street,D.Area,D.City,isnull(D.ACYN,'') AC,Deli,P.IDProof,convert(varchar,P.JDate,103) JoinDate,P.CusCode,P.JDate,D.Advance,D.Rent from Party P inner join Addre D on D.Rno=P.Brefno WHERE  isnull(D.Active,'')<>'N' and ISNULL(BrefNo,0)<>-1 "
+        Strsql = "Select D.RefNo,PartyName,Phone,D.DoorNo,D.ShopNo,D.Street,D.Area,D.City,isnull(D.ACYN,'') AC,Deli,P.IDProof,convert(varchar,P.JDate,103) JoinDate,P.CusCode,P.JDate,D.Advance,D.Rent from Party P inner join Addre D on D.RefNo=P.Brefno WHERE  isnull(D.Active,'')<>'N' and ISNULL(BrefNo,0)<>-1 "
         If ChkFilter.Checked = True Then
             ' Advance and rent filter only when above zero, so a blank or 0 box applies no filter
             ' on that field. Numbers go in as Val literals, and the text fields use parameters.
@@ -519,7 +521,7 @@ vendvv:
             ' StrRno is set only by picking a row in DataSearch or Msf, so 0 means no unit is
             ' chosen.
             If Val(StrRno) > 0 Then
-                If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+                If InStr(Trim(CmbParty.Text), "`") = 0 OrElse Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) = 0 Then
                     MsgBox("Invalid Party Name") : Exit Sub
                 End If
                 ' On add the join date defaults to today, and on edit the date loaded from the
@@ -557,14 +559,14 @@ vendvv:
         Dim RsCus As SqlDataReader = Nothing
         Dim StrCus As String = ""
         If e.KeyCode = Keys.Enter Then
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+            If InStr(Trim(CmbParty.Text), "`") = 0 OrElse Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) = 0 Then
                 MsgBox("Party Name Invalid") : CmbParty.Focus() : Exit Sub
             End If
             With LstName
                 .Items.Clear()
                 .Clear()
             End With
-            RsCus = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
+            RsCus = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))), MainCon)
             With LstName
                 R = 0
                 While RsCus.Read
@@ -610,7 +612,7 @@ vendvv:
                     TxtPhone.Text = Trim(StrCus)
                     R = R + 1
                 End While
-                If R = 0 Then MsgBox("Party Name Invalid") : Exit Sub
+                If R = 0 Then RsCus.Close() : MsgBox("Party Name Invalid") : Exit Sub
                 RsCus.Close()
 
             End With
@@ -635,12 +637,12 @@ vendvv:
         Dim RsCus As SqlDataReader = Nothing
         Dim StrCus As String = ""
         ' Unlike the Enter key path, a text with no usable code exits here without a message.
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then Exit Sub
+        If InStr(Trim(CmbParty.Text), "`") = 0 OrElse Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) = 0 Then Exit Sub
         With LstName
             .Items.Clear()
             .Clear()
         End With
-        RsCus = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
+        RsCus = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))), MainCon)
         With LstName
             R = 0
             While RsCus.Read
@@ -702,7 +704,7 @@ vendvv:
     Private Sub TxtIDProof_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtIDProof.KeyDown
         If e.KeyCode = Keys.Enter Then
             If Val(StrRno) > 0 Then
-                If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+                If InStr(Trim(CmbParty.Text), "`") = 0 OrElse Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) = 0 Then
                     MsgBox("Invalid Party Name") : Exit Sub
                 End If
                 Call Save()
