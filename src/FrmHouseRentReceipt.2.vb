@@ -52,10 +52,10 @@ Partial Public Class FrmHouseRentReceipt
         DtpChqdate.Value = Now.ToString("dd/MMM/yyyy")
 
         cls()
-        Dim tool As New ToolTip()
+        Static tool As New ToolTip()
         tool.SetToolTip(CboCashCounter, "Cash Counter Name")
         ' For these company codes, the branch list comes from the MULTYBRANCHCODE parameter. All
-        ' other codes get only the branch tied to this machine's cash counter.
+        ' other codes get only the branches tied to this machine's cash counters.
         Dim UserBra As Boolean = (UCase(Trim(compcode)) = "SRR95" Or _
                             UCase(Trim(compcode)) = "SRR96" Or _
                             UCase(Trim(compcode)) = "SRR97" Or _
@@ -79,9 +79,9 @@ Partial Public Class FrmHouseRentReceipt
             ' SKPARAMCONTROL runs twice either way.
             CboBranch = FillComboBox1(CboBranch, "Select Branch Name,BranchCode Code from Branch where isnull(active,'')<>'N' and BranchCode in(" & IIf(Trim(SKPARAMCONTROL("MULTYBRANCHCODE", "ParamText")) = "", Val(DefaultBranch), Trim(SKPARAMCONTROL("MULTYBRANCHCODE", "ParamText"))) & ") ", MainCon, "", 1)
         Else
-            ' The subquery is compared with "=", so it must find at most one active cash counter
-            ' for this node. Otherwise SQL Server raises an error.
-            CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id='" & Replace(Trim(Node_Id), "'", "''") & "' and isnull(active,'')<>'N')", MainCon, "")
+            ' The subquery is matched with IN, so every branch of this node's active cash counters
+            ' is listed.
+            CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode in (select branchcode from cashcounter where node_id='" & Replace(Trim(Node_Id), "'", "''") & "' and isnull(active,'')<>'N')", MainCon, "")
         End If
         DBS = ""
         ' Quotes in Node_Id are doubled so the value stays inside the string literal.
