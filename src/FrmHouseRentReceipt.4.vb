@@ -37,6 +37,7 @@ Partial Public Class FrmHouseRentReceipt
                                 Cash_Acode = DR_Main.Item("ParamLong")
                             End If
                         End If
+                        DR_Main.Close()
                         ' On this exit the list keeps its columns but has no rows, and Save is not
                         ' called.
                         If Val(Cash_Acode) = 0 Then
@@ -52,6 +53,7 @@ Partial Public Class FrmHouseRentReceipt
                                 Cash_Acode = DR_Main.Item("ParamLong")
                             End If
                         End If
+                        DR_Main.Close()
                         If Val(Cash_Acode) = 0 Then
                             MsgBox("Please Fill ParamControl Set Cash Account Code")
                             TxtBal.Focus()
@@ -83,12 +85,12 @@ Partial Public Class FrmHouseRentReceipt
                             Cash_Acode = DR_Main.Item("ParamLong")
                         End If
                     End If
-                    ' A backtick in the bank text sets the code to the backtick's position. That
-                    ' only makes it nonzero, so the check below passes even when
-                    ' BANKCODE/CREDITCARDCODE is missing. The real code is parsed from the text
-                    ' after the backtick once the row is added.
+                    DR_Main.Close()
+                    ' A backtick in the bank text takes the code from the text after the
+                    ' backtick, so the check below sees that code. It is parsed again once the
+                    ' row is added.
                     If InStr(Trim(CboBank.Text), "`") > 0 Then
-                        Cash_Acode = InStr(Trim(CboBank.Text), "`")
+                        Cash_Acode = Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1)))
                     End If
                     If Val(Cash_Acode) = 0 Then
                         MsgBox("Please Fill ParamControl Set CREDIT CARD Account Code")
@@ -120,10 +122,11 @@ Partial Public Class FrmHouseRentReceipt
                             Cash_Acode = DR_Main.Item("ParamLong")
                         End If
                     End If
-                    ' The backtick position only makes the code nonzero here. The real code is
-                    ' read from the text after the backtick further down.
+                    DR_Main.Close()
+                    ' The code is read from the text after the backtick here, so the check
+                    ' below sees the real code.
                     If InStr(Trim(CboBank.Text), "`") > 0 Then
-                        Cash_Acode = InStr(Trim(CboBank.Text), "`")
+                        Cash_Acode = Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1)))
                     End If
                     If Val(Cash_Acode) = 0 Then
                         MsgBox("Please Fill ParamControl Set BANK Account Code")
@@ -151,10 +154,11 @@ Partial Public Class FrmHouseRentReceipt
                             Cash_Acode = DR_Main.Item("ParamLong")
                         End If
                     End If
-                    ' The backtick position only makes the code nonzero here. The real code is
-                    ' read from the text after the backtick further down.
+                    DR_Main.Close()
+                    ' The code is read from the text after the backtick here, so the check
+                    ' below sees the real code.
                     If InStr(Trim(CboBank.Text), "`") > 0 Then
-                        Cash_Acode = InStr(Trim(CboBank.Text), "`")
+                        Cash_Acode = Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1)))
                     End If
                     If Val(Cash_Acode) = 0 Then
                         MsgBox("Please Fill ParamControl Set BANK Account Code")
