@@ -160,9 +160,10 @@ L1:
             '************************************************''
             TRANS = TranCon.BeginTransaction
             k = 1
-            If Not CmdInsert.Connection.State = ConnectionState.Closed Then CmdInsert.Connection.Close()
-            CmdInsert = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
-            CmdInsert.Connection.Open()
+            CmdInsert = New SqlCommand("Update Bcontrol set Lok='Y' where isnull(Lok,'')<>'Y'", TranCon)
+            CmdInsert.Transaction = TRANS
+            If CmdInsert.ExecuteNonQuery() = 0 Then TRANS.Rollback() : k = 0 : GoTo L1
+            CmdInsert.CommandText = "Select * from " & TRANDB & ".Dbo.BControl"
             CmdInsert.ExecuteNonQuery()
             MainForm.RSS = CmdInsert.ExecuteReader
 
@@ -606,8 +607,8 @@ ModifyEnt:
             StrColumn = StrColumn & "Deli"
             StrInsert = StrInsert & "'N'"
 
-            CmdInsert.CommandText = "insert into Trans(" & StrColumn & ") values (" & StrInsert & ")"
-            CmdInsert.ExecuteNonQuery()
+            MainForm.StrSqlT.CommandText = "insert into " & MAINDB & ".Dbo.Trans(" & StrColumn & ") values (" & StrInsert & ")"
+            MainForm.StrSqlT.ExecuteNonQuery()
 
             StrColumn = "M_Date,"
             StrInsert = "'" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "',"
@@ -713,15 +714,15 @@ ModifyEnt:
             StrInsert = StrInsert & "'N'"
 
 
-            CmdInsert.CommandText = "insert into Trans(" & StrColumn & ") values (" & StrInsert & ")"
-            CmdInsert.ExecuteNonQuery()
+            MainForm.StrSqlT.CommandText = "insert into " & MAINDB & ".Dbo.Trans(" & StrColumn & ") values (" & StrInsert & ")"
+            MainForm.StrSqlT.ExecuteNonQuery()
 
             lstRows = Nothing
 
             '********************************************************************
             '     Sms Pending Code
             '********************************************************************
-            If Len(Trim(MobileNo)) <= 12 And SMSSendYN = True Then
+            If Len(Trim(MobileNo)) > 0 And Len(Trim(MobileNo)) <= 12 And SMSSendYN = True Then
 
 
                 Dim StrSMSInsert As String = ""
@@ -758,7 +759,7 @@ ModifyEnt:
 
                 MainForm.StrSqlT.CommandText = "insert into " & MAINDB & ".Dbo.SMSTable(" & StrColumn & ") values (" & StrSMSInsert & ")"
 
-                MainForm.StrSqlT.ExecuteNonQuery()
+                If Not StrSMSInsert.StartsWith(",") Then MainForm.StrSqlT.ExecuteNonQuery()
 
             End If
 
@@ -777,15 +778,17 @@ ErrHand:
             If Trim(Err.Description) <> "" Then
                 If MsgBox(Err.Description & "Are You Continue", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                     Err.Description = ""
-                    GoTo L11
+                    If k = 1 Then TRANS.Rollback()
+                    Resume L11
                 Else
 
                     Err.Description = ""
-                    TRANS.Rollback()
+                    If k = 1 Then TRANS.Rollback()
                     Exit Sub
                 End If
             End If
             TRANS.Commit()
+            On Error GoTo PrintErr
 
             MsgBox("ReceiptNo : " & tdacckode, MsgBoxStyle.Information Or MsgBoxStyle.MsgBoxSetForeground, "S.Solsatro")
             'Recpit Print Code Manually Added Start
@@ -809,7 +812,9 @@ ErrHand:
         Else
             MsgBox("No Record Save")
         End If
-
+        Exit Sub
+PrintErr:
+        MsgBox(Err.Description)
     End Sub
 
 End Class
