@@ -111,7 +111,7 @@ Partial Public Class FrmHouseRentReceipt
             End If
             StrRno = Val(.Item(.Row, "RefNo") & "")
             StrCusCode = Val(.Item(.Row, "CusCode") & "")
-            MobileNo = Val(.Item(.Row, "Cell") & "")
+            MobileNo = Trim(.Item(.Row, "Cell") & "")
             TxtPhone.Text = MobileNo
             SMSSendYN = True
             TxtParty.Text = Trim(.Item(.Row, "PartyName") & "")
