@@ -53,9 +53,11 @@ Partial Public Class FrmHouseRentReceipt
                 SQ = "select * from Collection C where refno=" & Val(.Item(.Row, "RefNo") & "") & " and RecIssNo=" & Val(.Item(.Row, "RecIssNo") & "") & " and Branch=" & Val(.Item(.Row, "Branch") & "") & " and reciss='R' and YearControl='" & Replace(Trim(.Item(.Row, "YearControl") & ""), "'", "''") & "' and RDate='" & Format(.Item(.Row, "RDate"), "dd/MMM/yyyy") & "' and cashcountercode='" & Replace(Trim(.Item(.Row, "CashCounterCode") & ""), "'", "''") & "' and node_id='" & Replace(Trim(.Item(.Row, "Node_Id") & ""), "'", "''") & "' and isnull(bckup,'')='Y'"
                 Dim RP As SqlDataReader = conset.SKDATA(SQ, conset.TranCon)
                 If RP.Read = True Then
+                    RP.Close()
                     MsgBox("Not Allow Delete")
                     Exit Sub
                 End If
+                RP.Close()
                 If MsgBox("Confirm Delete", vbYesNo, "R.Anand") = vbYes Then
                     Dim DelFlg As Boolean = False
                     Dim DeReason As String
@@ -90,14 +92,19 @@ Partial Public Class FrmHouseRentReceipt
             Dim sFname As String = ""
             SaveFile.Filter = "(*.xls)|*.xls"
             ' Cancelling leaves sFname empty, so the check below stops the export.
-            If SaveFile.ShowDialog() = System.Windows.Forms.DialogResult.OK Then sFname = SaveFile.FileName : SaveFile.Dispose()
+            If SaveFile.ShowDialog() = System.Windows.Forms.DialogResult.OK Then sFname = SaveFile.FileName
+            SaveFile.Dispose()
 
             If Trim(sFname) = "" Then MsgBox("InValid File") : Exit Sub
             ' The spreadsheet is written before Excel is started, so the file exists even if Excel
             ' cannot be opened.
             Msf.SaveExcel(sFname, "RENTREPORT", FileFlags.IncludeFixedCells)
-            Dim mXLApp As Object
-            mXLApp = CreateObject("Excel.Application")
+            Dim mXLApp As Object = Nothing
+            Try
+                mXLApp = CreateObject("Excel.Application")
+            Catch ex As Exception
+                mXLApp = Nothing
+            End Try
             If mXLApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. " & "This operation requires MS Excel to be installed on " & "this machine.", MsgBoxStyle.Critical)
                 Exit Sub
@@ -107,7 +114,7 @@ Partial Public Class FrmHouseRentReceipt
         End If
     End Sub
     Private Sub RecPrint()
-        SKPrintDialog.ShowDialog()
+        If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
         ' One copy is always printed, whatever count was entered in the dialog.
         SKPrint.PrinterSettings.Copies = 1
