@@ -184,6 +184,7 @@ SkipCash:
                 End If
             End If
         End If
+        RdBillNoPropSet.Close()
 
 
         Dim Ypos1 As Integer
@@ -239,6 +240,7 @@ SkipCash:
             AppMob = Trim(strText)
             ShopNo = Trim(RdSubCus!EmployeeNo & "")
         End If
+        RdSubCus.Close()
 
 
 
@@ -341,11 +343,20 @@ SkipCash:
             MsgBox("Invalid Entry")
             RdBillNoPropSet.Close()
             FileClose(1)
+            DisposeAll(Pn, SBrush, FntItem, FntColTitle, FntCardBillNo, FntTitle, FntFooter, FntFooterB, FntTimeNewRoman8, FntTimeNewRoman10B, FntTimeNewRoman10, FntTimeNewRoman11B, FntTimeNewRoman11, FntTimeNewRoman12B, FntTimeNewRoman12, FntTimeNewRoman14B, FntTimeNewRoman14, FntTimeNewRoman15, Fnt)
             Exit Sub
         End If
+        RdBillNoPropSet.Close()
+        DisposeAll(Pn, SBrush, FntItem, FntColTitle, FntCardBillNo, FntTitle, FntFooter, FntFooterB, FntTimeNewRoman8, FntTimeNewRoman10B, FntTimeNewRoman10, FntTimeNewRoman11B, FntTimeNewRoman11, FntTimeNewRoman12B, FntTimeNewRoman12, FntTimeNewRoman14B, FntTimeNewRoman14, FntTimeNewRoman15, Fnt)
         e.HasMorePages = False
 
 
+    End Sub
+
+    Private Sub DisposeAll(ByVal ParamArray Items() As IDisposable)
+        For Each Item As IDisposable In Items
+            If Item IsNot Nothing Then Item.Dispose()
+        Next
     End Sub
 
 End Class
