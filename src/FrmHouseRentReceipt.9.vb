@@ -176,8 +176,8 @@ Partial Public Class FrmHouseRentReceipt
     Private Sub cboProject_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboProject.Enter
         BackColorSk(sender, 1)
     End Sub
-    Private Sub cboProject_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboProject.GotFocus
-        ' This runs on every focus, so any earlier choice is replaced by the first item. F4 then
+    Private Sub cboProject_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboProject.Enter
+        ' This runs each time the box is entered, so any earlier choice is replaced by the first item. F4 then
         ' opens the dropdown, even when the list is empty.
         If cboProject.Items.Count > 0 Then
             cboProject.Text = cboProject.Items(0)
