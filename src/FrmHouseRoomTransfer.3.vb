@@ -92,6 +92,7 @@ L0:
                     TxtBal.Focus()
                     Exit Sub
                 End If
+L2:
                 Do
                     DrRsData = SKDATA("Select * from BControl where isnull(Lok,'')<>'Y'", TranCon)
                     If DrRsData.Read = True Then
@@ -115,9 +116,10 @@ L0:
                 Loop
                 TRANS = TranCon.BeginTransaction
                 RevGo = 1
-                If StrSql.Connection.State <> ConnectionState.Closed Then StrSql.Connection.Close()
-                StrSql = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
-                StrSql.Connection.Open()
+                StrSql = New SqlCommand("Update Bcontrol set Lok='Y' where isnull(Lok,'')<>'Y'", TranCon)
+                StrSql.Transaction = TRANS
+                If StrSql.ExecuteNonQuery() = 0 Then TRANS.Rollback() : GoTo L2
+                StrSql.CommandText = "Select * from " & TRANDB & ".Dbo.BControl"
                 StrSql.ExecuteNonQuery()
                 MainForm.RSS = StrSql.ExecuteReader
                 RecIssNo = 1
@@ -566,8 +568,8 @@ L0:
                 StrInsert = StrInsert & "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',"
                 StrColumn = StrColumn & "Deli"
                 StrInsert = StrInsert & "'N'"
-                StrSql.CommandText = "insert into Trans(" & StrColumn & ") values (" & StrInsert & ")"
-                StrSql.ExecuteNonQuery()
+                MainForm.StrSqlT.CommandText = "insert into " & MAINDB & ".Dbo.Trans(" & StrColumn & ") values (" & StrInsert & ")"
+                MainForm.StrSqlT.ExecuteNonQuery()
                 StrColumn = "M_Date,"
                 StrInsert = "'" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "',"
                 StrColumn = StrColumn & "Due,"
@@ -632,12 +634,12 @@ L0:
                 StrInsert = StrInsert & "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',"
                 StrColumn = StrColumn & "Deli"
                 StrInsert = StrInsert & "'N'"
-                StrSql.CommandText = "insert into Trans(" & StrColumn & ") values (" & StrInsert & ")"
-                StrSql.ExecuteNonQuery()
-                StrSql.CommandText = "update TRANS set deli='Y' WHERE ShopRefNo=" & Val(StrRno) & ""
-                StrSql.ExecuteNonQuery()
-                StrSql.CommandText = "update party set deli='Y',DeliDate='" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "' WHERE isnull(Deli,'')<>'Y' and BRefNo=" & Val(StrRno) & ""
-                StrSql.ExecuteNonQuery()
+                MainForm.StrSqlT.CommandText = "insert into " & MAINDB & ".Dbo.Trans(" & StrColumn & ") values (" & StrInsert & ")"
+                MainForm.StrSqlT.ExecuteNonQuery()
+                MainForm.StrSqlT.CommandText = "update " & MAINDB & ".Dbo.TRANS set deli='Y' WHERE ShopRefNo=" & Val(StrRno) & ""
+                MainForm.StrSqlT.ExecuteNonQuery()
+                MainForm.StrSqlT.CommandText = "update " & MAINDB & ".Dbo.party set deli='Y',DeliDate='" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "' WHERE isnull(Deli,'')<>'Y' and BRefNo=" & Val(StrRno) & ""
+                MainForm.StrSqlT.ExecuteNonQuery()
                 StrColumn = "DoorNo,"
                 StrInsert = "'" & Replace(UCase(Trim(TxtDoorNoTransfer.Text)), "'", "''") & "',"
                 StrColumn = StrColumn & "shopno,"
@@ -656,8 +658,8 @@ L0:
                 StrInsert = StrInsert & "'" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "',"
                 StrColumn = StrColumn & "Deli"
                 StrInsert = StrInsert & "'N'"
-                StrSql.CommandText = "insert into Party(" & StrColumn & ") values (" & StrInsert & ")"
-                StrSql.ExecuteNonQuery()
+                MainForm.StrSqlT.CommandText = "insert into " & MAINDB & ".Dbo.Party(" & StrColumn & ") values (" & StrInsert & ")"
+                MainForm.StrSqlT.ExecuteNonQuery()
 
                 StrColumn = "M_Date,"
                 StrInsert = "'" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "',"
@@ -723,8 +725,8 @@ L0:
                 StrInsert = StrInsert & "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',"
                 StrColumn = StrColumn & "Deli"
                 StrInsert = StrInsert & "'N'"
-                StrSql.CommandText = "insert into Trans(" & StrColumn & ") values (" & StrInsert & ")"
-                StrSql.ExecuteNonQuery()
+                MainForm.StrSqlT.CommandText = "insert into " & MAINDB & ".Dbo.Trans(" & StrColumn & ") values (" & StrInsert & ")"
+                MainForm.StrSqlT.ExecuteNonQuery()
                 StrColumn = "M_Date,"
                 StrInsert = "'" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "',"
                 StrColumn = StrColumn & "Due,"
@@ -789,10 +791,10 @@ L0:
                 StrInsert = StrInsert & "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',"
                 StrColumn = StrColumn & "Deli"
                 StrInsert = StrInsert & "'N'"
-                StrSql.CommandText = "insert into Trans(" & StrColumn & ") values (" & StrInsert & ")"
-                StrSql.ExecuteNonQuery()
+                MainForm.StrSqlT.CommandText = "insert into " & MAINDB & ".Dbo.Trans(" & StrColumn & ") values (" & StrInsert & ")"
+                MainForm.StrSqlT.ExecuteNonQuery()
             End With
-            If Len(Trim(MobileNo)) <= 12 And SMSSendYN = True Then
+            If Len(Trim(MobileNo)) > 0 And Len(Trim(MobileNo)) <= 12 And SMSSendYN = True And UCase(Trim(compcode)) = "SRRA8" Then
                 Dim Message As String = ""
                 StrColumn = "Message"
                 If UCase(Trim(compcode)) = "SRRA8" Then
@@ -844,14 +846,16 @@ L0:
 L1:
             If Trim(Err.Description) <> "" Then
                 If MsgBox(Err.Description + "Are You Continue", MsgBoxStyle.YesNo) = vbYes Then
-                    Err.Description = "" : GoTo L0
+                    If TRANS IsNot Nothing AndAlso TRANS.Connection IsNot Nothing Then TRANS.Rollback()
+                    Err.Description = "" : Resume L0
                 Else
                     Err.Description = ""
-                    TRANS.Rollback()
+                    If TRANS IsNot Nothing AndAlso TRANS.Connection IsNot Nothing Then TRANS.Rollback()
                 End If
             Else
                 TRANS.Commit()
                 MsgBox("Refund No : " & RecIssNo, MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "S.Solsatro")
+                On Error Resume Next
                 FileOpen(1, SKCurDir & "\SupSalPrint.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
                 PrintLine(1, "RefNo" & Space(7) & ":" & Val(RefNo))
                 PrintLine(1, "RecIssNo" & Space(4) & ":" & Val(RecIssNo))
@@ -859,6 +863,7 @@ L1:
                 PrintLine(1, "YearControl" & Space(1) & ":" & Trim(YearControify))
                 PrintLine(1, "BillDate" & Space(4) & ":" & Format(DtpTranDate.Value, "dd/MMM/yyyy"))
                 FileClose(1)
+                On Error GoTo 0
                 If MsgBox("Do You Want Print", MsgBoxStyle.YesNo) = vbYes Then
                     RecPrint()
                 End If
