@@ -101,7 +101,7 @@ Partial Public Class FrmHouseRoomTransfer
                 End If
                 StrRno = Val("" & .Item(.Row, "RefNo") & "")
                 StrCusCode = Val("" & .Item(.Row, "CusCode") & "")
-                MobileNo = Val("" & .Item(.Row, "Cell") & "")
+                MobileNo = Trim("" & .Item(.Row, "Cell") & "")
                 TxtPhone.Text = MobileNo
                 SMSSendYN = True
                 TxtParty.Text = Trim("" & .Item(.Row, "PartyName") & "")
@@ -209,6 +209,7 @@ Partial Public Class FrmHouseRoomTransfer
                 If Trim(CmbParty.Text) = "" Then
                     MsgBox("Account Name Invalid")
                     CmbParty.Focus()
+                    Exit Sub
                 End If
                 If Val(TxtAmount.Text) < 0 Then
                     MsgBox("Invalid Advance")
@@ -297,8 +298,8 @@ Partial Public Class FrmHouseRoomTransfer
             Sfile.Filter = "(*.xls)|*.xls"
             If Sfile.ShowDialog = Windows.Forms.DialogResult.OK Then
                 ExcelPath = Sfile.FileName
-                Sfile.Dispose()
             End If
+            Sfile.Dispose()
             ' Cancelling the dialog leaves the path empty and ends here.
             If Trim(ExcelPath) = "" Then
                 MsgBox("InValid File")
@@ -308,8 +309,12 @@ Partial Public Class FrmHouseRoomTransfer
             ' the sheet.
             Msf.SaveExcel(ExcelPath, "ADVANCERECEIPTREPORT", FileFlags.IncludeFixedCells)
 
-            Dim xlApp As Object
-            xlApp = CreateObject("Excel.Application")
+            Dim xlApp As Object = Nothing
+            Try
+                xlApp = CreateObject("Excel.Application")
+            Catch ex As Exception
+                xlApp = Nothing
+            End Try
             If xlApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. " & "This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
@@ -320,7 +325,7 @@ Partial Public Class FrmHouseRoomTransfer
         End If
     End Sub
     Private Sub RecPrint()
-        SKPrintDialog.ShowDialog()
+        If SKPrintDialog.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
         SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
         ' The printer chosen in the dialog is used, and exactly one copy is printed.
         SKPrint.PrinterSettings.Copies = 1
