@@ -209,7 +209,7 @@ ULTRAERR:       MsgBox(Err.Description)
 ULTRAERR:   If Trim(Err.Description) = "" Then GoTo line
             MsgBox(Err.Description)
 ' Reached on a duplicate name or on an error; the insert on CMHOUSE1 is undone before leaving.
-LINE1:      TRANS1.Rollback()
+LINE1:      If TRANS1 IsNot Nothing Then TRANS1.Rollback()
             GoTo EXITHERE
 line:       TRANS1.Commit()
             MsgBox("Saved", MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "S.Solsatro")
@@ -217,7 +217,7 @@ line:       TRANS1.Commit()
             ' the same type.
             CmdAdd_Click(CmdAdd, SKClick)
             CmdView_Click(CmdView, SKClick)
-EXITHERE:
+EXITHERE:   If CMHOUSE1 IsNot Nothing Then CMHOUSE1.Close()
         End If
     End Sub
 
