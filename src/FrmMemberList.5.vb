@@ -43,7 +43,7 @@ Partial Public Class FrmMemberList
                         CoverPrintYN = True
                         SplPrint = False
                         If MsgBox("Special Print", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "S.Solsatro") = MsgBoxResult.Yes Then SplPrint = True
-                        SKPrintDialog.ShowDialog()
+                        If SKPrintDialog.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
                         SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
                         SKPrint.PrinterSettings.Copies = 1
                         SKPrint.DefaultPageSettings.Landscape = False
@@ -110,7 +110,7 @@ Partial Public Class FrmMemberList
                     End If
                     If MsgBox("Selected Rows Count = " & DlgRows & " Are You Member Card Print", MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.DefaultButton2, "S.Solsatro") = MsgBoxResult.Yes Then
                         PrnLine = .Rows.Fixed
-                        SKPrintDialog.ShowDialog()
+                        If SKPrintDialog.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
                         SKPrint1.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
                         SKPrint1.PrinterSettings.Copies = 1
                         SKPrint1.DefaultPageSettings.Landscape = False
@@ -224,8 +224,8 @@ Partial Public Class FrmMemberList
                 xlSave.Filter = "(*.xls)|*.xls"
                 If xlSave.ShowDialog() = Windows.Forms.DialogResult.OK Then
                     FilePath = xlSave.FileName
-                    xlSave.Dispose()
                 End If
+                xlSave.Dispose()
                 If Trim(FilePath) = "" Then
                     MsgBox("InValid File")
                     Exit Sub
@@ -233,7 +233,7 @@ Partial Public Class FrmMemberList
                 ' The grid is exported with its fixed header cells, then the file is opened in a
                 ' late-bound Excel instance that is left visible for the user.
                 Msf.SaveExcel(FilePath, "MEMBERLIST", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-                Dim ExcelApp As Object = CreateObject("Excel.Application")
+                Dim ExcelApp As Object = CreateExcelApp()
                 If ExcelApp Is Nothing Then
                     MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                     Exit Sub
@@ -325,15 +325,24 @@ Partial Public Class FrmMemberList
 TRBegin:
                 If Trim(Err.Description) <> "" Then
                     MsgBox(Err.Description)
-                    trn.Rollback() 'Rollback All
+                    If trn IsNot Nothing Then trn.Rollback() 'Rollback All
                 Else
                     trn.Commit() 'Commit
                     MsgBox("Cover Order UpDate Success", vbInformation + vbMsgBoxSetForeground, "S.Solsatro")
                 End If
+                If Conm IsNot Nothing Then Conm.Dispose()
                 'Transaction Code End
             End If
 
         End With
     End Sub
+
+    Private Function CreateExcelApp() As Object
+        Try
+            Return CreateObject("Excel.Application")
+        Catch ex As Exception
+            Return Nothing
+        End Try
+    End Function
 
 End Class
