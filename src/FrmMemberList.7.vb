@@ -178,7 +178,7 @@ Partial Public Class FrmMemberList
                             If ChkMemberNoPrint.Checked = True Then
                                 ' At 465 the number starts 15 units past the right edge of a
                                 ' 250-wide barcode drawn from 200.
-                                e.Graphics.DrawString(E1, entityFont4, Brushes.Black, 465, Y * 25)
+                                e.Graphics.DrawString(E1, entityFont4, Brushes.Black, CSng(IIf(Len(Trim(_c1BarCode.Text)) < 14, 465, Len(Trim(_c1BarCode.Text)) * 20 + 215)), Y * 25)
                             End If
 
                             ' Two rows move the name from 150 to 200, clearing the 40-unit-tall
@@ -243,12 +243,24 @@ Partial Public Class FrmMemberList
 
 
                     End If
+                    MA.Close()
                 End If
             End With
             ' Each print run produces exactly one page.
             e.HasMorePages = False
 
         End If
+
+        MyPen.Dispose()
+        MyPen1.Dispose()
+        entityFont1.Dispose()
+        entityFont2.Dispose()
+        entityFont3.Dispose()
+        entityFont4.Dispose()
+        entityFont5.Dispose()
+        format.Dispose()
+        format1.Dispose()
+        sf.Dispose()
 
     End Sub
 
