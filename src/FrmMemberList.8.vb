@@ -108,6 +108,16 @@ Partial Public Class FrmMemberList
             End If
             ' Each event prints one card.
             e.HasMorePages = False
+            pg4.Dispose()
+            pg4A.Dispose()
+            aF3.Dispose()
+            aH3.Dispose()
+            aH6.Dispose()
+            bF8.Dispose()
+            cF.Dispose()
+            sf.Dispose()
+            sf1.Dispose()
+            sf2.Dispose()
         Else
         End If
     End Sub
