@@ -114,7 +114,7 @@ Public Class FrmRecTypeMaster
         ' The account code is the number after the backtick. For "ST MARY`12", InStr gives 8, Mid
         ' from 9 gives "12", and Val gives 12. Text without a backtick yields the whole name,
         ' whose Val is 0, so it is rejected.
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then MsgBox("Account Name Invalid") : CmbParty.Focus() : Exit Sub
+        If InStr(Trim(CmbParty.Text), "`") = 0 OrElse Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) = 0 Then MsgBox("Account Name Invalid") : CmbParty.Focus() : Exit Sub
         If Trim(CboCouponName.Text) = "" Then
             MsgBox("Invalid TypeName")
             Exit Sub
@@ -140,7 +140,7 @@ Public Class FrmRecTypeMaster
         If EntMode = 2 Then MsgAns = MsgBox("Do You Want Edit Record", MsgBoxStyle.Question + vbYesNo, "Lantalor Question?")
         Dim IntCount As Integer = 0
         Dim NewRecTypeCode As Double
-        If MsgAns = vbYes Then
+        If Val(MsgAns) = vbYes Then
             ' A new type takes the lowest unused RecTypeCode, found by probing upward from 1. If
             ' codes 1, 2 and 4 exist, the new code is 3.
             NewRecTypeCode = 1
@@ -205,7 +205,7 @@ Public Class FrmRecTypeMaster
                     StrInsert += "'N',"
                 End If
                 StrColumn += "AccountCode,"
-                StrInsert += Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrInsert += Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & ","
                 StrColumn += "Branch,"
                 StrInsert += Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & ","
                 StrColumn += "ProjectCode,"
@@ -237,7 +237,7 @@ Public Class FrmRecTypeMaster
                 StrColumn += "OrdPieces=0,"
                 StrColumn += "SubCode=0,"
                 If ChkActive.Checked Then StrColumn += "Active='Y'," Else StrColumn += "Active='N',"
-                StrColumn += "AccountCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrColumn += "AccountCode=" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & ","
                 StrColumn += "Branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & ","
                 StrColumn += "ProjectCode=" & Val(Trim(Mid(cboProject.Text, InStr(Trim(cboProject.Text), "`") + 1))) & ","
                 StrColumn += "Edistaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ","
@@ -255,7 +255,7 @@ Public Class FrmRecTypeMaster
 OnSaveErr:
             If Trim(Err.Description) <> "" Then
                 MsgBox(Err.Description)
-                TRANS.Rollback()
+                If TRANS IsNot Nothing AndAlso TRANS.Connection IsNot Nothing Then TRANS.Rollback()
             Else
                 TRANS.Commit()
                 If EntMode = 1 Then
@@ -301,6 +301,7 @@ OnSaveErr:
         DaCommon = New SqlDataAdapter(StrSql, CN)
         DsCommon = New DataSet
         DaCommon.Fill(DsCommon, "SKRecType" & Node_Id)
+        CN.Close()
 
         With Msf
             .DataSource = Nothing
@@ -401,6 +402,7 @@ OnSaveErr:
             DaCommon = New SqlDataAdapter(StrSql, CN)
             DsCommon = New DataSet
             DaCommon.Fill(DsCommon, "SKRecType" & Node_Id)
+            CN.Close()
 
             With Msf
                 .DataSource = Nothing
@@ -495,13 +497,18 @@ OnSaveErr:
             Dim fname As String = ""
             sw.Filter = "(*.xls)|*.xls"
             If sw.ShowDialog = Windows.Forms.DialogResult.OK Then
-                fname = sw.FileName : sw.Dispose()
+                fname = sw.FileName
             End If
+            sw.Dispose()
             If Trim(fname) = "" Then MsgBox("InValid File") : Exit Sub
             ' The grid is written first, including fixed cells. Excel is then started by
             ' automation only to open the saved file for the user.
             Msf.SaveExcel(fname, "TypeMATER", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            Dim xlApp As Object = CreateObject("Excel.Application")
+            Dim xlApp As Object = Nothing
+            Try
+                xlApp = CreateObject("Excel.Application")
+            Catch ex As Exception
+            End Try
             If xlApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
@@ -566,9 +573,9 @@ hoerr:
                 MsgBox("Account Name Invalid")
                 Exit Sub
             End If
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then MsgBox("Account Name Invalid") : Exit Sub
+            If InStr(Trim(CmbParty.Text), "`") = 0 OrElse Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) = 0 Then MsgBox("Account Name Invalid") : Exit Sub
 
-            MainForm.StrSql = New SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & "", MainCon)
+            MainForm.StrSql = New SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & "", MainCon)
             If MainForm.StrSql.Connection.State <> 0 Then MainForm.StrSql.Connection.Close()
             MainForm.StrSql.Connection.Open()
             MainForm.StrSql.ExecuteNonQuery()
