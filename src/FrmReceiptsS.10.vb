@@ -17,6 +17,7 @@ Partial Public Class FrmReceiptsS
         DbCON = New SqlConnection
         DbCON.ConnectionString = TranStr
         DbCON.Open()
+        Try
 
         Dim Trnstr As String, TrueAmount As Double
         Dim DaView As SqlDataAdapter, daViewTo As SqlDataAdapter, daViewB As SqlDataAdapter
@@ -480,6 +481,9 @@ Partial Public Class FrmReceiptsS
             .Cols(27).Visible = False : .Cols(28).Visible = False : .Cols(29).Visible = False : .Cols(30).Visible = False : .Cols(31).Visible = False : .Cols(32).Visible = False
             .Refresh()
         End With
+        Finally
+            DbCON.Dispose()
+        End Try
     End Sub
 
 End Class
