@@ -16,7 +16,7 @@ Partial Class FrmReceiptsS
 
             ' The text after the backtick is the account code. If there is no backtick, the whole
             ' text is read, which gives 0. An amount in TxtOthers needs a non-zero code.
-            If Val(TxtOthers.Text) <> 0 And Val(Trim(Mid(CboOthers.Text, InStr(Trim(CboOthers.Text), "`") + 1))) = 0 Then
+            If Val(TxtOthers.Text) <> 0 And Val(Trim(Mid(CboOthers.Text, InStr(CboOthers.Text, "`") + 1))) = 0 Then
                 MsgBox("Invlid Other A/C Name")
             Else
                 TxtTDS.Focus()
@@ -40,6 +40,7 @@ Partial Class FrmReceiptsS
                     .Items.Add(IIf(Trim(MainForm.RSS("CusName") & "") = "", "", Trim(MainForm.RSS("CusName") & "") & "`" & IIf(MainForm.RSS("CusCode") & "" = "", "", MainForm.RSS("CusCode") & "")))
                     R = R + 1
                 Loop
+                MainForm.RSS.Close()
                 If R > 0 Then
                     .Text = .Items(0)
                     .Focus()
@@ -104,7 +105,7 @@ Partial Class FrmReceiptsS
                 ' count.
                 .PrintGrid("COLLETORS" + " " + "ABSTRUCT REPORT", C1.Win.C1FlexGrid.PrintGridFlags.FitToPageWidth Or _
                             C1.Win.C1FlexGrid.PrintGridFlags.RepeatFixedRows Or C1.Win.C1FlexGrid.PrintGridFlags.ShowColor _
-                             Or C1.Win.C1FlexGrid.PrintGridFlags.ShowPageNumbers, Heading, " \tPage {0} of {1}")
+                             Or C1.Win.C1FlexGrid.PrintGridFlags.ShowPageNumbers, Heading, " " & vbTab & "Page {0} of {1}")
 
             ElseIf e.KeyCode = Keys.F4 Then
 
@@ -116,8 +117,8 @@ Partial Class FrmReceiptsS
 
                 If SaveFileDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
                     newFileToSave = SaveFileDialog.FileName
-                    SaveFileDialog.Dispose()
                 End If
+                SaveFileDialog.Dispose()
 
                 ' A cancelled dialog leaves the name empty and ends here.
                 If Trim(newFileToSave) = "" Then
@@ -130,7 +131,11 @@ Partial Class FrmReceiptsS
 
 
                     Dim appl As Object
-                    appl = CreateObject("Excel.Application", "")
+                    Try
+                        appl = CreateObject("Excel.Application", "")
+                    Catch ex As Exception
+                        appl = Nothing
+                    End Try
 
                     If appl Is Nothing Then
                         MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
