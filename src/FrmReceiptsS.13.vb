@@ -41,8 +41,8 @@ Partial Public Class FrmReceiptsS
             oFileDialog.Filter = "(*.xls)|*.xls"
             If oFileDialog.ShowDialog() = DialogResult.OK Then
                 fName = oFileDialog.FileName
-                oFileDialog.Dispose()
             End If
+            oFileDialog.Dispose()
             ' A cancelled dialog leaves fName empty, so cancelling also shows this message and
             ' nothing is saved.
             If Trim(fName) = "" Then
@@ -52,7 +52,11 @@ Partial Public Class FrmReceiptsS
             ' The workbook is written before Excel is started, so the file exists even when Excel
             ' cannot be opened.
             MsfView.SaveExcel(fName, "ReceiptReport", FileFlags.IncludeFixedCells)
-            xlApp = CreateObject("Excel.Application")
+            Try
+                xlApp = CreateObject("Excel.Application")
+            Catch ex As Exception
+                xlApp = Nothing
+            End Try
             If xlApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
