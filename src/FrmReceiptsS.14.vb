@@ -184,6 +184,7 @@ Partial Public Class FrmReceiptsS
                         If Trim(AdNo) <> "" Then
                             CustEmailID = Trim(AdNo)
                         End If
+                        rs.Close()
 
                         ' The party text is the name and code joined by a backtick. For example,
                         ' CusCode 42 gives "Name`42".
@@ -197,6 +198,7 @@ Partial Public Class FrmReceiptsS
                         CmbParty_Leave(CmbParty, e)
                         TxtAmount.Focus()
                     Else
+                        rs.Close()
                         MsgBox("Invalid Member No")
                     End If
                 Else
