@@ -340,13 +340,21 @@ Partial Public Class FrmReceiptsS
             MsgBox("Invalid Entry", MsgBoxStyle.OkOnly)
             ReaderCheckEx.Close()
             FileClose(1)
+            DisposeAll(BlackPen, Font6, Font6B, Font8, Font8B, Font9, Font9B, Font10, Font10B, Font11, Font11B, Font12, Font12B, Font14, Font14B, TitleFont, MonoFont, Fon, BlackBrush)
             Exit Sub
 
         End If
 
         ' The receipt always fits on one page.
         e.HasMorePages = False
+        DisposeAll(BlackPen, Font6, Font6B, Font8, Font8B, Font9, Font9B, Font10, Font10B, Font11, Font11B, Font12, Font12B, Font14, Font14B, TitleFont, MonoFont, Fon, BlackBrush)
 
+    End Sub
+
+    Private Sub DisposeAll(ByVal ParamArray items() As IDisposable)
+        For Each item As IDisposable In items
+            If item IsNot Nothing Then item.Dispose()
+        Next
     End Sub
 
     Private Sub TxtSubNo_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtSubNo.TextChanged
