@@ -30,13 +30,13 @@ Partial Public Class FrmReceiptsS
         End If
         ' The party code is the number after the "`" in the combo text, so "NAME `125" gives 125.
         ' Text with no "`" is read from its start, and zero or non-numeric text is rejected.
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+        If InStr(Trim(CmbParty.Text), "`") = 0 OrElse Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) = 0 Then
             MsgBox("Invalid Party Name", MsgBoxStyle.OkOnly)
 
             Exit Sub
         End If
         ' An other-account code is required only when TxtOthers holds a nonzero amount.
-        If Val(TxtOthers.Text) <> 0 And Val(Trim(Mid(CboOthers.Text, InStr(Trim(CboOthers.Text), "`") + 1))) = 0 Then
+        If Val(TxtOthers.Text) <> 0 And Val(Trim(Mid(CboOthers.Text, InStr(CboOthers.Text, "`") + 1))) = 0 Then
             MsgBox("Invlid Other A/C Name", MsgBoxStyle.OkOnly)
             Exit Sub
         End If
@@ -193,15 +193,17 @@ L2:
             '-----------Start Trans
 L3:         TRANS = TranCon.BeginTransaction
             UNqTid = 1
-            ' This read goes through MainCon, outside TRANS. The next reference number is the
-            ' stored RefNo + 1: a stored 41 gives 42, and a missing row or null RefNo gives 0.
+            ' This read goes through TranCon inside TRANS and holds an update lock on BControl.
+            ' The next reference number is the stored RefNo + 1: a stored 41 gives 42, and a
+            ' missing row or null RefNo gives 0.
             If s1.Connection.State <> ConnectionState.Closed Then
                 s1.Connection.Close()
             End If
             s1 = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
             s1.Connection.Open()
             s1.ExecuteNonQuery()
-            MainForm.RSS = s1.ExecuteReader
+            Dim s2 As New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl with (updlock)", TranCon, TRANS)
+            MainForm.RSS = s2.ExecuteReader
             Dim FestivalRecNo As Long
             ' This is the receipt number used when BillControl has no earlier GENERAL RECEIPTS
             ' number.
@@ -268,11 +270,11 @@ L3:         TRANS = TranCon.BeginTransaction
                 MainForm.StrSqlT.ExecuteNonQuery()
                 ' The time is written unpadded as hour:minute:second, so 9 hours, 5 minutes and 7
                 ' seconds becomes '9:5:7'.
-                MainForm.StrSqlT.CommandText = "Update Collection set Transfered='',de='Y',DESTAFF=" & CStr(Val(UserCode)) & ",dedated='" & Now.ToString("dd/MMM/yyyy") & "',DEtime='" & CStr(Now.Hour) & ":" & CStr(Now.Minute) & ":" & CStr(Now.Second) & "' where RecIssNo=" & CStr(Val(ERecIssNo)) & " and RefNo=" & CStr(Val(ERefNo)) & " and YearControl =" & Trim(EYearControl) & " and Rdate='" & ERDate & "'"
+                MainForm.StrSqlT.CommandText = "Update Collection set Transfered='',de='Y',DESTAFF=" & CStr(Val(UserCode)) & ",dedated='" & Now.ToString("dd/MMM/yyyy") & "',DEtime='" & CStr(Now.Hour) & ":" & CStr(Now.Minute) & ":" & CStr(Now.Second) & "' where RecIssNo=" & CStr(Val(ERecIssNo)) & " and RefNo=" & CStr(Val(ERefNo)) & " and YearControl ='" & SqlLiteralText(Trim(EYearControl)) & "' and Rdate='" & ERDate & "'"
                 MainForm.StrSqlT.ExecuteNonQuery()
                 MainForm.StrSqlT.Parameters.Clear()
                 MainForm.StrSqlT.Parameters.AddWithValue("@BillType", Trim(CboFestival.Text))
-                MainForm.StrSqlT.CommandText = "Update MemberTrans set Transfered='',de='Y',DESTAFF=" & CStr(Val(UserCode)) & ",dedated='" & Now.ToString("dd/MMM/yyyy") & "',DEtime='" & CStr(Now.Hour) & ":" & CStr(Now.Minute) & ":" & CStr(Now.Second) & "' where isnull(BillTypes,'') =(@BillType) and RecIssNo=" & CStr(Val(ERecIssNo)) & " and RefNo=" & CStr(Val(ERefNo)) & " and YearControl =" & Trim(EYearControl) & " and Rdate='" & ERDate & "'"
+                MainForm.StrSqlT.CommandText = "Update MemberTrans set Transfered='',de='Y',DESTAFF=" & CStr(Val(UserCode)) & ",dedated='" & Now.ToString("dd/MMM/yyyy") & "',DEtime='" & CStr(Now.Hour) & ":" & CStr(Now.Minute) & ":" & CStr(Now.Second) & "' where isnull(BillTypes,'') =(@BillType) and RecIssNo=" & CStr(Val(ERecIssNo)) & " and RefNo=" & CStr(Val(ERefNo)) & " and YearControl ='" & SqlLiteralText(Trim(EYearControl)) & "' and Rdate='" & ERDate & "'"
                 MainForm.StrSqlT.ExecuteNonQuery()
                 BillNo = EBillNo
             Else
@@ -297,9 +299,10 @@ L3:         TRANS = TranCon.BeginTransaction
                 ' to 'N' just before the commit. Edit mode writes RefNo without setting Lok.
                 MainForm.StrSqlT.CommandText = "Update Bcontrol set Lok='Y',RefNo=" & CStr(TmpRefNo)
                 MainForm.StrSqlT.ExecuteNonQuery()
-                ' A manual receipt number replaces the computed one before BillControl is updated,
-                ' so the counter jumps to whatever was typed.
-                If ChkManualBillNo.Checked = True Then
+                ' A manual receipt number, or the one typed for type codes 10, 11 and 12, replaces
+                ' the computed one before BillControl is updated, so the counter jumps to whatever
+                ' was typed.
+                If ChkManualBillNo.Checked = True Or Val(TmpFestivalCode) = 10 Or Val(TmpFestivalCode) = 11 Or Val(TmpFestivalCode) = 12 Then
                     FestivalRecNo = Val(TxtReceiptNo.Text)
                 End If
                 ' Type codes 10, 11 and 12 advance their own BillControl row. Every other type
@@ -422,7 +425,7 @@ L3:         TRANS = TranCon.BeginTransaction
                 StrInsert = StrInsert & "@Flag,"
                 MainForm.StrSqlT.Parameters.AddWithValue("@Flag", Trim(TmpColl.Items.Item(TotList).SubItems(3).Text))
                 StrColumn = StrColumn & "TCusCode,"
-                StrInsert = StrInsert & CStr(Val(Trim(Mid(Me.CmbParty.Text, InStr(Trim(Me.CmbParty.Text), "`") + 1)))) & ","
+                StrInsert = StrInsert & CStr(Val(Trim(Mid(Me.CmbParty.Text, InStr(Me.CmbParty.Text, "`") + 1)))) & ","
                 StrColumn = StrColumn & "RefNo,"
                 StrInsert = StrInsert & TmpRefNo & ","
                 StrColumn = StrColumn & "RecIssNo,"
@@ -519,7 +522,7 @@ L3:         TRANS = TranCon.BeginTransaction
                 StrColumn = StrColumn & "flag,"
                 StrInsert = StrInsert & "'RE',"
                 StrColumn = StrColumn & "TCusCode,"
-                StrInsert = StrInsert & CStr(Val(Trim(Mid(Me.CmbParty.Text, InStr(Trim(Me.CmbParty.Text), "`") + 1)))) & ","
+                StrInsert = StrInsert & CStr(Val(Trim(Mid(Me.CmbParty.Text, InStr(Me.CmbParty.Text, "`") + 1)))) & ","
                 StrColumn = StrColumn & "RefNo,"
                 StrInsert = StrInsert & TmpRefNo & ","
                 StrColumn = StrColumn & "RecIssNo,"
@@ -575,7 +578,7 @@ L3:         TRANS = TranCon.BeginTransaction
             ' One summary MemberTrans row is written per receipt, using TxtTotal as the amount.
             MainForm.StrSqlT.Parameters.Clear()
             StrColumn = "CusCode,"
-            StrInsert = CStr(Val(Trim(Mid(Me.CmbParty.Text, InStr(Trim(Me.CmbParty.Text), "`") + 1)))) & ","
+            StrInsert = CStr(Val(Trim(Mid(Me.CmbParty.Text, InStr(Me.CmbParty.Text, "`") + 1)))) & ","
             StrColumn = StrColumn & "RDate,"
             StrInsert = StrInsert & "'" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "',"
             StrColumn = StrColumn & "AgainstCusCode,"
@@ -701,11 +704,11 @@ L3:         TRANS = TranCon.BeginTransaction
                 ' The row goes into SMSTable with SEND='N' inside the same transaction, so a
                 ' rollback also removes the queued message.
                 MainForm.StrSqlT.CommandText = "insert into " & MAINDB & ".Dbo.SMSTable(" & StrColumn & ") values (" & TempSMSverTGM & ")"
-                MainForm.StrSqlT.ExecuteNonQuery()
+                If TempSMSText <> "" Then MainForm.StrSqlT.ExecuteNonQuery()
             End If
             ' LastVisitTime only moves forward. It is updated when the stored value is earlier
             ' than the receipt date plus the current time, or when it is empty.
-            MainForm.StrSqlT.CommandText = "update " & MAINDB & ".Dbo.Customer set Transfered='',LastVisitTime='" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & " " & Now.ToString("hh:mm tt") & "' where cuscode=" & CStr(Val(Trim(Mid(Me.CmbParty.Text, InStr(Trim(Me.CmbParty.Text), "`") + 1)))) & " and (LastVisitTime<'" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & " " & Now.ToString("hh:mm tt") & "' or isnull(LastVisitTime,'')='')"
+            MainForm.StrSqlT.CommandText = "update " & MAINDB & ".Dbo.Customer set Transfered='',LastVisitTime='" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & " " & Now.ToString("hh:mm tt") & "' where cuscode=" & CStr(Val(Trim(Mid(Me.CmbParty.Text, InStr(Me.CmbParty.Text, "`") + 1)))) & " and (LastVisitTime<'" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & " " & Now.ToString("hh:mm tt") & "' or isnull(LastVisitTime,'')='')"
             MainForm.StrSqlT.ExecuteNonQuery()
             ' The lock is released inside the same transaction, so a rollback also undoes the
             ' Lok='Y' set earlier.
@@ -719,13 +722,15 @@ L1:
             If Trim(Err.Description) <> "" Then
                 If MsgBox(Err.Description & "Are You Continue", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                     Err.Description = ""
-                    GoTo L1Check
+                    If UNqTid = 1 Then TRANS.Rollback()
+                    Resume L1Check
                 Else
                     Err.Description = ""
-                    TRANS.Rollback()
+                    If UNqTid = 1 Then TRANS.Rollback()
                 End If
             Else
                 TRANS.Commit()
+                On Error GoTo 0
                 MsgBox("ReceiptNo : " & CStr(FestivalRecNo), MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "S.Solsatro")
                 ' OpenMode.Output overwrites this file on every committed save, so it holds only
                 ' the latest receipt.
