@@ -6,7 +6,9 @@ Partial Public Class FrmReceiptsS
 
     Private Sub RecPrint()
 
-        SKPrintDialog.ShowDialog()
+        If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then
+            Exit Sub
+        End If
         ' Only the printer name is taken from the dialog.
         SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
         ' The copy count is fixed at one after the dialog closes, so any count chosen there is
