@@ -50,6 +50,7 @@ Partial Public Class FrmReceiptsS
         ' below.
         yrc = Replace(yrc, "'", "''")
         FileOpen(1, SKCurDir & "\SupSales.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
+        Try
         xx = Trim(COM)
         If Len(xx) <= 20 Then
             ' For a 10-character name, (22 - 10) / 2 gives 6 spaces of padding. Names over 20
@@ -124,7 +125,7 @@ Partial Public Class FrmReceiptsS
                 PrintLine(1, xx)
             End If
 
-            xx = oRs("phone") & "" & oRs("cell") & ""
+            xx = oRs("phone") & IIf(Trim(oRs("phone") & "") = "" Or Trim(oRs("cell") & "") = "", "", ", ") & oRs("cell") & ""
             If Not (Trim(xx) = "") Then
                 xx = LSet(Trim(xx), 46)
                 PrintLine(1, xx)
@@ -138,11 +139,13 @@ Partial Public Class FrmReceiptsS
         oRs = SKDATA("Select * from Collection S where refno=" & Val(pmt) & " and RecIssNo=" & Val(sno) & " and yearcontrol='" & Trim(yrc) & "' and isnull(de,'')<>'Y' and rdate='" & bdate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='R'", TranCon)
         If oRs.Read Then
             caseno = "CARD"
+            oRs.Close()
         Else
             oRs.Close()
             oRs = SKDATA("Select * from Collection S where refno=" & Val(pmt) & " and RecIssNo=" & Val(sno) & " and yearcontrol='" & Trim(yrc) & "' and isnull(de,'')<>'Y' and rdate='" & bdate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='Q'", TranCon)
             If oRs.Read Then
                 caseno = "CHEQUE"
+                oRs.Close()
             Else
                 oRs.Close()
                 caseno = "CASH"
@@ -234,6 +237,7 @@ Partial Public Class FrmReceiptsS
             xx = ""
             PrintLine(1, prn(0) & prn(1) & prn(2) & prn(3))
         Loop
+        oRs.Close()
         xx = "----------------------------------------------"
         PrintLine(1, xx)
         prn(0) = LSet("", 5)
@@ -281,17 +285,21 @@ Partial Public Class FrmReceiptsS
         PrintLine(1, ".")
         PrintLine(1, ChrW(27) & ChrW(105))
         FileClose(1)
+        Catch
+            FileClose(1)
+            Throw
+        End Try
         ' The batch file is written only when missing. An existing one is used as it stands.
         If Dir(SKCurDir & "\SupSalPrint.Bat", FileAttribute.Normal) = "" Then
             FileOpen(1, SKCurDir & "\SupSalPrint.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-            PrintLine(1, "type " & SKCurDir & "\SupSales.txt>Prn")
+            PrintLine(1, "type """ & SKCurDir & "\SupSales.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If
 NEWPRINT:
         ' Shell does not wait, so the reprint prompt can show while printing runs. Each reprint
         ' sends the same SupSales.txt again.
-        Shell(SKCurDir & "\SupSalPrint.Bat", AppWinStyle.MinimizedFocus, False)
+        Shell("""" & SKCurDir & "\SupSalPrint.Bat""", AppWinStyle.MinimizedFocus, False)
 
 
         ' No is the default button, so pressing Enter ends without reprinting.
