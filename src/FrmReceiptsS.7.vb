@@ -48,6 +48,7 @@ Partial Public Class FrmReceiptsS
         Loop
         FileClose(1)
         FileOpen(1, conset.SKCurDir & "\SupSales.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
+        Try
         If UCase(Trim(conset.compcode)) = "SRR50" Then
             j = "MODEL TRADERS"
             PrintLine(1, ("" + Chr(27) + "!" + Chr(18) + Space(17) & j) & Chr(27) & "!" + Chr(2))
@@ -113,8 +114,7 @@ Partial Public Class FrmReceiptsS
                 j = LSet(Trim(j), 46)
                 PrintLine(1, Space(1) & j)
             End If
-            ' Phone and cell are joined with no separator.
-            j = rs.Item("phone") & "" & rs.Item("cell") & ""
+            j = rs.Item("phone") & IIf(Trim(rs.Item("phone") & "") = "" Or Trim(rs.Item("cell") & "") = "", "", ", ") & rs.Item("cell") & ""
             If Trim(j) <> "" Then
                 j = LSet(Trim(j), 46)
                 PrintLine(1, Space(1) & j)
@@ -129,6 +129,7 @@ Partial Public Class FrmReceiptsS
         rs = SKDATA("Select * from Collection S where refno=" & Val(blno) & " and RecIssNo=" & Val(tot) & " and yearcontrol='" & Replace(Trim(desc), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & Rcpdate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='R'", TranCon)
         If rs.Read Then
             pType = "CARD"
+            rs.Close()
         Else
             ' The reader is closed before rs is reused. A SqlConnection without MARS allows only
             ' one open reader.
@@ -136,6 +137,7 @@ Partial Public Class FrmReceiptsS
             rs = SKDATA("Select * from Collection S where refno=" & Val(blno) & " and RecIssNo=" & Val(tot) & " and yearcontrol='" & Replace(Trim(desc), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & Rcpdate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='Q'", TranCon)
             If rs.Read Then
                 pType = "CHEQUE"
+                rs.Close()
             Else
                 rs.Close()
                 pType = "CASH"
@@ -235,6 +237,7 @@ Partial Public Class FrmReceiptsS
             PrintLine(1, Space(1) & bil(0) & bil(1) & bil(2) & bil(3))
 
         Loop
+        rs.Close()
         j = " -----------------------------------------------"
         PrintLine(1, j)
         bil(0) = LSet("", 5)
@@ -276,18 +279,22 @@ Partial Public Class FrmReceiptsS
         PrintLine(1, ".")
         PrintLine(1, Chr(27) + Chr(105))
         FileClose(1)
+        Catch
+            FileClose(1)
+            Throw
+        End Try
         ' The batch file is written only when it is missing, so an existing one is reused as it
         ' stands.
         If Dir(conset.SKCurDir & "\SupSalPrint.Bat") = "" Then
             FileOpen(1, conset.SKCurDir & "\SupSalPrint.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-            PrintLine(1, "type " & conset.SKCurDir & "\SupSales.txt>Prn")
+            PrintLine(1, "type """ & conset.SKCurDir & "\SupSales.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If
 ' After each print the question is asked again, so every Yes prints one more copy. No is the
 ' default button.
 again:  If MsgBox("Do You Want Print", MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "J.Doe") = MsgBoxResult.Yes Then
-            Shell(conset.SKCurDir & "\SupSalPrint.Bat", vbMinimizedFocus)
+            Shell("""" & conset.SKCurDir & "\SupSalPrint.Bat""", vbMinimizedFocus)
             GoTo again
         End If
     End Sub
