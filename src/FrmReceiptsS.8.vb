@@ -65,7 +65,7 @@ Partial Public Class FrmReceiptsS
         CCusCode = 1
         If RS.Read Then
             ' The next code is the stored counter plus one, or 1 when the column is empty.
-            CCusCode = IIf((RS("cuscode") & "") = "", 1, RS("cuscode") + 1)
+            CCusCode = If((RS("cuscode") & "") = "", 1, RS("cuscode") + 1)
         End If
         If RS.IsClosed = False Then RS.Close()
         MainConN = New SqlClient.SqlConnection(MainStr)
@@ -92,6 +92,7 @@ Partial Public Class FrmReceiptsS
         While True
             RS = SKDATA("Select * from Customer with (nolock) where CusCode=" & CCusCode, MainCon)
             If RS.Read() = False Then Exit While
+            RS.Close()
             CCusCode = CCusCode + 1
         End While
         If RS.IsClosed = False Then RS.Close()
@@ -112,23 +113,26 @@ Partial Public Class FrmReceiptsS
 SaveError:
         If Trim(Err.Description) <> "" Then
             MsgBox(Err.Description)
-            ComTran.Rollback()
+            If Not ComTran Is Nothing Then ComTran.Rollback()
         Else
             ComTran.Commit()
+            On Error GoTo 0
             ReturnText = CCusCode
             SaveCustomer = True
             ' Appending "`code" lets the backtick parse above find the new member. For example,
             ' "JOHN" saved as 57 becomes "JOHN`57".
             CmbParty.Text = Trim(CmbParty.Text) & "`" & Val(CCusCode)
         End If
+        If Not MainConN Is Nothing Then MainConN.Close()
+        CN.Close()
     End Function
 
     Private Sub TxtRemarks_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles TxtRemarks.KeyDown
         If e.KeyCode = Keys.Enter Then
             ' The party text carries "name`code", and the number after the backtick is the member
             ' code. For example, "JOHN`42" gives 42. With no backtick, InStr is 0 and Mid reads
-            ' the whole text, so a plain name gives 0 and is handled as a new member.
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+            ' the whole text, so a plain name is handled as a new member.
+            If InStr(Trim(CmbParty.Text), "`") = 0 OrElse Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) = 0 Then
                 If Trim(CmbParty.Text) = "" Then MsgBox("Invalid Name") : Exit Sub
                 ' Default button 2 makes No the answer when Enter is pressed.
                 If MsgBox("Are You Create New Name", MsgBoxStyle.DefaultButton2 + MsgBoxStyle.Question + MsgBoxStyle.YesNo, "M.Anand") = MsgBoxResult.Yes Then
@@ -140,11 +144,11 @@ SaveError:
                 End If
             Else
                 Dim RSBAD As SqlClient.SqlDataReader
-                RSBAD = SKDATA("select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer d where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
+                RSBAD = SKDATA("select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer d where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))), MainCon)
                 If RSBAD.Read Then
                     ' A member with BadDebts "Y" goes on only if the user answers Yes.
                     If Trim(RSBAD("BadDebts") & "") = "Y" Then
-                        If MsgBox("This Member " + Trim(RSBAD("Salutation") & "") + "." + Trim(RSBAD("cusname") & "") + " With Out Live for " + Trim(RSBAD("BadDebtsReason") & "") + "." + vbCrLf + "Are You Allow?", MsgBoxStyle.Critical + MsgBoxStyle.YesNo, "M.Anand") = MsgBoxResult.No Then Exit Sub
+                        If MsgBox("This Member " + Trim(RSBAD("Salutation") & "") + "." + Trim(RSBAD("cusname") & "") + " With Out Live for " + Trim(RSBAD("BadDebtsReason") & "") + "." + vbCrLf + "Are You Allow?", MsgBoxStyle.Critical + MsgBoxStyle.YesNo, "M.Anand") = MsgBoxResult.No Then RSBAD.Close() : Exit Sub
                     End If
                 End If
                 RSBAD.Close()
@@ -179,6 +183,7 @@ SaveError:
                             AccountCode = R("ParamLong")
                         End If
                     End If
+                    R.Close()
                     ' A missing row or a null ParamLong leaves the code at 0, so the method stops
                     ' before any line is added.
                     If Val(AccountCode) = 0 Then
@@ -211,8 +216,9 @@ SaveError:
                             AccountCode = R("ParamLong")
                         End If
                     End If
+                    R.Close()
                     If InStr(Trim(CboBank.Text), "`") > 0 Then
-                        AccountCode = InStr(Trim(CboBank.Text), "`")
+                        AccountCode = Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1)))
                     End If
                     If Val(AccountCode) = 0 Then
                         MsgBox("Please Fill ParamControl Set CREDIT CARD Account Code")
@@ -243,8 +249,9 @@ SaveError:
                             AccountCode = R("ParamLong")
                         End If
                     End If
+                    R.Close()
                     If InStr(Trim(CboBank.Text), "`") > 0 Then
-                        AccountCode = InStr(Trim(CboBank.Text), "`")
+                        AccountCode = Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1)))
                     End If
                     If Val(AccountCode) = 0 Then
                         MsgBox("Please Fill ParamControl Set BANK Account Code")
@@ -272,8 +279,9 @@ SaveError:
                             AccountCode = R("ParamLong")
                         End If
                     End If
+                    R.Close()
                     If InStr(Trim(CboBank.Text), "`") > 0 Then
-                        AccountCode = InStr(Trim(CboBank.Text), "`")
+                        AccountCode = Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1)))
                     End If
                     If Val(AccountCode) = 0 Then
                         MsgBox("Please Fill ParamControl Set BANK Account Code")
