@@ -70,7 +70,7 @@ Public Class FrmScheduleReport
             CmdTxt = CmdTxt & " (case when D.eancode like '%@%' then substring(D.eancode,CHARINDEX('@',D.eancode)+1,7) else D.eancode end) ExpOn, Null Signature,RDate "
             ' SELECT INTO creates a table named per node, so it must not exist beforehand. The
             ' dates are passed without a time, and BETWEEN includes both ends.
-            CmdTxt = CmdTxt & " INTO SKSchRep" & conset.Node_Id & " from Sales D where subcode in(select subcode from " & conset.MAINDB & ".Dbo.subproduct where schedule='H') and isnull(De,'')<>'Y' and RDate Between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' "
+            CmdTxt = CmdTxt & " INTO SKSchRep" & conset.Node_Id & " from Sales D where subcode in(select subcode from " & conset.MAINDB & ".Dbo.subproduct where isnull(schedule,'')<>'') and isnull(De,'')<>'Y' and RDate Between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' "
             ' "ALL" adds no schedule filter.
             If Trim(CboSchedule.Text) <> "ALL" And Trim(CboSchedule.Text) <> "" Then
                 CmdTxt = CmdTxt & " and D.subcode in(select SubCode from " & conset.MAINDB & ".Dbo.SubProduct where Schedule='" & Replace(Trim(CboSchedule.Text), "'", "''") & "') "
