@@ -72,12 +72,16 @@ Next10:
 
             TRANS = TranCon.BeginTransaction
             I = 1
-            ' The main connection is closed first because Open throws on a connection that is
-            ' already open.
-            If STCom.Connection.State <> 0 Then STCom.Connection.Close()
+            MainForm.StrSqlT = New SqlClient.SqlCommand("Update Bcontrol set Lok='Y' where isnull(Lok,'')<>'Y'", TranCon)
+            MainForm.StrSqlT.Transaction = TRANS
+            If MainForm.StrSqlT.ExecuteNonQuery() = 0 Then
+                TRANS.Rollback()
+                I = 0
+                GoTo Next10
+            End If
 
-            STCom = New SqlClient.SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
-            STCom.Connection.Open()
+            STCom = New SqlClient.SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", TranCon)
+            STCom.Transaction = TRANS
             ' The counters are read again here, and these values rather than the ones from the
             ' polling read are the base for numbering.
             STCom.ExecuteNonQuery()
@@ -92,7 +96,9 @@ Next10:
             End If
 
             If MainForm.RSS.IsClosed = False Then MainForm.RSS.Close()
-            If STCom.Connection.State <> 0 Then STCom.Connection.Close()
+            ' The main connection is closed first because Open throws on a connection that is
+            ' already open.
+            If MainCon.State <> 0 Then MainCon.Close()
             STCom = New SqlClient.SqlCommand("Select * from CashCounter  where cashcountercode=@CashCounterCode", MainCon)
             ' Takes the text after the first backtick as the counter code; with no backtick, InStr
             ' returns 0 and the whole text is used.
@@ -195,10 +201,12 @@ Errs:
                         TRANS.Rollback()
                     End If
                     Err.Description = ""
-                    GoTo Check
+                    Resume Check
                 Else
                     Err.Description = ""
-                    TRANS.Rollback()
+                    If I = 1 Then
+                        TRANS.Rollback()
+                    End If
                 End If
             Else
                 TRANS.Commit()
