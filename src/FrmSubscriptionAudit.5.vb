@@ -97,8 +97,8 @@ Partial Public Class FrmSubscriptionAudit
                 ' Column 0 is matched against EmployeeNo, with quotes doubled, and rows whose de
                 ' is "Y" are skipped. Only the first match is read.
                 RSPer = SKDATA("Select * from Customer where isnull(EmployeeNo,'')='" & Replace(Trim(Msf.Item(Msf.Row, 0) & ""), "'", "''") & "' and isnull(de,'')<>'Y'", MainCon)
-                ' With no match, the list stays empty, but MobileNo, CustEmailID, SMSSendYN and
-                ' the photo keep the previous member's values.
+                ' With no match, the list stays empty and CustomerName, MobileNo, CustEmailID,
+                ' SMSSendYN and the photo are reset.
                 If RSPer.Read Then
                     .Columns.Add(IIf(RSPer.Item("cusname") & "" = "", "", RSPer.Item("cusname")), 500, HorizontalAlignment.Left)
                     CustomerName = IIf(RSPer.Item("cusname") & "" = "", "", RSPer.Item("cusname"))
@@ -159,7 +159,7 @@ Partial Public Class FrmSubscriptionAudit
                     If Not RSPer.Item("pictpath") Is DBNull.Value Then
                         StrEmpNo = RSPer.Item("pictpath")
                         ' Falls back to sksun.jpg when pictpath is null or the file is not found.
-                        If Dir(PICTPATH & "\" & StrEmpNo, FileAttribute.Normal) <> "" Then
+                        If Trim(StrEmpNo) <> "" AndAlso Dir(PICTPATH & "\" & StrEmpNo, FileAttribute.Normal) <> "" Then
                             PhotoPicture.Load(PICTPATH & "/" & StrEmpNo)
                         Else
                             PhotoPicture.Load(SKCurDir & "/sksun.jpg")
@@ -167,7 +167,14 @@ Partial Public Class FrmSubscriptionAudit
                     Else
                         PhotoPicture.Load(SKCurDir & "/sksun.jpg")
                     End If
+                Else
+                    CustomerName = ""
+                    MobileNo = ""
+                    CustEmailID = ""
+                    SMSSendYN = True
+                    PhotoPicture.Load(SKCurDir & "/sksun.jpg")
                 End If
+                RSPer.Close()
             End With
         End With
     End Sub
