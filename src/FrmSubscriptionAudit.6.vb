@@ -181,7 +181,7 @@ Partial Public Class FrmSubscriptionAudit
             SRes = MsgBox("Do You Want Edit Record", vbQuestion + vbYesNo, "Lantalor Question?")
         End If
         If SRes = vbYes Then
-            ' Any runtime error from here jumps to L1, which shows it and offers a retry from L0.
+            ' Any runtime error from here until the commit jumps to L1, which shows it and offers a retry from L0.
             On Error GoTo L1
             Dim RestCmd As SqlClient.SqlCommand
             RestCmd = New SqlClient.SqlCommand("Select * from " & conset.TRANDB & ".Dbo.BControl", conset.MainCon)
@@ -213,10 +213,11 @@ L4:         Reading = conset.SKDATA("Select * from BControl where isnull(Lok,'')
                 ' there is a transaction to roll back.
                 TRANS = conset.TranCon.BeginTransaction
                 SPRI = 1
+                RestCmd = New SqlClient.SqlCommand("Update Bcontrol set Lok='Y' where isnull(Lok,'')<>'Y'", conset.TranCon)
+                RestCmd.Transaction = TRANS
+                If RestCmd.ExecuteNonQuery() = 0 Then TRANS.Rollback() : SPRI = 0 : GoTo L5
 
-                If RestCmd.Connection.State <> 0 Then RestCmd.Connection.Close()
-                RestCmd = New SqlClient.SqlCommand("Select * from " & conset.TRANDB & ".Dbo.BControl", conset.MainCon)
-                RestCmd.Connection.Open()
+                RestCmd.CommandText = "Select * from " & conset.TRANDB & ".Dbo.BControl"
                 RestCmd.ExecuteNonQuery()
                 MainForm.RSS = RestCmd.ExecuteReader
                 AStartKNo = 1
@@ -233,7 +234,8 @@ L4:         Reading = conset.SKDATA("Select * from BControl where isnull(Lok,'')
                 If MainForm.RSS.IsClosed = False Then MainForm.RSS.Close()
 
 
-                Reading = conset.SKDATA("Select max(StartKitNo) StartKitNo from " & conset.TRANDB & ".Dbo.BControl", conset.MainCon)
+                RestCmd.CommandText = "Select max(StartKitNo) StartKitNo from " & conset.TRANDB & ".Dbo.BControl"
+                Reading = RestCmd.ExecuteReader
                 If Reading.Read Then
                     If Not (Reading.Item("StartKitNo") Is System.DBNull.Value) Then
                         ' The receipt number is the highest StartKitNo plus 1, or 1 when there is
@@ -299,14 +301,16 @@ L1:             If Trim(Err.Description) <> "" Then
                     If MsgBox(Err.Description & "Are You Continue", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                         Err.Description = ""
                         If SPRI = 1 Then TRANS.Rollback()
+                        SPRI = 0
                         Err.Description = ""
-                        GoTo L0
+                        Resume L0
                     Else
                         Err.Description = ""
-                        TRANS.Rollback()
+                        If SPRI = 1 Then TRANS.Rollback()
                     End If
                 Else
                     TRANS.Commit()
+                    On Error Resume Next
                     MsgBox("ReceiptNo : " & AStartKNo, MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "S.Solsatro")
                     ' The print file is overwritten on each save. Labels are padded so every value
                     ' starts after column 12.
@@ -317,6 +321,7 @@ L1:             If Trim(Err.Description) <> "" Then
                     PrintLine(1, "YearControl" & Space(1) & ":" & Trim(SYearControl))
                     PrintLine(1, "BillDate" & Space(4) & ":" & Format(DtpTranDate.Value, "dd/MMM/yyyy"))
                     FileClose(1)
+                    If Err.Number <> 0 Then MsgBox(Err.Description) : Err.Clear()
 
                     ' The form is reset only after a successful commit.
                     CmdAdd_Click(CmdAdd, conset.SKClick)
