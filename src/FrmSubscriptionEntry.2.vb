@@ -65,7 +65,7 @@ Partial Public Class FrmSubscriptionEntry
             SUBSCRIPTIONUPDATEDAYBOOK = True
         End If
         ''BRANCH
-        CboBranch = conset.FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id='" & Replace(Trim(Node_Id), "'", "''") & "' and isnull(active,'')<>'N')", MainCon, "")
+        CboBranch = conset.FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode in (select branchcode from cashcounter where node_id='" & Replace(Trim(Node_Id), "'", "''") & "' and isnull(active,'')<>'N')", MainCon, "")
         If CboBranch.Items.Count > 0 Then CboBranch.Text = CboBranch.Items(0)
 
         CboCashCounter = conset.FillComboBox(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and node_id='" & Replace(Trim(Node_Id), "'", "''") & "'", MainCon, "")
@@ -82,7 +82,7 @@ Partial Public Class FrmSubscriptionEntry
             For I = YT To 2019 Step -1
                 .Items.Add(I)
             Next
-            .Text = .Items(0)
+            If .Items.Count > 0 Then .Text = .Items(0)
         End With
         drS = SKDATA("select getdate() RDate", MainCon)
         ' The local clock is used only when the server query returns no row.
@@ -101,10 +101,12 @@ Partial Public Class FrmSubscriptionEntry
             Else
                 MsgBox("Date Session Failed")
                 Me.Close()
+                Exit Sub
             End If
         Else
             MsgBox("Date Session Failed")
             Me.Close()
+            Exit Sub
         End If
         ''''''''''''''''''''''''''''''''''''''''''''''''''''
         Call CmdAdd.PerformClick()
@@ -139,7 +141,7 @@ Partial Public Class FrmSubscriptionEntry
             For I = YT To 2019 Step -1
                 .Items.Add(I)
             Next
-            .Text = .Items(0)
+            If .Items.Count > 0 Then .Text = .Items(0)
         End With
         drS = SKDATA("select getdate() RDate", MainCon)
         Me.DtpTranDate.Value = Now.ToString("dd/MMM/yyyy")
@@ -153,10 +155,12 @@ Partial Public Class FrmSubscriptionEntry
             Else
                 MsgBox("Date Session Failed")
                 Me.Close()
+                Exit Sub
             End If
         Else
             MsgBox("Date Session Failed")
             Me.Close()
+            Exit Sub
         End If
 
         TxtNo.Text = ""
