@@ -85,7 +85,7 @@ Partial Public Class FrmSubscriptionEntry
                         OpPicture = rsSMS!pictpath
                         ' Falls back to sksun.jpg when there is no stored path or the file is
                         ' missing.
-                        If Dir(PICTPATH & "\" & OpPicture) <> "" Then
+                        If Trim(OpPicture) <> "" AndAlso Dir(PICTPATH & "\" & OpPicture) <> "" Then
                             PhotoPicture.Load(PICTPATH & "/" & OpPicture)
                         Else
                             PhotoPicture.Load(SKCurDir & "/sksun.jpg")
@@ -117,10 +117,13 @@ Partial Public Class FrmSubscriptionEntry
                 .Col = 1
 
                 Dim STYLE1 As CellStyle = Nothing
-                STYLE1 = .Styles.Add("SmallFont")
-                Dim F1 As New Font("BebasNeue-Bold", 10, FontStyle.Regular)
-                STYLE1.Font = F1
-                STYLE1.TextAlign = TextAlignEnum.CenterCenter
+                STYLE1 = .Styles("SmallFont")
+                If STYLE1 Is Nothing Then
+                    STYLE1 = .Styles.Add("SmallFont")
+                    Dim F1 As New Font("BebasNeue-Bold", 10, FontStyle.Regular)
+                    STYLE1.Font = F1
+                    STYLE1.TextAlign = TextAlignEnum.CenterCenter
+                End If
 
                 Dim Ro1 As Integer = 2
 
@@ -242,7 +245,11 @@ Partial Public Class FrmSubscriptionEntry
                     MsgReturn = ""
                     MsgMessage = "ENTER JOIN DATE"
                     MsgTitle = "A.Sample"
-                    My.Forms.FrmMsgBox.DtpFrDate.Value = Format(rsSMS!MemberJDate, "dd/MMM/yyyy")
+                    If Trim(rsSMS!MemberJDate & "") <> "" Then
+                        My.Forms.FrmMsgBox.DtpFrDate.Value = Format(rsSMS!MemberJDate, "dd/MMM/yyyy")
+                    Else
+                        My.Forms.FrmMsgBox.DtpFrDate.Value = JDate2
+                    End If
                     MsgShow = "4"
                     My.Forms.FrmMsgBox.ShowDialog()
                     ' An empty result from the dialog aborts without updating.

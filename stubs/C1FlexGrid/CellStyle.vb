@@ -174,6 +174,15 @@ Namespace C1.Win.C1FlexGrid
             _grid = grid
         End Sub
 
+        ''' <summary>The style of that name, or Nothing when there is none.</summary>
+        Default Public ReadOnly Property Item(name As String) As CellStyle
+            Get
+                Dim s As CellStyle = Nothing
+                _styles.TryGetValue(name, s)
+                Return s
+            End Get
+        End Property
+
         ''' <summary>Adds a style of that name, or returns the one already there.</summary>
         Public Function Add(name As String) As CellStyle
             Dim s As CellStyle = Nothing
