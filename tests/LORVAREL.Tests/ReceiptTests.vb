@@ -138,6 +138,16 @@ Namespace Tests
             StringAssert.Contains("Are You Create New Name" & vbLf & "Do You Want Save Final Amount = 250" & vbLf & "ReceiptNo : 1", Dialogs.Said())
             Assert.AreEqual("THOMAS ANDREW", TestProgram.Scalar("select CusName from Customer where CusCode=201", MainCon))
             Assert.AreEqual(1, Count("select count(*) from MemberTrans where CusCode=201 and Amount=250", TranCon))
+            ' A new name that starts with a number is not taken as that member's code.
+            f.CmdAdd.PerformClick()
+            Enter(f.CboFestival, "CHURCH FUND")
+            f.CmbParty.Text = "101 CHOIR"
+            Enter(f.TxtAmount, "50")
+            Press(f.CboColl, Keys.Enter)
+            Dialogs.Answer("Yes", "Yes", "OK", "No")
+            Enter(f.TxtRemarks, "CHOIR")
+            Assert.AreEqual("101 CHOIR", TestProgram.Scalar("select CusName from Customer where CusCode=202", MainCon))
+            Assert.AreEqual(0, Count("select count(*) from MemberTrans where CusCode=101", TranCon))
         End Sub
 
         <Test> Public Sub J70_J71_ReceiptsAreListedEditedDeletedReprintedAndExported()
@@ -583,9 +593,9 @@ Namespace Tests
 #Region " FrmScheduleReport (J72) "
         <Test> Public Sub J72_TheScheduleRegisterListsTheScheduledSalesOfThePeriod()
             TestProgram.Exec("insert into TagType(TagTypeCode,Type) values (1,'ACME PHARMA')", MainCon)
-            TestProgram.Exec("insert into SubProduct(SubCode,SubProName,Schedule,Pieces,TagType,Active) values (1,'AMOXYCILLIN 250',  'H',10,1,'Y'),(2,'PARACETAMOL 500','',10,1,'Y')", MainCon)
+            TestProgram.Exec("insert into SubProduct(SubCode,SubProName,Schedule,Pieces,TagType,Active) values (1,'AMOXYCILLIN 250',  'H',10,1,'Y'),(2,'PARACETAMOL 500','',10,1,'Y'),(3,'CODEINE 30','X',10,1,'Y')", MainCon)
             TestProgram.Exec("insert into Customer(CusCode,CusName,de) values (301,'DR. GRACE','N')", MainCon)
-            For Each sale In {New Object() {Today, 7, "RUTH", 1, 2, "B12@03/2028"}, New Object() {Today, 8, "RUTH", 2, 1, "X"}, New Object() {Today.AddDays(-40), 9, "NAOMI", 1, 1, "B13@04/2028"}}
+            For Each sale In {New Object() {Today, 7, "RUTH", 1, 2, "B12@03/2028"}, New Object() {Today, 8, "RUTH", 2, 1, "X"}, New Object() {Today, 10, "ESTHER", 3, 1, "C7@01/2029"}, New Object() {Today.AddDays(-40), 9, "NAOMI", 1, 1, "B13@04/2028"}}
                 TestProgram.Exec("insert into Sales(RDate,RecIssNo,SalesMan,Remarks,SubCode,Pieces,EanCode,Branch,De) values (@d,@n,301,@p,@s,@q,@e,1,'N')", TranCon, sale)
             Next
             ' No menu opens it: the form is opened as it stands.
@@ -611,6 +621,13 @@ Namespace Tests
             Assert.AreEqual("03/2028", row("ExpOn"))
             Press(g, Keys.F4)
             Assert.IsTrue(File.Exists(Dialogs.LastFile))
+            ' Another schedule lists its own sales.
+            f.CboSchedule.Text = "X"
+            f.CmdView.PerformClick()
+            g = My.MyProject.Forms.RepStockReport.MsfReport
+            Assert.AreEqual(2, g.Rows.Count, "one schedule X sale")
+            row = Enumerable.Range(0, g.Cols.Count).ToDictionary(Function(c) CStr(g.Item(0, c)), Function(c) CStr(g.Item(1, c)))
+            Assert.AreEqual("ESTHER", row("PatientName"))
         End Sub
 #End Region
     End Class

@@ -252,7 +252,10 @@ Namespace Tests
             LetRoom(1, "12", 5000, 1500, 0, "")
             Main.MnuRoomsParty_Click(Nothing, EventArgs.Empty)
             Dim p = My.MyProject.Forms.FrmHouseParty
+            ' A party row without a room does not hide the vacant rooms.
+            TestProgram.Exec("insert into Party(CusCode,PartyName,Deli) values (102,'MARY ROSE','N')", MainCon)
             p.CmdAdd.PerformClick()
+            TestProgram.Exec("delete from Party", MainCon)
             p.CmbParty.Text = "JOHN PAUL`101"
             Press(p.TxtIDProof, Keys.Enter)
             Pick(p.DataSearch, "DoorNo", "12")

@@ -194,6 +194,7 @@ Namespace Tests
         End Sub
 
         <Test> Public Sub EntryChangesAMembersJoinDate()
+            TestProgram.Exec("update Customer set MemberJDate=null where CusCode=501", MainCon)
             Dim f = Open("1")
             Dialogs.Handler = Function(frm)
                                   If Not TypeOf frm Is FrmMsgBox Then Return False
