@@ -46,13 +46,19 @@ Partial Public Class FrmCoverReceipts
             fExcel.Filter = "(*.xls)|*.xls"
             If fExcel.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 FileName = fExcel.FileName
-                fExcel.Dispose()
             End If
+            fExcel.Dispose()
             ' A cancelled dialog leaves FileName empty, and the export stops here.
             If Trim(FileName) = "" Then MsgBox("InValid File") : Exit Sub
             ' The grid is saved to the file before Excel is started. The exported file therefore
             ' exists even if Excel cannot be opened.
-            MsfView.SaveExcel(FileName, "RECEIPTS", FileFlags.IncludeFixedCells) : ExcelApp = CreateObject("Excel.Application", "") : If ExcelApp Is Nothing Then MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", vbCritical) : Exit Sub
+            MsfView.SaveExcel(FileName, "RECEIPTS", FileFlags.IncludeFixedCells)
+            Try
+                ExcelApp = CreateObject("Excel.Application", "")
+            Catch ex As Exception
+                ExcelApp = Nothing
+            End Try
+            If ExcelApp Is Nothing Then MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", vbCritical) : Exit Sub
             ExcelApp.Workbooks.Open(FileName) : ExcelApp.Visible = True
         ElseIf e.KeyCode = Keys.Delete Then
             ' A blank or non-numeric user code gives 0 and is refused before the permission check.

@@ -843,13 +843,18 @@ Skip1:
             Dim Dest As String = ""
             SaveExfl.Filter = "(*.xls)|*.xls"
             ' Dest stays empty when the dialog is cancelled, which the next line reports.
-            If SaveExfl.ShowDialog = Windows.Forms.DialogResult.OK Then Dest = SaveExfl.FileName : SaveExfl.Dispose()
+            If SaveExfl.ShowDialog = Windows.Forms.DialogResult.OK Then Dest = SaveExfl.FileName
+            SaveExfl.Dispose()
             If Trim(Dest) = "" Then MsgBox("InValid File") : Exit Sub
             ' Fixed cells are included so the header row goes into the file. Excel is then started
             ' through COM and opens the saved file.
             Msf.SaveExcel(Dest, "VoucherReport", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Dim excelApp As Object
-            excelApp = CreateObject("Excel.Application")
+            Try
+                excelApp = CreateObject("Excel.Application")
+            Catch ex As Exception
+                excelApp = Nothing
+            End Try
             If excelApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

@@ -58,7 +58,7 @@ Partial Public Class FrmHouseAdvanceRefund
     ''' dialog, one copy.
     ''' </summary>
     Private Sub RecPrint()
-        SKPrintDialog.ShowDialog()
+        If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
         SKPrint.PrinterSettings.Copies = 1
         SKPrint.Print()
@@ -304,14 +304,19 @@ Partial Public Class FrmHouseAdvanceRefund
             SaveExcel.Filter = "(*.xls)|*.xls"
             If SaveExcel.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 StrExcelFile = SaveExcel.FileName
-                SaveExcel.Dispose()
             End If
+            SaveExcel.Dispose()
             If Trim(StrExcelFile) = "" Then
                 MsgBox("InValid File")
                 Exit Sub
             End If
             Msf.SaveExcel(StrExcelFile, "ADVANCEREFUNDREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            Dim oExcel As Object = CreateObject("Excel.Application")
+            Dim oExcel As Object = Nothing
+            Try
+                oExcel = CreateObject("Excel.Application")
+            Catch ex As Exception
+                oExcel = Nothing
+            End Try
             If oExcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

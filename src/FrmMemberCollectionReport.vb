@@ -814,14 +814,18 @@ ErrVendorAmount:
             SaveFile.Filter = "(*.xls)|*.xls"
             If SaveFile.ShowDialog = Windows.Forms.DialogResult.OK Then
                 FileName = SaveFile.FileName()
-                SaveFile.Dispose()
             End If
+            SaveFile.Dispose()
             ' A cancelled dialog leaves FileName empty, and the export stops here.
             If Trim(FileName) = "" Then MsgBox("InValid File") : Exit Sub
             Msf.SaveExcel(FileName, "MEMBERCOLLECTIONREPORT", FileFlags.IncludeFixedCells)
 
             Dim oExcel As Object
-            oExcel = CreateObject("Excel.Application")
+            Try
+                oExcel = CreateObject("Excel.Application")
+            Catch ex As Exception
+                oExcel = Nothing
+            End Try
 
             'Check if Excel is installed on the machine.
             If oExcel Is Nothing Then

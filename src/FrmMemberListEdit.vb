@@ -574,8 +574,8 @@ L0:
                 SaveFile.Filter = "(*.xls)|*.xls"
                 If SaveFile.ShowDialog() = DialogResult.OK Then
                     Filename = SaveFile.FileName
-                    SaveFile.Dispose()
                 End If
+                SaveFile.Dispose()
                 If Trim(Filename) = "" Then
                     MsgBox("InValid File") : Exit Sub
                 End If
@@ -583,7 +583,11 @@ L0:
                 .SaveExcel(Filename, "MEMBERLIST", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
                 Dim xlApp As Object
                 ' Excel is started by late binding, so no Excel reference is needed at build time.
-                xlApp = CreateObject("Excel.Application")
+                Try
+                    xlApp = CreateObject("Excel.Application")
+                Catch ex As Exception
+                    xlApp = Nothing
+                End Try
                 If xlApp Is Nothing Then MsgBox("It appears that Excel is not installed on " & "this machine. This operation requires MS Excel to be " & "installed on this machine.", MsgBoxStyle.Critical) : Exit Sub
                 xlApp.Workbooks.Open(Filename)
                 xlApp.Visible = True

@@ -142,8 +142,8 @@ Public Class FrmSubCriptionRecIss
             SaveFile.Filter = "(*.xls)|*.xls"
             If SaveFile.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 ChooseFile = SaveFile.FileName
-                SaveFile.Dispose()
             End If
+            SaveFile.Dispose()
             ' A cancelled dialog leaves ChooseFile empty and ends here without saving.
             If Trim(ChooseFile) = "" Then
                 MsgBox("InValid File", MsgBoxStyle.OkOnly)
@@ -152,7 +152,11 @@ Public Class FrmSubCriptionRecIss
                 Msf.SaveExcel(ChooseFile, "SUBSCRIPTIONRECEIPTISSUEREPORT", FileFlags.IncludeFixedCells)
                 Dim app As Object
                 ' Late-bound, so Excel is opened through COM without a compile-time reference.
-                app = CreateObject("Excel.Application")
+                Try
+                    app = CreateObject("Excel.Application")
+                Catch ex As Exception
+                    app = Nothing
+                End Try
                 If app Is Nothing Then
                     MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Else

@@ -126,8 +126,8 @@ Partial Public Class FrmSubscriptionStatusReport
             FSAVE.Filter = "(*.xls)|*.xls"
             If FSAVE.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 FSAVENAME = FSAVE.FileName
-                FSAVE.Dispose()
             End If
+            FSAVE.Dispose()
             ' A cancelled dialog leaves the name empty, so the export stops before anything is
             ' written.
             If Trim(FSAVENAME) = "" Then MsgBox("InValid File") : Exit Sub
@@ -138,7 +138,11 @@ Partial Public Class FrmSubscriptionStatusReport
             Msf.SaveExcel(FSAVENAME, "SubscriptionPending", CType(1, C1.Win.C1FlexGrid.FileFlags))
 
 
-            oExcel = CreateObject("Excel.Application")
+            Try
+                oExcel = CreateObject("Excel.Application")
+            Catch ex As Exception
+                oExcel = Nothing
+            End Try
 
             If oExcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)

@@ -561,7 +561,7 @@ Partial Public Class FrmSubsriptionMaster
 
         If Rs.Read Then
             With SKPrintDialog
-                .ShowDialog()
+                If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
             End With
 
             ' One portrait copy goes to the printer chosen in the dialog.

@@ -522,8 +522,8 @@ ErrLab:
             FILENAME.Filter = "(*.xls)|*.xls"
             If FILENAME.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 SkPath = FILENAME.FileName
-                FILENAME.Dispose()
             End If
+            FILENAME.Dispose()
             If Trim(SkPath) = "" Then
                 MsgBox("InValid File")
                 Exit Sub
@@ -532,7 +532,11 @@ ErrLab:
             ' opened in Excel through late binding.
             Call MsfReport.SaveExcel(SkPath, "TOMBMASTER", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Dim xlApp As Object
-            xlApp = CreateObject("Excel.Application")
+            Try
+                xlApp = CreateObject("Excel.Application")
+            Catch ex As Exception
+                xlApp = Nothing
+            End Try
             If xlApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

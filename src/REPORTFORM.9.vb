@@ -8,7 +8,7 @@ Partial Friend Class reportform
         ' non-numeric text.
         X1 = Val(conset.SKPARAMCONTROL("GREETINGSDATETOP", "ParamLong"))
         Y1 = Val(conset.SKPARAMCONTROL("GREETINGSDATELEFT", "ParamLong"))
-        SKPrintDialog.ShowDialog()
+        If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         PrintName = SKPrintDialog.PrinterSettings.PrinterName()
         SKPrint1.PrinterSettings.PrinterName = PrintName
         SKPrint1.PrinterSettings.Copies = 1
@@ -26,7 +26,7 @@ Partial Friend Class reportform
 
     Private Sub GreetingsPrint()
         Dim K As Integer = 0
-        SKPrintDialog.ShowDialog()
+        If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         PrintName = SKPrintDialog.PrinterSettings.PrinterName()
         SKPrint.PrinterSettings.PrinterName = PrintName
         SKPrint.PrinterSettings.Copies = 1

@@ -83,15 +83,20 @@ Public Class RepStockReport
             fd.Filter = "(*.xls)|*.xls"
             If fd.ShowDialog = DialogResult.OK Then
                 fn = fd.FileName
-                fd.Dispose()
             End If
+            fd.Dispose()
             If Trim(fn) = "" Then
                 MsgBox("InValid File")
                 Exit Sub
             End If
             With MsfReport
                 .SaveExcel(fn, "STOCKREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-                Dim xls As Object = CreateObject("Excel.Application", "")
+                Dim xls As Object = Nothing
+                Try
+                    xls = CreateObject("Excel.Application", "")
+                Catch ex As Exception
+                    xls = Nothing
+                End Try
                 If xls Is Nothing Then
                     MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", vbCritical)
                     Exit Sub

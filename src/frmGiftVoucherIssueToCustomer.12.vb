@@ -27,8 +27,8 @@ Partial Public Class FrmGiftVoucherIssueToCustomer
             FileNameToWrite.Filter = "(*.xls)|*.xls"
             If FileNameToWrite.ShowDialog = DialogResult.OK Then
                 PrintFileName = FileNameToWrite.FileName
-                FileNameToWrite.Dispose()
             End If
+            FileNameToWrite.Dispose()
             ' A cancelled dialog leaves the name empty, so nothing is saved.
             If Trim(PrintFileName) = "" Then MsgBox("InValid File") : Exit Sub
             ' The file is written before Excel is looked for, so it stays on disk even when Excel

@@ -191,7 +191,7 @@ Partial Friend Class reportform
             If MsgBox("Do You Want Lazer Print ", MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2) = vbYes Then
                 Dim LazerPrint As Boolean
                 LazerPrint = True
-                SKPrintDialog.ShowDialog()
+                If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
                 PrintName = SKPrintDialog.PrinterSettings.PrinterName
                 SKPrint.PrinterSettings.PrinterName = PrintName
                 SKPrint.PrinterSettings.Copies = 1

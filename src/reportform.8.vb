@@ -34,8 +34,8 @@ Partial Friend Class reportform
                 DialogSave.Filter = "(*.xls)|*.xls"
                 If (DialogSave.ShowDialog() = DialogResult.OK) Then
                     strFile = DialogSave.FileName
-                    DialogSave.Dispose()
                 End If
+                DialogSave.Dispose()
                 If Trim(strFile) = "" Then
                     MsgBox("InValid File")
                     Exit Sub
@@ -44,7 +44,11 @@ Partial Friend Class reportform
                 ' The file is written before Excel is started, so it stays on disk even if Excel
                 ' cannot open.
                 Msf.SaveExcel(strFile, "ADDRESSREPORT", FileFlags.IncludeFixedCells)
-                Excel = CreateObject("Excel.Application")
+                Try
+                    Excel = CreateObject("Excel.Application")
+                Catch ex As Exception
+                    Excel = Nothing
+                End Try
                 If Excel Is Nothing Then
                     MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                     Exit Sub
@@ -201,7 +205,7 @@ Partial Friend Class reportform
                     CoverPrintYN = True
                     CoverPrintDateYN = False
                     If MsgBox("Date in Cover Print", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "S.Solsatro") = MsgBoxResult.Yes Then CoverPrintDateYN = True
-                    SKPrintDialog.ShowDialog()
+                    If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
                     SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
                     SKPrint.PrinterSettings.Copies = 1
                     SKPrint.DefaultPageSettings.Landscape = False
