@@ -47,7 +47,9 @@ Partial Public Class FrmCoverReceipts
             If CboBranch.Items.Count > 0 Then CboBranch.Text = CboBranch.Items(0)
         End If
     End Sub
+    Private projectEmptyShown As Boolean
     Private Sub cboProject_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboProject.Enter
+        projectEmptyShown = False
         Call BackColorSk(sender, 1)
     End Sub
     ''' <summary>
@@ -57,7 +59,8 @@ Partial Public Class FrmCoverReceipts
     Private Sub cboProject_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboProject.GotFocus
         If cboProject.Items.Count > 0 Then
             cboProject.Text = cboProject.Items(0)
-        Else
+        ElseIf Not projectEmptyShown Then
+            projectEmptyShown = True
             MsgBox("Project Name Empty")
         End If
         SendKeys.Send("{f4}")

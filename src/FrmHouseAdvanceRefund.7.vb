@@ -56,7 +56,8 @@ Partial Public Class FrmHouseAdvanceRefund
     Private Sub cboProject_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboProject.GotFocus
         If cboProject.Items.Count > 0 Then
             cboProject.Text = cboProject.Items(0)
-        Else
+        ElseIf Not projectEmptyShown Then
+            projectEmptyShown = True
             MsgBox("Project Name Empty")
         End If
         ' Opens the drop-down each time the field gains focus; the text is reset to the first item
@@ -64,7 +65,10 @@ Partial Public Class FrmHouseAdvanceRefund
         SendKeys.Send("{f4}")
     End Sub
 
+    Private projectEmptyShown As Boolean
+
     Private Sub cboProject_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboProject.Enter
+        projectEmptyShown = False
         BackColorSk(sender, 1)
     End Sub
 

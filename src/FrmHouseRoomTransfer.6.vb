@@ -92,7 +92,10 @@ Partial Public Class FrmHouseRoomTransfer
         End If
     End Sub
 
+    Private projectEmptyShown As Boolean
+
     Private Sub cboProject_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboProject.Enter
+        projectEmptyShown = False
         BackColorSk(sender, 1)
     End Sub
 
@@ -101,7 +104,8 @@ Partial Public Class FrmHouseRoomTransfer
             ' Every time focus arrives, the project resets to the first item and replaces any
             ' earlier choice.
             cboProject.Text = cboProject.Items(0)
-        Else
+        ElseIf Not projectEmptyShown Then
+            projectEmptyShown = True
             MsgBox("Project Name Empty")
         End If
         ' F4 opens the dropdown once focus arrives. It is sent even when the list is empty and the

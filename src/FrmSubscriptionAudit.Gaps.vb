@@ -12,7 +12,7 @@ Partial Public Class FrmSubscriptionAudit
         CboCashCounter.Items.Clear()
         Using Con As New SqlClient.SqlConnection(MainStr)
             Con.Open()
-            Dim Cmd As New SqlClient.SqlCommand("select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id=@NodeId and isnull(active,'')<>'N')", Con)
+            Dim Cmd As New SqlClient.SqlCommand("select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode in (select branchcode from cashcounter where node_id=@NodeId and isnull(active,'')<>'N')", Con)
             Cmd.Parameters.AddWithValue("@NodeId", Trim(Node_Id))
             Dim Rdr As SqlClient.SqlDataReader = Cmd.ExecuteReader
             While Rdr.Read
