@@ -87,9 +87,10 @@ L3:
             Lock = 1
             '*************** Updating Record
 
-            If StrSqlF.Connection.State <> ConnectionState.Closed Then StrSqlF.Connection.Close()
-            StrSqlF = New SqlClient.SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
-            StrSqlF.Connection.Open()
+            StrSqlF = New SqlClient.SqlCommand("Update Bcontrol set Lok='Y' where isnull(Lok,'')<>'Y'", TranCon)
+            StrSqlF.Transaction = TRANS
+            If StrSqlF.ExecuteNonQuery() = 0 Then TRANS.Rollback() : Lock = 0 : GoTo L2
+            StrSqlF.CommandText = "Select * from " & TRANDB & ".Dbo.BControl"
             StrSqlF.ExecuteNonQuery()
             MainForm.RSS = StrSqlF.ExecuteReader
             ' The counters are read again after the transaction starts, replacing the values read
@@ -108,7 +109,7 @@ L3:
 
             If MainForm.RSS.IsClosed = False Then MainForm.RSS.Close()
 
-            If StrSqlF.Connection.State <> ConnectionState.Closed Then StrSqlF.Connection.Close()
+            If MainCon.State <> ConnectionState.Closed Then MainCon.Close()
             StrSqlF = New SqlClient.SqlCommand("Select * from CashCounter  where cashcountercode=@CashCounterCode", MainCon)
             ' The code is the text after the first backtick. With no backtick, InStr returns 0 and
             ' the whole trimmed text is used.

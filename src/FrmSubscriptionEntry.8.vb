@@ -250,11 +250,10 @@ Stage2retry:
 2:
             TRANS = Conset.TranCon.BeginTransaction
             TransStart = 1
-            If SqlComm.Connection.State <> ConnectionState.Closed Then
-                SqlComm.Connection.Close()
-            End If
-            SqlComm = New SqlClient.SqlCommand("Select * from " & Conset.TRANDB & ".Dbo.BControl", Conset.MainCon)
-            SqlComm.Connection.Open()
+            SqlComm = New SqlClient.SqlCommand("Update Bcontrol set Lok='Y' where isnull(Lok,'')<>'Y'", Conset.TranCon)
+            SqlComm.Transaction = TRANS
+            If SqlComm.ExecuteNonQuery() = 0 Then TRANS.Rollback() : TransStart = 0 : GoTo Stage2retry
+            SqlComm.CommandText = "Select * from " & Conset.TRANDB & ".Dbo.BControl"
             SqlComm.ExecuteNonQuery()
             MainForm.RSS = SqlComm.ExecuteReader
             ReceiptNo = 1
@@ -269,7 +268,8 @@ Stage2retry:
                 MainForm.RSS.Close()
             End If
 
-            ObjDobReader = Conset.SKDATA("Select max(OutStandReceiptNo) OutStandReceiptNo from " & Conset.TRANDB & ".Dbo.BControl", Conset.MainCon)
+            SqlComm.CommandText = "Select max(OutStandReceiptNo) OutStandReceiptNo from " & Conset.TRANDB & ".Dbo.BControl"
+            ObjDobReader = SqlComm.ExecuteReader
             If ObjDobReader.Read = True Then
                 If IsDBNull(ObjDobReader.Item("OutStandReceiptNo")) = False Then
                     ReceiptNo = ObjDobReader.Item("OutStandReceiptNo") + 1

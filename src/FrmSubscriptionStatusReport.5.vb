@@ -104,12 +104,11 @@ LoopBusy0:  rts1 = SKDATA("Select * from BControl where isnull(Lok,'')<>'Y'", Tr
 
             ' Tells ErrLine that a transaction exists and must be rolled back before retrying.
             contlok = 1
-            ' A nonzero State means the connection is open. It is closed first because opening an
-            ' already open connection throws.
-            If Cmd.Connection.State Then Cmd.Connection.Close()
+            Cmd = New SqlCommand("Update Bcontrol set Lok='Y' where isnull(Lok,'')<>'Y'", TranCon)
+            Cmd.Transaction = TRANS
+            If Cmd.ExecuteNonQuery() = 0 Then TRANS.Rollback() : contlok = 0 : GoTo LoopBusy0
             strCommand = "Select * from " & TRANDB & ".Dbo.BControl"
-            Cmd = New SqlCommand(strCommand, MainCon)
-            Cmd.Connection.Open()
+            Cmd.CommandText = strCommand
             Cmd.ExecuteNonQuery()
             MainForm.RSS = Cmd.ExecuteReader()
             GenTranNo = 0
@@ -123,7 +122,9 @@ LoopBusy0:  rts1 = SKDATA("Select * from BControl where isnull(Lok,'')<>'Y'", Tr
 
             End If
             If Not MainForm.RSS.IsClosed Then MainForm.RSS.Close()
-            If Cmd.Connection.State Then Cmd.Connection.Close()
+            ' A nonzero State means the connection is open. It is closed first because opening an
+            ' already open connection throws.
+            If MainCon.State Then MainCon.Close()
             Cmd = New SqlCommand("Select * from CashCounter  where cashcountercode=@CashCounterCode", MainCon)
             ' The combo text holds "Name`Code", and only the part after the backtick is the code.
             ' With no backtick, InStr returns 0 and the whole text is used.
