@@ -330,7 +330,7 @@ Partial Public Class FrmBurialEntry
             ' The party code is read from the text after the backtick. For example, "RAJ`125"
             ' gives 125. With no backtick, InStr is 0, so the whole text is read and a plain name
             ' gives 0, meaning no existing party.
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+            If InStr(Trim(CmbParty.Text), "`") = 0 OrElse Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) = 0 Then
 
                 If Trim(CmbParty.Text) = "" Then
                     MsgBox("Invalid Name")

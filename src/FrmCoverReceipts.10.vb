@@ -89,7 +89,7 @@ Partial Public Class FrmCoverReceipts
                 ' The party code is whatever follows the backtick in "Name`Code" items. For
                 ' "RAVI`123", InStr gives 5 and Mid from 6 gives "123". With no backtick, Val
                 ' reads the whole text and usually yields 0, which matches no customer.
-                DaT = SKDATA("select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer D where cuscode=" & Val(Trim(Mid(CmbParty1.Text, InStr(Trim(CmbParty1.Text), "`") + 1))), MainCon)
+                DaT = SKDATA("select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer D where cuscode=" & Val(Trim(Mid(CmbParty1.Text, InStr(CmbParty1.Text, "`") + 1))), MainCon)
                 R = 0
                 Do While DaT.Read
                     ' Every row clears the list, so when several rows come back, only the last
@@ -168,6 +168,7 @@ Partial Public Class FrmCoverReceipts
                     .Items.Add(IIf(Trim(MainForm.RSS("CusName") & "") = "", "", Trim(MainForm.RSS("CusName") & "") & "`" & IIf(MainForm.RSS("CusCode") & "" = "", "", MainForm.RSS("CusCode") & "")))
                     R = R + 1
                 Loop
+                MainForm.RSS.Close()
                 If R > 0 Then
                     .Text = .Items(0)
                     .Focus()

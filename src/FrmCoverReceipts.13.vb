@@ -79,7 +79,7 @@ Partial Public Class FrmCoverReceipts
             ' The member code is the number after the backtick in the combo text, so "RAVI`125"
             ' gives 125. With no backtick, InStr returns 0 and the whole text is read. Val stops
             ' at the first non-digit.
-            SqlNew = conset.SKDATA("select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer d where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
+            SqlNew = conset.SKDATA("select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer d where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))), MainCon)
             R = 0
             While SqlNew.Read
                 ' The list is cleared on every row, so if the code matched more than one customer,
@@ -161,7 +161,7 @@ Partial Public Class FrmCoverReceipts
             If Trim(CmbParty.Text) = "" Then Exit Sub
             ' Val returning 0 covers text with no number, a non-numeric code and a code of 0
             ' alike.
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+            If InStr(Trim(CmbParty.Text), "`") = 0 OrElse Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) = 0 Then
                 MsgBox("Party Name Invalid", MsgBoxStyle.OkOnly)
                 CmbParty.Focus()
                 Exit Sub
@@ -182,7 +182,7 @@ Partial Public Class FrmCoverReceipts
         sqlNew = Nothing
         ViewState = False
         If Trim(CmbParty.Text) = "" Then Exit Sub
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+        If InStr(Trim(CmbParty.Text), "`") = 0 OrElse Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) = 0 Then
             Exit Sub
         Else
             FillDetails(False)

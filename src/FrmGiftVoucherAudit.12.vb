@@ -84,7 +84,7 @@ Partial Public Class FrmGiftVoucherAudit
             ' The member code is the number after the backtick in the party text, e.g. "RAJ`125"
             ' gives 125. DealerSeal is taken from the first matching row in the transaction
             ' database.
-            rs = SKDATA("select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer d where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
+            rs = SKDATA("select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer d where cuscode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
             ' R counts the customer rows read, so it is 0 when no customer matched.
             R = 0
             While rs.Read
@@ -162,7 +162,7 @@ Partial Public Class FrmGiftVoucherAudit
         If e.KeyCode = Keys.Enter Then
             If Trim(CmbParty.Text) = "" Then Exit Sub
             ' Text with no backtick, or a code that parses to 0, is rejected.
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+            If InStr(Trim(CmbParty.Text), "`") = 0 OrElse Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
                 MsgBox("Party Name Invalid")
                 CmbParty.Focus()
             Else
@@ -185,7 +185,7 @@ Partial Public Class FrmGiftVoucherAudit
         ViewState = False
         If Trim(CmbParty.Text) = "" Then
             Exit Sub
-        ElseIf Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+        ElseIf InStr(Trim(CmbParty.Text), "`") = 0 OrElse Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
             Exit Sub
         End If
         Call FillDetails(False)

@@ -51,7 +51,7 @@ Partial Public Class FrmGiftVoucherIssueS
             ' The customer code is whatever follows the backtick in the party text, so "NAME`1024"
             ' looks up 1024. Text with no backtick is read whole and gives 0 unless it starts with
             ' digits. DealerSeal is the first match from AcHeadMaster in the TRANDB database.
-            DrAcHead = SKDATA("select *,(select Top 1 DealerSeal from " & conset.TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer d where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
+            DrAcHead = SKDATA("select *,(select Top 1 DealerSeal from " & conset.TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer d where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))), MainCon)
 
             R = 0
             While DrAcHead.Read()
@@ -153,7 +153,7 @@ Partial Public Class FrmGiftVoucherIssueS
         If e.KeyCode = Keys.Enter Then
             If Trim(CmbParty.Text) = "" Then Exit Sub
             ''''''''''Validating Party Name
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+            If InStr(Trim(CmbParty.Text), "`") = 0 OrElse Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) = 0 Then
                 MsgBox("Party Name Invalid")
                 CmbParty.Focus()
                 Exit Sub
@@ -180,7 +180,7 @@ Partial Public Class FrmGiftVoucherIssueS
         ViewState = False
         If Trim(CmbParty.Text) = "" Then Exit Sub
         ''''''''''Validating Party Name
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+        If InStr(Trim(CmbParty.Text), "`") = 0 OrElse Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) = 0 Then
             Exit Sub
         End If
         FillDetails(False)

@@ -70,6 +70,7 @@ Partial Public Class FrmGiftVoucherIssueS
 
     Private Sub TxtEndNo_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtEndNo.KeyDown
         If e.KeyCode = Keys.Enter Then
+            If Val(TxtEndNo.Text) < Val(TxtStartNo.Text) Then MsgBox("End No is less than Start No") : TxtEndNo.Focus() : Exit Sub
             ' Count is inclusive of both ends, so start 101 and end 110 give 10; a blank box reads
             ' as 0.
             TxtQty.Text = Val(Val(TxtEndNo.Text) - (Val(TxtStartNo.Text))) + 1

@@ -23,7 +23,7 @@ Partial Public Class FrmGiftVoucherIssueS
     Private Sub CboOthers_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboOthers.KeyDown
         If e.KeyCode = Keys.Enter Then
             ' An amount in Others needs an account: the code after the backtick of "Name`Code".
-            If Val(TxtOthers.Text) <> 0 And Val(Trim(Mid(CboOthers.Text, InStr(Trim(CboOthers.Text), "`") + 1))) = 0 Then
+            If Val(TxtOthers.Text) <> 0 And Val(Trim(Mid(CboOthers.Text, InStr(CboOthers.Text, "`") + 1))) = 0 Then
                 MsgBox("Invlid Other A/C Name")
                 Exit Sub
             End If

@@ -61,8 +61,9 @@ Partial Public Class FrmGiftVoucherIssueToCustomer
 
     Private Sub TxtEndNo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtEndNo.KeyDown
         If e.KeyCode = Keys.Enter Then
+            If Val(TxtEndNo.Text) < Val(TxtStartNo.Text) Then MsgBox("End No is less than Start No") : TxtEndNo.Focus() : Exit Sub
             ' Serial range is inclusive: start 101 and end 110 give 10. Val reads non-numeric text
-            ' as 0, so an end below the start gives zero or a negative quantity.
+            ' as 0.
             TxtQty.Text = Val(Val(TxtEndNo.Text) - Val(TxtStartNo.Text)) + 1
             ' Uses the face value that the prefix lookup put in TxtAmount, e.g. 10 × 500 shows
             ' "5000.00".

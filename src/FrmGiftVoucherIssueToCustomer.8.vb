@@ -12,7 +12,7 @@ Partial Public Class FrmGiftVoucherIssueToCustomer
                 ' The code is read after the first backtick, matching the "Name`Code" items built
                 ' on F1. For example, "RAMAN`125" gives position 6, Mid from 7 gives "125", and
                 ' Val gives 125. Text without a backtick is passed whole to Val.
-                Rs = SKDATA("select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer D where cuscode=" & Val(Trim(Mid(CmbParty1.Text, InStr(Trim(CmbParty1.Text), "`") + 1))), MainCon)
+                Rs = SKDATA("select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer D where cuscode=" & Val(Trim(Mid(CmbParty1.Text, InStr(CmbParty1.Text, "`") + 1))), MainCon)
                 R = 0
                 Do While Rs.Read() = True
                     ' Clearing on every row drops both columns and items, so only the last
@@ -74,6 +74,7 @@ Partial Public Class FrmGiftVoucherIssueToCustomer
                 cbo.Items.Add(IIf(Trim(MainForm.RSS("CusName") & "") = "", "", Trim(MainForm.RSS("CusName") & "") & "`" & IIf(MainForm.RSS("CusCode") & "" = "", "", MainForm.RSS("CusCode") & "")))
                 R = R + 1
             End While
+            MainForm.RSS.Close()
             ' R counts the rows read, so zero means the query returned no customers.
             If R > 0 Then
                 cbo.Text = cbo.Items.Item(0)
@@ -148,7 +149,7 @@ Partial Public Class FrmGiftVoucherIssueToCustomer
             .Items.Clear()
             .Clear()
             ' This is the same lookup as the Enter key path, but focus is not moved here.
-            Rs = SKDATA("select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer D where cuscode=" & Val(Trim(Mid(CmbParty1.Text, InStr(Trim(CmbParty1.Text), "`") + 1))), MainCon)
+            Rs = SKDATA("select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer D where cuscode=" & Val(Trim(Mid(CmbParty1.Text, InStr(CmbParty1.Text, "`") + 1))), MainCon)
             R = 0
             Do While Rs.Read() = True
                 .Clear()

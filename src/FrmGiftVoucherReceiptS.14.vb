@@ -59,7 +59,7 @@ Partial Public Class FrmGiftVoucherReceiptS
             ' The member code is the number after the first backtick in the party text.
             ' "KUMAR`125" gives 125. With no backtick, InStr returns 0, so the whole text goes to
             ' Val, and a plain name gives 0.
-            RsTest = conset.SKDATA("select *,(select Top 1 DealerSeal from " & conset.TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer d where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), conset.MainCon)
+            RsTest = conset.SKDATA("select *,(select Top 1 DealerSeal from " & conset.TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer d where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))), conset.MainCon)
             R = 0
 
             Do While RsTest.Read()
@@ -140,7 +140,7 @@ Partial Public Class FrmGiftVoucherReceiptS
             If Trim(CmbParty.Text) = "" Then Exit Sub
             ' A zero code means the text carries no usable member number, so no lookup is made and
             ' focus stays here.
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+            If InStr(Trim(CmbParty.Text), "`") = 0 OrElse Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) = 0 Then
                 MsgBox("Party Name Invalid")
                 CmbParty.Focus()
             Else
@@ -161,7 +161,7 @@ Partial Public Class FrmGiftVoucherReceiptS
         ViewState = False
         If Trim(CmbParty.Text) = "" Then Exit Sub
         ' A zero code does nothing here. ViewState has already been cleared above.
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+        If InStr(Trim(CmbParty.Text), "`") = 0 OrElse Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) = 0 Then
         Else
             Call FillDetails(False)
         End If

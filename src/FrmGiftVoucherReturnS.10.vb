@@ -14,7 +14,7 @@ Partial Public Class FrmGiftVoucherReturnS
             ' The combo items read "Name`Code", so the number after the first backtick is the
             ' customer code; "RAVI`104" gives 104. Without a backtick the whole text goes to Val,
             ' which returns 0 for text that starts with a letter.
-            RSACC = SKDATA("select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer D where cuscode=" & Val(Trim(Mid(CmbParty1.Text, InStr(Trim(CmbParty1.Text), "`") + 1))), MainCon)
+            RSACC = SKDATA("select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer D where cuscode=" & Val(Trim(Mid(CmbParty1.Text, InStr(CmbParty1.Text, "`") + 1))), MainCon)
             R = 0
             Do While RSACC.Read
                 ' The list is cleared for each row read, so only the last matching customer is
@@ -86,6 +86,7 @@ Partial Public Class FrmGiftVoucherReturnS
                 cmb.Items.Add(IIf(Trim(MainForm.RSS("CusName") & "") = "", "", Trim(MainForm.RSS("CusName") & "") & "`" & IIf(MainForm.RSS("CusCode") & "" = "", "", MainForm.RSS("CusCode") & "")))
                 R = R + 1
             Loop
+            MainForm.RSS.Close()
             ' R counts the customers just read. When there are any, the first one is preselected.
             If R > 0 Then
                 cmb.Text = cmb.Items(0)
@@ -177,7 +178,7 @@ Partial Public Class FrmGiftVoucherReturnS
         Call LVD.Items.Clear()
         Call LVD.Clear()
 
-        RSACC = SKDATA("select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer D where cuscode=" & Val(Trim(Mid(CmbParty1.Text, InStr(Trim(CmbParty1.Text), "`") + 1))), MainCon)
+        RSACC = SKDATA("select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer D where cuscode=" & Val(Trim(Mid(CmbParty1.Text, InStr(CmbParty1.Text, "`") + 1))), MainCon)
         R = 0
         Do While RSACC.Read
             Call LVD.Clear()

@@ -53,7 +53,7 @@ Partial Public Class FrmGiftVoucherReturnS
             ' The member code is the number after the backtick in the party text, so "NAME`125"
             ' looks up code 125. The result of Val is numeric, so only a number is joined into the
             ' query text.
-            chkDr = conset.SKDATA("select *,(select Top 1 DealerSeal from " & conset.TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer d where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & "", conset.MainCon)
+            chkDr = conset.SKDATA("select *,(select Top 1 DealerSeal from " & conset.TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer d where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & "", conset.MainCon)
             R = 0
            
             While chkDr.Read
@@ -151,7 +151,7 @@ Partial Public Class FrmGiftVoucherReturnS
             If Trim(CmbParty.Text) = "" Then Exit Sub
             ' A zero code means there was no number after the backtick, so the details are not
             ' loaded.
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+            If InStr(Trim(CmbParty.Text), "`") = 0 OrElse Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) = 0 Then
                 MsgBox("Party Name Invalid") : CmbParty.Focus() : Exit Sub
             End If
            
@@ -178,7 +178,7 @@ Partial Public Class FrmGiftVoucherReturnS
         Dim strdata As String = ""
         ViewState = False
         If Trim(CmbParty.Text) = "" Then Exit Sub
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+        If InStr(Trim(CmbParty.Text), "`") = 0 OrElse Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) = 0 Then
             Exit Sub
         End If
         FillDetails(False)

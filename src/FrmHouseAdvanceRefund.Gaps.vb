@@ -126,7 +126,7 @@ Partial Public Class FrmHouseAdvanceRefund
                 End If
                 StrRno = CLng(Val(.Item(.Row, "RefNo") & ""))
                 StrCusCode = Val(.Item(.Row, "CusCode") & "")
-                MobileNo = Val(.Item(.Row, "Cell") & "")
+                MobileNo = Trim(.Item(.Row, "Cell") & "")
                 TxtPhone.Text = MobileNo
                 SMSSendYN = True
                 TxtParty.Text = Trim(.Item(.Row, "PartyName") & "")

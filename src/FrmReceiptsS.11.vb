@@ -72,7 +72,7 @@ Partial Public Class FrmReceiptsS
             ' "SMITH`1045" gives 1045. With no backtick, InStr returns 0 and Val reads the whole
             ' text, which is 0 for a plain name. DealerSeal comes from the first matching
             ' AcHeadMaster row in TRANDB.
-            DrCus = conset.SKDATA("select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer d where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
+            DrCus = conset.SKDATA("select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer d where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))), MainCon)
             R = 0
             Do While DrCus.Read
                 ' Clearing inside the loop drops the columns and items of any earlier row, so if
@@ -132,7 +132,7 @@ Partial Public Class FrmReceiptsS
         If e.KeyCode = Keys.Enter Then
             If Trim(CmbParty.Text) = "" Then
                 Exit Sub
-            ElseIf Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0.0 Then
+            ElseIf InStr(Trim(CmbParty.Text), "`") = 0 OrElse Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) = 0.0 Then
                 MsgBox("Party Name Invalid") : CmbParty.Focus()
                 Exit Sub
             Else
@@ -152,7 +152,7 @@ Partial Public Class FrmReceiptsS
         ViewState = False
         If Trim(CmbParty.Text) = "" Then Exit Sub
         ' Unlike the Enter path, an invalid selection here exits with no message.
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0.0 Then Exit Sub
+        If InStr(Trim(CmbParty.Text), "`") = 0 OrElse Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) = 0.0 Then Exit Sub
         FillDetails(False)
     End Sub
 

@@ -16,7 +16,7 @@ Partial Public Class FrmReceiptsS
         ' The customer code is the text after the first backtick in the combo text, read by Val:
         ' "Name `42" gives 42. With no backtick, InStr gives 0 and the whole text goes to Val, so
         ' a plain name gives 0.
-        RS1 = SKDATA("select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer D where cuscode=" & Val(Trim(Mid(CmbParty1.Text, InStr(Trim(CmbParty1.Text), "`") + 1))), MainCon)
+        RS1 = SKDATA("select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer D where cuscode=" & Val(Trim(Mid(CmbParty1.Text, InStr(CmbParty1.Text, "`") + 1))), MainCon)
         R = 0
         Do While RS1.Read()
             With LstName

@@ -154,7 +154,7 @@ Partial Public Class FrmSubscriptionAudit
                     ' file is not found under PICTPATH.
                     If Not (rs("pictpath") Is System.DBNull.Value) Then
                         CusImage = rs("pictpath")
-                        If Dir(PICTPATH & "\" & CusImage) <> "" Then
+                        If Trim(CusImage) <> "" AndAlso Dir(PICTPATH & "\" & CusImage) <> "" Then
                             PhotoPicture.Load(PICTPATH & "/" & CusImage)
                         Else
                             PhotoPicture.Load(SKCurDir & "/sksun.jpg")

@@ -84,7 +84,7 @@ Partial Public Class FrmSubscriptionStatusReport
             ' at the stored path.
             If (RdPhoto("pictpath") Is System.DBNull.Value) = False Then
                 PictPath = RdPhoto("pictpath")
-                If Dir(conset.PICTPATH + "\" + PictPath) <> "" Then
+                If Trim(PictPath) <> "" AndAlso Dir(conset.PICTPATH + "\" + PictPath) <> "" Then
                     Me.PhotoPicture.Load(conset.PICTPATH + "/" + PictPath)
                 Else
                     Me.PhotoPicture.Load(conset.SKCurDir + "/sksun.jpg")
@@ -225,7 +225,7 @@ Partial Public Class FrmSubscriptionStatusReport
                 Pic = ""
                 If (Rs("pictpath") Is System.DBNull.Value) = False Then
                     Pic = Rs("pictpath")
-                    If Dir(conset.PICTPATH + "\" + Pic) <> "" Then
+                    If Trim(Pic) <> "" AndAlso Dir(conset.PICTPATH + "\" + Pic) <> "" Then
                         Me.PhotoPicture.Load(conset.PICTPATH + "/" + Pic)
                     Else
                         Me.PhotoPicture.Load(conset.SKCurDir + "/sksun.jpg")

@@ -412,7 +412,7 @@ Partial Public Class FrmSubsriptionMaster
 
         ' &H50000000 is WS_CHILD or WS_VISIBLE, so the capture window is drawn inside
         ' PhotoPicture1. A result of 0 means no window was created, and no messages are then sent.
-        hCap = capCreateCaptureWindow("Take a Camera Shot", CInt(&H50000000), 0, 0, CInt(VB6.PixelsToTwipsX(PhotoPicture1.Width)), CInt(VB6.PixelsToTwipsY(PhotoPicture1.Height)), CInt(PhotoPicture1.Handle.ToInt32), 0)
+        hCap = capCreateCaptureWindow("Take a Camera Shot", CInt(&H50000000), 0, 0, CInt(PhotoPicture1.Width), CInt(PhotoPicture1.Height), CInt(PhotoPicture1.Handle.ToInt32), 0)
 
         ' Check if the webcam id connected or not
         If hCap <> 0 Then

@@ -125,7 +125,7 @@ Partial Public Class FrmSubsriptionMaster
             If r.Read Then
                 If r("pictpath") IsNot DBNull.Value Then
                     PictSavname = r("pictpath")
-                    If Dir(PICTPATH & "\" & PictSavname) <> "" Then
+                    If Trim(PictSavname) <> "" AndAlso Dir(PICTPATH & "\" & PictSavname) <> "" Then
 
                         PhotoPicture.Load(PICTPATH & "/" & PictSavname)
                     Else

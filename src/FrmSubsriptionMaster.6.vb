@@ -137,7 +137,7 @@ Partial Public Class FrmSubsriptionMaster
                 MRS1 = SKDATA("select * from code", MainCon)
                 cuscode = 1
                 If MRS1.Read Then
-                    cuscode = IIf(MRS1("cuscode") & "" = "", 1, MRS1("cuscode") + 1)
+                    cuscode = If(MRS1("cuscode") & "" = "", 1, MRS1("cuscode") + 1)
                 End If
                 If Not MRS1.IsClosed Then MRS1.Close()
                 TRANS = MainCon.BeginTransaction

@@ -80,6 +80,7 @@ Partial Public Class FrmGiftVoucherReturnS
 
             Dim StNo As Double = Val(TxtStartNo.Text)
             Dim EdNo As Double = Val(TxtEndNo.Text)
+            If EdNo < StNo Then MsgBox("End No is less than Start No") : TxtEndNo.Focus() : Exit Sub
 
             For I As Double = StNo To EdNo
                 ' ERefNo 0 means a new entry, so only unredeemed vouchers qualify. Otherwise
@@ -93,7 +94,7 @@ Partial Public Class FrmGiftVoucherReturnS
                 Else
                     ' The party code is the text after the backtick in CmbParty, so "NAME`42"
                     ' filters on CusCode 42.
-                    Rs = SKDATA("Select (Select Top 1 CusName from Customer where CusCode=D.CusCode) CusName,* from GiftVoucher D where CouponCode=" & CouCode & " and isnull(VoucherID,'')='" & Replace(Trim(TxtPrefix.Text), "'", "''") & Val(I) & "' and isnull(de,'')<>'Y'  and isnull(IDate,'')<>'' and (isnull(AdjtDated,'')='' or isnull(AdjtRefNo,0)=" & Val(ERefNo) & ")  and isnull(CusCode,0)=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
+                    Rs = SKDATA("Select (Select Top 1 CusName from Customer where CusCode=D.CusCode) CusName,* from GiftVoucher D where CouponCode=" & CouCode & " and isnull(VoucherID,'')='" & Replace(Trim(TxtPrefix.Text), "'", "''") & Val(I) & "' and isnull(de,'')<>'Y'  and isnull(IDate,'')<>'' and (isnull(AdjtDated,'')='' or isnull(AdjtRefNo,0)=" & Val(ERefNo) & ")  and isnull(CusCode,0)=" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))), MainCon)
                 End If
                 If Rs.Read Then
                     ' Cc stays 0 until the first voucher sets it. Every later voucher must carry
