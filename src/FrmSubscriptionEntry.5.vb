@@ -222,10 +222,10 @@ L1:
                     If Lock = 1 Then TRANS.Rollback()
                     Err.Description = ""
                     ' Jumping back to L0 resets Lock and Count and reads the control record again.
-                    GoTo L0
+                    Resume L0
                 Else
                     Err.Description = ""
-                    TRANS.Rollback()
+                    If Lock = 1 Then TRANS.Rollback()
                 End If
             Else
                 TRANS.Commit()

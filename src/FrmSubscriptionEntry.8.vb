@@ -543,14 +543,16 @@ SkipErr:
                     If TransStart = 1 Then
                         TRANS.Rollback()
                     End If
+                    TransStart = 0
                     Err.Description = ""
-                    GoTo 1
+                    Resume 1
                 Else
                     Err.Description = ""
-                    TRANS.Rollback()
+                    If TransStart = 1 Then TRANS.Rollback()
                 End If
             Else
                 Call TRANS.Commit()
+                On Error GoTo 0
                 If AutoSave = False Then
                     MsgBox("ReceiptNo : " & ReceiptNo, MsgBoxStyle.Information + MsgBoxStyle.OkOnly + MsgBoxStyle.MsgBoxSetForeground, "S.Solsatro")
                 End If

@@ -268,10 +268,10 @@ ErrLine:
                     Err.Description = ""
                     If contlok = 1 Then TRANS.Rollback()
                     Err.Description = ""
-                    GoTo L5
+                    Resume L5
                 Else
                     Err.Description = ""
-                    TRANS.Rollback()
+                    If contlok = 1 Then TRANS.Rollback()
                 End If
             Else
                 TRANS.Commit()

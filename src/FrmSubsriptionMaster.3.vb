@@ -53,7 +53,7 @@ Partial Public Class FrmSubsriptionMaster
 Err1:
             If Trim(Err.Description) <> "" Then
                 MsgBox(Err.Description)
-                TRANS.Rollback()
+                If TRANS IsNot Nothing AndAlso TRANS.Connection IsNot Nothing Then TRANS.Rollback()
             Else
                 TRANS.Commit()
                 MsgBox("Delete Sucess", 64 + MsgBoxStyle.MsgBoxSetForeground, "J.Doe")

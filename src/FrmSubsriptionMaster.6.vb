@@ -132,7 +132,7 @@ Partial Public Class FrmSubsriptionMaster
                 StrColumn = StrColumn & "WholeSaleRate," : StrInsert = StrInsert & Val(Trim(Mid(cbowholesalerate.Text, InStr(Trim(cbowholesalerate.Text), "`") + 1))) & ","
                 StrColumn = StrColumn & "Cuscode"
 
-                On Error GoTo 0
+                On Error GoTo L1
                 CMD1 = New SqlClient.SqlCommand("Select * from code", MainCon)
                 MRS1 = SKDATA("select * from code", MainCon)
                 cuscode = 1
@@ -237,10 +237,11 @@ L0:
                         Next
                     End If
                 End With
+L1:
 0:
                 If Trim(Err.Description) <> "" Then
                     MsgBox(Err.Description)
-                    TRANS.Rollback()
+                    If TRANS IsNot Nothing AndAlso TRANS.Connection IsNot Nothing Then TRANS.Rollback()
                 Else
                     TRANS.Commit()
                     MsgBox("Saved Customer code " & cuscode, vbInformation + vbMsgBoxSetForeground, "S.Solsatro")
@@ -424,7 +425,7 @@ L0:
 1:
                 If Trim(Err.Description) <> "" Then
                     MsgBox(Err.Description)
-                    TRANS.Rollback()
+                    If TRANS IsNot Nothing AndAlso TRANS.Connection IsNot Nothing Then TRANS.Rollback()
                     Exit Sub
                 Else
                     TRANS.Commit()

@@ -216,8 +216,8 @@ Public Class FrmTombMaster
 ErrLab:
                 If Trim(Err.Description) <> "" Then
                     MsgBox(Err.Description)
-                    HeadTra.Rollback()
-                    If HeadOffice = False Then StkTra.Rollback()
+                    If HeadTra IsNot Nothing Then HeadTra.Rollback()
+                    If HeadOffice = False AndAlso StkTra IsNot Nothing Then StkTra.Rollback()
                 Else
                     HeadTra.Commit()
                     If HeadOffice = False Then StkTra.Commit()
@@ -300,8 +300,8 @@ ErrLab:
 ErrLab2:
                 If Trim(Err.Description) <> "" Then
                     MsgBox(Err.Description)
-                    HeadTra.Rollback()
-                    If HeadOffice = False Then StkTra.Rollback()
+                    If HeadTra IsNot Nothing Then HeadTra.Rollback()
+                    If HeadOffice = False AndAlso StkTra IsNot Nothing Then StkTra.Rollback()
                 Else
                     HeadTra.Commit()
                     If HeadOffice = False Then StkTra.Commit()
