@@ -532,8 +532,8 @@ Partial Public Class FrmMemberList
             If CboBDate.Text = "Filled" Then
                 LOC = LOC & " and C.CusCode in(select CusCode from CustomerDetails where isnull(de,'')<>'Y') "
             ElseIf CboBDate.Text = "Un Filled" Then
-                ' NOT IN returns no rows at all if the subquery yields a NULL CusCode.
-                LOC = LOC & " and C.CusCode not in(select CusCode from CustomerDetails where isnull(de,'')<>'Y') "
+                ' A NULL CusCode is skipped, since NOT IN against a NULL matches no row.
+                LOC = LOC & " and C.CusCode not in(select CusCode from CustomerDetails where isnull(de,'')<>'Y' and CusCode is not null) "
             End If
 
             If ChkTamil.Checked = True Then

@@ -384,7 +384,7 @@ Public Class FrmMemberListEdit
                 ' Filled" keeps the rest. "Birth Date" and "All" add no condition.
                 a6 = a6 + " and C.CusCode in(select CusCode from CustomerDetails where isnull(de,'')<>'Y') "
             ElseIf CboBDate.Text = "Un Filled" Then
-                a6 = a6 + " and C.CusCode not in(select CusCode from CustomerDetails where isnull(de,'')<>'Y') "
+                a6 = a6 + " and C.CusCode not in(select CusCode from CustomerDetails where isnull(de,'')<>'Y' and CusCode is not null) "
             End If
             If ChkTamil.Checked = True Then
                 ' CoverNos and FamilyNos turn the text numbers into sortable numbers. For example,

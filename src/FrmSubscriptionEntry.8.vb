@@ -290,7 +290,7 @@ Stage2retry:
                 MainForm.StrSqlT.Parameters.AddWithValue("@EBillNo", Trim(EBillNo))
                 MainForm.StrSqlT.Parameters.AddWithValue("@ERDate", Trim(ERDate))
                 MainForm.StrSqlT.Parameters.AddWithValue("@EYearNo", Trim(EYearNo))
-                MainForm.StrSqlT.CommandText = "Update Collection set Transfered='',de='Y',DESTAFF=" & Val(Conset.UserCode) & ",dedated='" & Now.ToString("dd/MMM/yyyy") & "',DEtime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where BillNo=@EBillNo and RecIssNo=" & Val(EReceiptNo) & " and RefNo=" & Val(ERefNo) & " and YearControl =" & Trim(EYearNo) & " and Rdate=@ERDate and Branch=" & Val(EBranch) & " "
+                MainForm.StrSqlT.CommandText = "Update Collection set Transfered='',de='Y',DESTAFF=" & Val(Conset.UserCode) & ",dedated='" & Now.ToString("dd/MMM/yyyy") & "',DEtime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where BillNo=@EBillNo and RecIssNo=" & Val(EReceiptNo) & " and RefNo=" & Val(ERefNo) & " and YearControl =@EYearNo and Rdate=@ERDate and Branch=" & Val(EBranch) & " "
                 MainForm.StrSqlT.ExecuteNonQuery()
                 MainForm.StrSqlT.CommandText = "UpDate CofRegister Set Amount=0,subscription=0,womensfellowship=0,churchdevelopmentfund=0,thanksoffertory=0,harvestdues=0,missionaryfund=0,dbm=0,biblesociety=0,churchpoorfund=0,cemetryburialfund=0,Adjt='',AdjtCashCounterCode='',AdjtStaff='',EdiStaff='" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & "',AdjtUpDated=Null,AdjtUpTime=Null,EdiTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',AdjtDated=Null,EdiDated='" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "',AdjtBranch=0,AdjtNode_Id='',AdjtBillNo='',AdjtRefNo=0,AdjtYearControl='',AdjtRecIssNo=0 where isnull(de,'')<>'Y' and AdjtBillNo=@EBillNo and AdjtRecIssNo=" & Val(EReceiptNo) & " and AdjtRefNo=" & Val(ERefNo) & " and AdjtDated=@ERDate and AdjtYearControl=@EYearNo and AdjtBranch=" & Val(EBranch) & " and CusCode=" & Val(Tcuscode)
                 MainForm.StrSqlT.ExecuteNonQuery()
@@ -527,7 +527,7 @@ Nextauto1:
                 MessageString = MessageString & ",'" & Trim(MobileNo) & "'"
 
                 MainForm.StrSqlT.CommandText = "insert into " & Conset.MAINDB & ".Dbo.SMSTable(" & StrColumn & ") values (" & MessageString & ")"
-                MainForm.StrSqlT.ExecuteNonQuery()
+                If UCase(Trim(Conset.compcode)) = "SRRA8" Then MainForm.StrSqlT.ExecuteNonQuery()
             End If
 
             MainForm.StrSqlT.CommandText = "update " & Conset.MAINDB & ".Dbo.Customer set Transfered='',LastVisitTime='" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & " " & Now.ToString("hh:mm tt") & "' where cuscode=" & Val(Tcuscode) & " and (LastVisitTime<'" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & " " & Now.ToString("hh:mm tt") & "' or isnull(LastVisitTime,'')='')"
