@@ -624,9 +624,7 @@ L2:
                 ' Excel opens it. IncludeFixedCells also exports the header row and the SNo
                 ' column.
                 .SaveExcel(fn, "AREAMASTER", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-                On Error Resume Next
-                Dim xls As Object = CreateObject("Excel.Application", "")
-                On Error GoTo 0
+                Dim xls As Object = CreateExcelApp()
                 If xls Is Nothing Then
                     MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", vbCritical)
                     Exit Sub

@@ -24,11 +24,7 @@ Partial Public Class FrmBurialEntry
             ' F4 writes the grid, header cells included, to a sheet named BurialReport, then opens
             ' that file in Excel through late-bound automation.
             Me.MsfView.SaveExcel(Fstr, "BurialReport", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            Try
-                q = CreateObject("Excel.Application")
-            Catch ex As Exception
-                q = Nothing
-            End Try
+            q = CreateExcelApp()
             If q Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

@@ -96,11 +96,7 @@ Partial Public Class FrmCoverReceipts
                 ' A cancelled dialog leaves the name empty, and nothing is saved.
                 If Trim(SheetName) = "" Then MsgBox("InValid File") : Exit Sub
                 .SaveExcel(SheetName, "COLLETORSABSTRUCTREPORT", FileFlags.IncludeFixedCells)
-                Dim excel As Object = Nothing
-                Try
-                    excel = CreateObject("Excel.Application", "")
-                Catch ex As Exception
-                End Try
+                Dim excel As Object = CreateExcelApp()
                 If excel Is Nothing Then
                     MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.[Critical])
                     Return

@@ -53,11 +53,7 @@ Partial Public Class FrmCoverReceipts
             ' The grid is saved to the file before Excel is started. The exported file therefore
             ' exists even if Excel cannot be opened.
             MsfView.SaveExcel(FileName, "RECEIPTS", FileFlags.IncludeFixedCells)
-            Try
-                ExcelApp = CreateObject("Excel.Application", "")
-            Catch ex As Exception
-                ExcelApp = Nothing
-            End Try
+            ExcelApp = CreateExcelApp()
             If ExcelApp Is Nothing Then MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", vbCritical) : Exit Sub
             ExcelApp.Workbooks.Open(FileName) : ExcelApp.Visible = True
         ElseIf e.KeyCode = Keys.Delete Then

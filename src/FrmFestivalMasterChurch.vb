@@ -483,11 +483,7 @@ STP:        If Trim(Err.Description) <> "" Then
             ' The grid writes the file before Excel is looked for, so the file exists even if
             ' Excel is not started.
             Msf.SaveExcel(path, "FESTIVALMATER", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            Try
-                xlApp = CreateObject("Excel.Application")
-            Catch ex As Exception
-                xlApp = Nothing
-            End Try
+            xlApp = CreateExcelApp()
             If xlApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

@@ -99,11 +99,7 @@ Partial Public Class FrmGiftVoucherAudit
                 Dim oExcel As Object
                 ' Excel is late bound through Object, so no Excel interop reference is needed to
                 ' compile. The saved file is then opened and shown.
-                Try
-                    oExcel = CreateObject("Excel.Application")
-                Catch ex As Exception
-                    oExcel = Nothing
-                End Try
+                oExcel = CreateExcelApp()
                 If oExcel Is Nothing Then
                     MsgBox("It appears that Excel is not installed on this machine. This operation requires" & " MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                     Exit Sub
@@ -379,12 +375,7 @@ Partial Public Class FrmGiftVoucherAudit
             If Trim(fn) = "" Then MsgBox("InValid File") : Exit Sub
             ' This follows the same save-then-open flow as the special grid's export.
             MsfView.SaveExcel(fn, "VoucherReturnReport", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            Dim oExcel As Object
-            Try
-                oExcel = CreateObject("Excel.Application")
-            Catch ex As Exception
-                oExcel = Nothing
-            End Try
+            Dim oExcel As Object = CreateExcelApp()
             If oExcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires" & " MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

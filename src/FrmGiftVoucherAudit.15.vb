@@ -338,12 +338,6 @@ ERRTRAN:
         e.HasMorePages = False
     End Sub
 
-    Private Sub DisposeAll(ByVal ParamArray items() As IDisposable)
-        For Each item As IDisposable In items
-            If item IsNot Nothing Then item.Dispose()
-        Next
-    End Sub
-
     Private Sub TxtSubNo_TextChanged(sender As Object, e As EventArgs) Handles TxtSubNo.TextChanged
 
     End Sub

@@ -376,23 +376,15 @@ HH:
             MsgBox("Invalid Entry")
             Rs.Close()
             FileClose(1)
-            DisposePrintObjects(objpen, Brs, MainHead, SubHead, MyFont, MyFont6, MyFont6b, MyFont8, MyFont8b, MyFont10, MyFont10b, _
+            DisposeAll(objpen, Brs, MainHead, SubHead, MyFont, MyFont6, MyFont6b, MyFont8, MyFont8b, MyFont10, MyFont10b, _
                 MyFont11, MyFont11b, MyFont12, MyFont12b, MyFont14, MyFont14b, MyFont16, MyFont16b)
             Exit Sub
         End If
         ' NewPage is never set to True, so the receipt always fits on a single page.
         e.HasMorePages = NewPage
-        DisposePrintObjects(objpen, Brs, MainHead, SubHead, MyFont, MyFont6, MyFont6b, MyFont8, MyFont8b, MyFont10, MyFont10b, _
+        DisposeAll(objpen, Brs, MainHead, SubHead, MyFont, MyFont6, MyFont6b, MyFont8, MyFont8b, MyFont10, MyFont10b, _
             MyFont11, MyFont11b, MyFont12, MyFont12b, MyFont14, MyFont14b, MyFont16, MyFont16b)
 
-    End Sub
-
-    Private Sub DisposePrintObjects(ByVal ParamArray items() As IDisposable)
-        For Each item As IDisposable In items
-            If item IsNot Nothing Then
-                item.Dispose()
-            End If
-        Next
     End Sub
 
     Private Sub TxtSubNo_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtSubNo.TextChanged

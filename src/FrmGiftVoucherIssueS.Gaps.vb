@@ -197,12 +197,7 @@ Partial Public Class FrmGiftVoucherIssueS
         FileNameToWrite.Dispose()
         If Trim(PrintFileName) = "" Then MsgBox("InValid File") : Exit Sub
         Grid.SaveExcel(PrintFileName, SheetName, C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-        Dim xlapp As Object = Nothing
-        Try
-            xlapp = CreateObject("Excel.Application")
-        Catch ex As Exception
-            xlapp = Nothing
-        End Try
+        Dim xlapp As Object = CreateExcelApp()
         If xlapp Is Nothing Then
             MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
             Exit Sub

@@ -116,11 +116,7 @@ Partial Public Class FrmGiftVoucherIssueToCustomer
                 .SaveExcel(strFile, "COLLETORSABSTRUCTREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
 
                 ' Create a instance of MS Excel
-                Try
-                    objExcel = CreateObject("Excel.Application")
-                Catch
-                    objExcel = Nothing
-                End Try
+                objExcel = CreateExcelApp()
                 ' Check whether MS excel is installed in the system or not
                 If objExcel Is Nothing Then
                     MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)

@@ -292,12 +292,6 @@ LSPrint:
         DisposeAll(sFormat, sRight, ACenter, bPen, solidBrush, fontRecName, fontAck, fontRecNameSmall, fontAddress6, fontAddressB6, fontAddress8, fontAddressB8, fontAddress9, fontAddressB9, fontAddress10, fontAddressB10, fontAddress11, fontAddressB11, fontAddress12, fontAddressB12, fontAddress14, fontAddressB14)
     End Sub
 
-    Private Sub DisposeAll(ByVal ParamArray items() As IDisposable)
-        For Each item As IDisposable In items
-            If item IsNot Nothing Then item.Dispose()
-        Next
-    End Sub
-
     Private Sub TxtSubNo_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtSubNo.TextChanged
 
     End Sub

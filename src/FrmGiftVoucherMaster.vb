@@ -1037,12 +1037,7 @@ L0:
             ' opened in Excel through late-bound COM.
             Msf.SaveExcel(f, "VoucherReport", FileFlags.IncludeFixedCells)
 
-            Dim ap As Object
-            Try
-                ap = CreateObject("Excel.Application")
-            Catch ex As Exception
-                ap = Nothing
-            End Try
+            Dim ap As Object = CreateExcelApp()
             If ap Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This " _
                 & "operation requires MS Excel to be installed on this machine.", _

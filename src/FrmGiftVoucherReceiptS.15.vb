@@ -113,11 +113,7 @@ Partial Public Class FrmGiftVoucherReceiptS
                 Dim app As Object
                 ' Excel is bound late, so the project needs no Excel reference. The file is
                 ' already saved before this point, even if Excel cannot be started.
-                Try
-                    app = CreateObject("Excel.Application")
-                Catch ex As Exception
-                    app = Nothing
-                End Try
+                app = CreateExcelApp()
                 If app Is Nothing Then
                     MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                     Exit Sub

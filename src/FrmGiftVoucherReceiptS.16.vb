@@ -36,12 +36,7 @@ Partial Public Class FrmGiftVoucherReceiptS
             ' IncludeFixedCells writes the header row along with the data.
             MsfView.SaveExcel(FilePath, "VoucherReceiptReport", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
 
-            Dim xlApp As Object = Nothing
-            Try
-                xlApp = CreateObject("Excel.Application", "")
-            Catch ex As Exception
-                xlApp = Nothing
-            End Try
+            Dim xlApp As Object = CreateExcelApp()
             If xlApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical) : Exit Sub
             End If

@@ -331,12 +331,6 @@ lst:
         DisposeAll(pm, pf, padd, myPen, pRpt6, pRpt6B, pRpt8, pRpt8B, pRpt9, pRpt9B, pR10, pR10B, pR11, pR11B, pR12, pR12B, pR14, pR14B, TmRom16B, pR10Nor, blackBrush, pR20B)
     End Sub
 
-    Private Sub DisposeAll(ParamArray items() As IDisposable)
-        For Each item As IDisposable In items
-            If item IsNot Nothing Then item.Dispose()
-        Next
-    End Sub
-
     Private Sub TxtSubNo_TextChanged(sender As Object, e As EventArgs) Handles TxtSubNo.TextChanged
 
     End Sub

@@ -849,12 +849,7 @@ Skip1:
             ' Fixed cells are included so the header row goes into the file. Excel is then started
             ' through COM and opens the saved file.
             Msf.SaveExcel(Dest, "VoucherReport", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            Dim excelApp As Object
-            Try
-                excelApp = CreateObject("Excel.Application")
-            Catch ex As Exception
-                excelApp = Nothing
-            End Try
+            Dim excelApp As Object = CreateExcelApp()
             If excelApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

@@ -116,12 +116,7 @@ Partial Public Class FrmGiftVoucherReturnS
                 ' opens that saved file.
                 .SaveExcel(FilePath, "COLLETORSABSTRUCTREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
 
-                Dim objApp As Object
-                Try
-                    objApp = CreateObject("Excel.Application")
-                Catch ex As Exception
-                    objApp = Nothing
-                End Try
+                Dim objApp As Object = CreateExcelApp()
 
                 ' If objApp is empty then Excel is not installed on the machine
                 If objApp Is Nothing Then
@@ -402,12 +397,7 @@ Partial Public Class FrmGiftVoucherReturnS
             If Trim(FilePath) = "" Then MsgBox("InValid File") : Exit Sub
             MsfView.SaveExcel(FilePath, "VoucherReturnReport", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
 
-            Dim objApp As Object
-            Try
-                objApp = CreateObject("Excel.Application")
-            Catch ex As Exception
-                objApp = Nothing
-            End Try
+            Dim objApp As Object = CreateExcelApp()
 
             ' If objApp is empty then Excel is not installed on the machine
             If objApp Is Nothing Then

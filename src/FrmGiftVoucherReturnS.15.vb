@@ -330,12 +330,6 @@ AA:
         e.HasMorePages = False
     End Sub
 
-    Private Sub DisposeAll(ByVal ParamArray items() As IDisposable)
-        For Each item As IDisposable In items
-            If item IsNot Nothing Then item.Dispose()
-        Next
-    End Sub
-
     Private Sub TxtSubNo_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtSubNo.TextChanged
 
     End Sub

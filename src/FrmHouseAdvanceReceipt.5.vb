@@ -329,12 +329,7 @@ Partial Public Class FrmHouseAdvanceReceipt
             Msf.SaveExcel(StrExcelFile, "ADVANCERECEIPTREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             ' Excel is late-bound, so no Excel reference is needed to compile. The saved file is
             ' opened in a visible Excel window.
-            Dim oExcel As Object = Nothing
-            Try
-                oExcel = CreateObject("Excel.Application")
-            Catch ex As Exception
-                oExcel = Nothing
-            End Try
+            Dim oExcel As Object = CreateExcelApp()
             If oExcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

@@ -365,10 +365,4 @@ CHTCNT:
         BackColorSk(sender, 1)
     End Sub
 
-    Private Sub DisposeAll(ByVal ParamArray items() As IDisposable)
-        For Each item As IDisposable In items
-            If item IsNot Nothing Then item.Dispose()
-        Next
-    End Sub
-
 End Class

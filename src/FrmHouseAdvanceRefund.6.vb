@@ -346,11 +346,6 @@ L2:
         e.HasMorePages = False
 
     End Sub
-    Private Sub DisposeAll(ByVal ParamArray items() As IDisposable)
-        For Each item As IDisposable In items
-            item.Dispose()
-        Next
-    End Sub
     Private Sub CboColl_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboColl.Enter
         BackColorSk(sender, 1)
     End Sub

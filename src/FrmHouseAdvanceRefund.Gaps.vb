@@ -311,12 +311,7 @@ Partial Public Class FrmHouseAdvanceRefund
                 Exit Sub
             End If
             Msf.SaveExcel(StrExcelFile, "ADVANCEREFUNDREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            Dim oExcel As Object = Nothing
-            Try
-                oExcel = CreateObject("Excel.Application")
-            Catch ex As Exception
-                oExcel = Nothing
-            End Try
+            Dim oExcel As Object = CreateExcelApp()
             If oExcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

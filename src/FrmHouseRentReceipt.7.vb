@@ -99,12 +99,7 @@ Partial Public Class FrmHouseRentReceipt
             ' The spreadsheet is written before Excel is started, so the file exists even if Excel
             ' cannot be opened.
             Msf.SaveExcel(sFname, "RENTREPORT", FileFlags.IncludeFixedCells)
-            Dim mXLApp As Object = Nothing
-            Try
-                mXLApp = CreateObject("Excel.Application")
-            Catch ex As Exception
-                mXLApp = Nothing
-            End Try
+            Dim mXLApp As Object = CreateExcelApp()
             If mXLApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. " & "This operation requires MS Excel to be installed on " & "this machine.", MsgBoxStyle.Critical)
                 Exit Sub

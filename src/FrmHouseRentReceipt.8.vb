@@ -353,10 +353,4 @@ SkipCash:
 
     End Sub
 
-    Private Sub DisposeAll(ByVal ParamArray Items() As IDisposable)
-        For Each Item As IDisposable In Items
-            If Item IsNot Nothing Then Item.Dispose()
-        Next
-    End Sub
-
 End Class

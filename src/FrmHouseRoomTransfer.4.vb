@@ -309,12 +309,7 @@ Partial Public Class FrmHouseRoomTransfer
             ' the sheet.
             Msf.SaveExcel(ExcelPath, "ADVANCERECEIPTREPORT", FileFlags.IncludeFixedCells)
 
-            Dim xlApp As Object = Nothing
-            Try
-                xlApp = CreateObject("Excel.Application")
-            Catch ex As Exception
-                xlApp = Nothing
-            End Try
+            Dim xlApp As Object = CreateExcelApp()
             If xlApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. " & "This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

@@ -309,19 +309,13 @@ SK:
             MsgBox("Invalid Entry")
             reader.Close()
             FileClose(1)
-            DisposePrintObjects(pBackFont1, PTamil1B, pBackFont3, BFont8B, pBackFont5, BFont12B, pBackFont6, pBackFont7, pBackFont8, Bfont12, pBackFont9, Bfont14, pBackFont10, Bfont14B, printFontCr, GstPrintFont, printFont1, p, BrushPrintArea)
+            DisposeAll(pBackFont1, PTamil1B, pBackFont3, BFont8B, pBackFont5, BFont12B, pBackFont6, pBackFont7, pBackFont8, Bfont12, pBackFont9, Bfont14, pBackFont10, Bfont14B, printFontCr, GstPrintFont, printFont1, p, BrushPrintArea)
             Exit Sub
         End If
         reader.Close()
         ' The receipt always fits on a single page.
         e.HasMorePages = False
-        DisposePrintObjects(pBackFont1, PTamil1B, pBackFont3, BFont8B, pBackFont5, BFont12B, pBackFont6, pBackFont7, pBackFont8, Bfont12, pBackFont9, Bfont14, pBackFont10, Bfont14B, printFontCr, GstPrintFont, printFont1, p, BrushPrintArea)
-    End Sub
-
-    Private Sub DisposePrintObjects(ByVal ParamArray items() As IDisposable)
-        For Each item As IDisposable In items
-            If item IsNot Nothing Then item.Dispose()
-        Next
+        DisposeAll(pBackFont1, PTamil1B, pBackFont3, BFont8B, pBackFont5, BFont12B, pBackFont6, pBackFont7, pBackFont8, Bfont12, pBackFont9, Bfont14, pBackFont10, Bfont14B, printFontCr, GstPrintFont, printFont1, p, BrushPrintArea)
     End Sub
 
 

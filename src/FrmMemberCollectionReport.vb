@@ -820,12 +820,7 @@ ErrVendorAmount:
             If Trim(FileName) = "" Then MsgBox("InValid File") : Exit Sub
             Msf.SaveExcel(FileName, "MEMBERCOLLECTIONREPORT", FileFlags.IncludeFixedCells)
 
-            Dim oExcel As Object
-            Try
-                oExcel = CreateObject("Excel.Application")
-            Catch ex As Exception
-                oExcel = Nothing
-            End Try
+            Dim oExcel As Object = CreateExcelApp()
 
             'Check if Excel is installed on the machine.
             If oExcel Is Nothing Then

@@ -337,12 +337,4 @@ TRBegin:
         End With
     End Sub
 
-    Private Function CreateExcelApp() As Object
-        Try
-            Return CreateObject("Excel.Application")
-        Catch ex As Exception
-            Return Nothing
-        End Try
-    End Function
-
 End Class

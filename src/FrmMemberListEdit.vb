@@ -583,11 +583,7 @@ L0:
                 .SaveExcel(Filename, "MEMBERLIST", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
                 Dim xlApp As Object
                 ' Excel is started by late binding, so no Excel reference is needed at build time.
-                Try
-                    xlApp = CreateObject("Excel.Application")
-                Catch ex As Exception
-                    xlApp = Nothing
-                End Try
+                xlApp = CreateExcelApp()
                 If xlApp Is Nothing Then MsgBox("It appears that Excel is not installed on " & "this machine. This operation requires MS Excel to be " & "installed on this machine.", MsgBoxStyle.Critical) : Exit Sub
                 xlApp.Workbooks.Open(Filename)
                 xlApp.Visible = True

@@ -504,11 +504,7 @@ OnSaveErr:
             ' The grid is written first, including fixed cells. Excel is then started by
             ' automation only to open the saved file for the user.
             Msf.SaveExcel(fname, "TypeMATER", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            Dim xlApp As Object = Nothing
-            Try
-                xlApp = CreateObject("Excel.Application")
-            Catch ex As Exception
-            End Try
+            Dim xlApp As Object = CreateExcelApp()
             If xlApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

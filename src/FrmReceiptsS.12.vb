@@ -130,12 +130,7 @@ Partial Class FrmReceiptsS
                     .SaveExcel(newFileToSave, "COLLETORSABSTRUCTREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
 
 
-                    Dim appl As Object
-                    Try
-                        appl = CreateObject("Excel.Application", "")
-                    Catch ex As Exception
-                        appl = Nothing
-                    End Try
+                    Dim appl As Object = CreateExcelApp()
 
                     If appl Is Nothing Then
                         MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)

@@ -52,11 +52,7 @@ Partial Public Class FrmReceiptsS
             ' The workbook is written before Excel is started, so the file exists even when Excel
             ' cannot be opened.
             MsfView.SaveExcel(fName, "ReceiptReport", FileFlags.IncludeFixedCells)
-            Try
-                xlApp = CreateObject("Excel.Application")
-            Catch ex As Exception
-                xlApp = Nothing
-            End Try
+            xlApp = CreateExcelApp()
             If xlApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

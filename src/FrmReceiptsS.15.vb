@@ -351,12 +351,6 @@ Partial Public Class FrmReceiptsS
 
     End Sub
 
-    Private Sub DisposeAll(ByVal ParamArray items() As IDisposable)
-        For Each item As IDisposable In items
-            If item IsNot Nothing Then item.Dispose()
-        Next
-    End Sub
-
     Private Sub TxtSubNo_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtSubNo.TextChanged
 
     End Sub

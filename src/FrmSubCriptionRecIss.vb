@@ -152,11 +152,7 @@ Public Class FrmSubCriptionRecIss
                 Msf.SaveExcel(ChooseFile, "SUBSCRIPTIONRECEIPTISSUEREPORT", FileFlags.IncludeFixedCells)
                 Dim app As Object
                 ' Late-bound, so Excel is opened through COM without a compile-time reference.
-                Try
-                    app = CreateObject("Excel.Application")
-                Catch ex As Exception
-                    app = Nothing
-                End Try
+                app = CreateExcelApp()
                 If app Is Nothing Then
                     MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Else

@@ -138,11 +138,7 @@ Partial Public Class FrmSubscriptionStatusReport
             Msf.SaveExcel(FSAVENAME, "SubscriptionPending", CType(1, C1.Win.C1FlexGrid.FileFlags))
 
 
-            Try
-                oExcel = CreateObject("Excel.Application")
-            Catch ex As Exception
-                oExcel = Nothing
-            End Try
+            oExcel = CreateExcelApp()
 
             If oExcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)

@@ -531,12 +531,7 @@ ErrLab:
             ' The grid including its fixed cells is written to the chosen file, which is then
             ' opened in Excel through late binding.
             Call MsfReport.SaveExcel(SkPath, "TOMBMASTER", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            Dim xlApp As Object
-            Try
-                xlApp = CreateObject("Excel.Application")
-            Catch ex As Exception
-                xlApp = Nothing
-            End Try
+            Dim xlApp As Object = CreateExcelApp()
             If xlApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

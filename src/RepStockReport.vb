@@ -91,12 +91,7 @@ Public Class RepStockReport
             End If
             With MsfReport
                 .SaveExcel(fn, "STOCKREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-                Dim xls As Object = Nothing
-                Try
-                    xls = CreateObject("Excel.Application", "")
-                Catch ex As Exception
-                    xls = Nothing
-                End Try
+                Dim xls As Object = CreateExcelApp()
                 If xls Is Nothing Then
                     MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", vbCritical)
                     Exit Sub

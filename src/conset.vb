@@ -448,6 +448,22 @@ Module conset
 #End Region
 
     ''' <summary>True when Text, as the date masks give it (dd-MM-yyyy), is a real date.</summary>
+    ' Excel is started by late binding; Nothing when it is not installed, so the exports can say so.
+    Public Function CreateExcelApp() As Object
+        Try
+            Return CreateObject("Excel.Application")
+        Catch ex As Exception
+            Return Nothing
+        End Try
+    End Function
+
+    ' Disposes the print page's fonts, pens and brushes.
+    Public Sub DisposeAll(ByVal ParamArray items() As IDisposable)
+        For Each item As IDisposable In items
+            If item IsNot Nothing Then item.Dispose()
+        Next
+    End Sub
+
     Public Function SKDate(ByVal Text As String) As Boolean
         Dim D As Date
         Return Date.TryParseExact(Trim(Text), "dd-MM-yyyy", Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, D)

@@ -44,11 +44,7 @@ Partial Friend Class reportform
                 ' The file is written before Excel is started, so it stays on disk even if Excel
                 ' cannot open.
                 Msf.SaveExcel(strFile, "ADDRESSREPORT", FileFlags.IncludeFixedCells)
-                Try
-                    Excel = CreateObject("Excel.Application")
-                Catch ex As Exception
-                    Excel = Nothing
-                End Try
+                Excel = CreateExcelApp()
                 If Excel Is Nothing Then
                     MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                     Exit Sub
