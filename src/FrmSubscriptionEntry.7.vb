@@ -9,7 +9,7 @@ Partial Public Class FrmSubscriptionEntry
 
     Private Sub FillEmptyData()
         With Msf
-            If .Row > 3 Then
+            If .Row >= 3 Then
                 .Item(.Row, 1) = ""
                 .Item(.Row, 2) = ""
                 .Item(.Row, 3) = ""
