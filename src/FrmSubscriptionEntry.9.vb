@@ -37,7 +37,7 @@ Partial Public Class FrmSubscriptionEntry
 
             ' The blank row goes directly below the selected order, so the selected row index must
             ' be read before inserting.
-            nookstart = Msf.AddItem(" ", ainput + 1)
+            Msf.AddItem(" ", ainput + 1)
 
             nooknumbr = Msf.Row
             Msf.Row = Msf.Row
