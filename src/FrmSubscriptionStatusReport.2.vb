@@ -94,7 +94,7 @@ Partial Public Class FrmSubscriptionStatusReport
             For i As Integer = 2020 To FromYear
                 .Items.Add(i)
             Next
-            .Text = .Items.Item(0)
+            If .Items.Count > 0 Then .Text = .Items.Item(0)
         End With
 
         ' The end date has layered defaults: the local clock first, then the server's getdate() if
