@@ -70,7 +70,7 @@ Partial Public Class FrmSubscriptionStatusReport
 
         If Trim(strReason1) = "XXX" Then
             Filters = Filters & " "
-        ElseIf Trim(strReason1) = "0" Then
+        ElseIf Trim(strReason1) = "0" Or Trim(strReason1) = "" Then
             Filters = Filters & " "
         ElseIf Mid(Trim(strReason1), Len(Trim(strReason1)), 1) = "," Then
             strReason1 = Mid(RTrim(strReason1), 1, Len(RTrim(strReason1)) - 1)
@@ -92,6 +92,7 @@ Partial Public Class FrmSubscriptionStatusReport
         oDataAdapter.SelectCommand.Parameters.AddWithValue("@EmpNo", Trim(TxtNo.Text))
         oSqlCommandBuilder = New SqlCommandBuilder(oDataAdapter)
         oDataAdapter.Fill(ObjDataTab)
+        Con.Close()
         Dim Cuscode As Double
         Dim Dated As String
         Dim Y As Integer
@@ -214,11 +215,13 @@ Partial Public Class FrmSubscriptionStatusReport
             strsql = strsql & " from CofRegister D inner join " & MAINDB & ".Dbo.Customer C on C.CusCode=D.CusCode where ISNULL(D.de,'')<>'Y'"
 
             strsql = strsql & " and RDate between '" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' "
-            strsql = strsql & " and D.CusCode in(Select CusCode from " & MAINDB & ".Dbo.Customer where isnull(D.de,'')<>'Y'  and isnull(EmployeeNo,'')<>'' "
+            strsql = strsql & " and D.CusCode in(Select CusCode from " & MAINDB & ".Dbo.Customer where isnull(de,'')<>'Y'  and isnull(EmployeeNo,'')<>'' "
 
             If Trim(TxtNo.Text) <> "" Then
                 strsql = strsql & " and isnull(EmployeeNo,'')=@EmpNo "
             End If
+
+            strsql = strsql & Filters
 
             If chkBadDebts.Checked = False Then
                 strsql = strsql & " and isnull(baddebts,'')<>'Y' "
@@ -259,6 +262,8 @@ Partial Public Class FrmSubscriptionStatusReport
             End If
 
 
+            strsql = strsql & Filters
+
             If chkBadDebts.Checked = False Then
                 strsql = strsql _
                     & " and isnull(baddebts,'')<>'Y' "
@@ -287,6 +292,7 @@ Partial Public Class FrmSubscriptionStatusReport
             SdaTran.SelectCommand.Parameters.AddWithValue("@EmpNo", Trim(TxtNo.Text))
             ObjDataSet = New DataSet
             SdaTran.Fill(ObjDataSet, "SKPendDuesMem" & Node_Id)
+            RepCon.Close()
             With Msf
                 .DataSource = Nothing
                 .DataSource = ObjDataSet.Tables("SKPendDuesMem" & Node_Id)
