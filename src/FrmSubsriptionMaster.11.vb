@@ -165,6 +165,7 @@ Partial Public Class FrmSubsriptionMaster
 
         ' Each label is a single page.
         e.HasMorePages = False
+        DisposeAll(p, Pen, myFont, myFonts, myFont1, myFont2, myFont3, format1, format2, Center)
     End Sub
 
     Private Sub CboMemberNo_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboMemberNo.Enter
@@ -190,9 +191,12 @@ Partial Public Class FrmSubsriptionMaster
                 End If
                 If Rs.Read = True Then
 
-                    FillCusDetails(Val(Rs("CusCode") & ""))
+                    Dim FoundCode As Double = Val(Rs("CusCode") & "")
+                    Rs.Close()
+                    FillCusDetails(FoundCode)
                     CboMemberNo.Focus()
                 Else
+                    Rs.Close()
                     MsgBox("Invalid Member No")
 
                 End If
@@ -208,10 +212,13 @@ Partial Public Class FrmSubsriptionMaster
                 End If
                 If Rs1.Read = True Then
 
-                    FillCusDetails(Val(Rs1("CusCode") & ""))
+                    Dim FoundCode As Double = Val(Rs1("CusCode") & "")
+                    Rs1.Close()
+                    FillCusDetails(FoundCode)
                     ' F3 runs the same lookup as Enter, then prints at once.
                     cmdPrint_Click(cmdPrint, SKClick)
                 Else
+                    Rs1.Close()
                     MsgBox("Invalid Member No")
 
                 End If
