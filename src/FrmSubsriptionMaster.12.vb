@@ -153,14 +153,20 @@ Partial Public Class FrmSubsriptionMaster
 
     Private Sub CboMemberNo_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboMemberNo.SelectedIndexChanged
         Dim E1 As SqlClient.SqlDataReader
-        If Trim(cbomember.Text) <> "" Then
-            ' A member number is matched against EmployeeNo as text, with quotes doubled and
-            ' deleted rows excluded.
-            E1 = SKDATA("Select * from Customer where isnull(EmployeeNo,'')='" & Replace(Trim(CboMemberNo.Text), "'", "''") & "' and isnull(de,'')<>'Y'", MainCon)
-            If E1.Read Then
-
-                FillCusDetails(Val(E1("CusCode") & ""))
+        If Trim(CboMemberNo.Text) <> "" Then
+            ' A member number is matched against EmployeeNo as text, or against CusOrder when the
+            ' SNO filter is chosen, as Enter does, with quotes doubled and deleted rows excluded.
+            If UCase(Trim(CboMemberFilter.Text)) = "SNO" Then
+                E1 = SKDATA("Select * from Customer where isnull(CusOrder,0)=" & Val(Trim(CboMemberNo.Text)) & " and isnull(de,'')<>'Y'", MainCon)
             Else
+                E1 = SKDATA("Select * from Customer where isnull(EmployeeNo,'')='" & Replace(Trim(CboMemberNo.Text), "'", "''") & "' and isnull(de,'')<>'Y'", MainCon)
+            End If
+            If E1.Read Then
+                Dim FoundCode As Double = Val(E1("CusCode") & "")
+                E1.Close()
+                FillCusDetails(FoundCode)
+            Else
+                E1.Close()
                 MsgBox("Invalid Member No")
             End If
         End If
