@@ -23,7 +23,7 @@ Partial Public Class FrmSubsriptionMaster
     End Sub
 
     Private Sub Txtinitial_Leave(sender As Object, e As EventArgs) Handles Txtinitial.Leave
-        BackColorSk(sender, 1)
+        BackColorSk(sender, 0)
     End Sub
 
     Private Sub TxtinitialT_Enter(sender As Object, e As EventArgs) Handles TxtinitialT.Enter
