@@ -152,6 +152,7 @@ Partial Public Class FrmSubsriptionMaster
         chkBadDebts.Checked = False
         TxtBadDebtsRemarks.Text = ""
         With cbowholesalerate
+            .Items.Clear()
             ' Each label is padded to 100 characters, so its numeric code after the backtick sits
             ' beyond the visible width of the box.
             .Items.Add(LSet("0", 100) & "`" & 0)
