@@ -18,7 +18,7 @@ Partial Public Class FrmSubsriptionMaster
 
                 ' A member is loaded only when column 1 has a name and column 6 holds a code above
                 ' zero. Non-numeric text in column 6 gives Val 0, so that row is ignored.
-                If Trim(.SelectedItems(0).SubItems(1).Text) <> "" And (Val(.SelectedItems(0).SubItems(6).Text)) > 0 Then
+                If .SelectedItems.Count > 0 AndAlso (Trim(.SelectedItems(0).SubItems(1).Text) <> "" And (Val(.SelectedItems(0).SubItems(6).Text)) > 0) Then
                     ' The shared reader is closed before MainForm.RSS is replaced with a new one.
                     If MainForm.RSS.IsClosed = False Then MainForm.RSS.Close()
                     ' The Top 1 subqueries give at most one area name and one agent name per code,
@@ -86,8 +86,10 @@ Partial Public Class FrmSubsriptionMaster
                         ' only the fallback when no join date is stored.
                         If Trim(MainForm.RSS.Item("MemberJDate") & "") <> "" Then DtpJDate.Text = Format(MainForm.RSS.Item("MemberJDate"), "dd/MMM/yyyy")
 
-                        ' Both pickers are set only when their column has a value. Otherwise they
-                        ' keep whatever the previous member left in them.
+                        ' Both pickers are set from their column only when it has a value. Otherwise
+                        ' they show today's date.
+                        DtpTranDate.Value = Today
+                        DtpBadDebtsDate.Value = Today
                         If Trim(MainForm.RSS.Item("MemberJDate") & "") <> "" Then DtpTranDate.Value = Format(MainForm.RSS.Item("MemberJDate"), "dd/MMM/yyyy")
                         If Trim(MainForm.RSS.Item("RefundDateTime") & "") <> "" Then DtpBadDebtsDate.Value = Format(MainForm.RSS.Item("RefundDateTime"), "dd/MMM/yyyy")
 
@@ -115,8 +117,7 @@ Partial Public Class FrmSubsriptionMaster
 
                         sql = "select * from customerT B where cuscode=" & Val(Ecuscode)
                         DRFS = conset.SKDATA(sql, conset.MainCon)
-                        ' When no translated row exists, the T fields are not cleared and still
-                        ' show the previously loaded member's text.
+                        ' When no translated row exists, the T fields are cleared.
                         If DRFS.Read = True Then
                             CboSalutationT.Text = Trim(DRFS.Item("SalutationT") & "")
                             TxtNameT.Text = Trim(DRFS.Item("CusNameT") & "")
@@ -134,7 +135,10 @@ Partial Public Class FrmSubsriptionMaster
                             CboDistrictT.Text = Trim(DRFS.Item("DistrictT") & "")
                             CboStateT.Text = Trim(DRFS.Item("StateT") & "")
                             CboCountryT.Text = Trim(DRFS.Item("CountryT") & "")
+                        Else
+                            ClearFieldsT()
                         End If
+                        DRFS.Close()
                         FillDet1()
 
                         '''........photo display
@@ -180,6 +184,25 @@ Partial Public Class FrmSubsriptionMaster
             cusflx.Visible = False
             TxtName.Focus()
         End If
+    End Sub
+
+    ' Clears the translated fields of a member who has no customerT row.
+    Private Sub ClearFieldsT()
+        CboSalutationT.Text = ""
+        TxtNameT.Text = ""
+        TxtinitialT.Text = ""
+        TxtSoT.Text = ""
+        TxtDoorNoT.Text = ""
+        TxtAddress1T.Text = ""
+        TxtAddress2T.Text = ""
+        TxtAddress3T.Text = ""
+        CboAreaT.Text = ""
+        CboCityT.Text = ""
+        TxtPincodeT.Text = ""
+        CboTalucaT.Text = ""
+        CboDistrictT.Text = ""
+        CboStateT.Text = ""
+        CboCountryT.Text = ""
     End Sub
 
 End Class
