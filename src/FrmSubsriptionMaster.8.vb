@@ -48,7 +48,7 @@ Partial Public Class FrmSubsriptionMaster
     End Sub
 
     Private Sub CboClass_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboClass.Leave
-        BackColorSk(sender, 1)
+        BackColorSk(sender, 0)
     End Sub
 
     Private Sub CboOrganisation_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboOrganisation.Enter
@@ -326,7 +326,7 @@ Partial Public Class FrmSubsriptionMaster
                     TxtMemNo.Focus() : Exit Sub
                 Else
                     cusflx.Visible = False
-                    TxtRollNo.Focus()
+                    TxtRollNo.Focus() : Exit Sub
                 End If
             Else
                 Dim RRT As SqlDataReader = SKDATA("select * from customer where isnull(de,'')<>'Y' and isnull(EmployeeNo,'')='" & Replace(Trim(TxtMemNo.Text), "'", "''") & "' and Cuscode not in(" + CStr(Ecuscode) + ") ", MainCon)
