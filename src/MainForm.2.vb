@@ -29,6 +29,7 @@ Partial Class MainForm
     ''' </summary>
     Private Sub mainform_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         Dim MonthCaption = New Font("Arial", 14)
+        MonthCaption.Dispose()
         MnuWindows.Visible = True
         If SRRMessages.Visible = True Then
             ' The timeout is in milliseconds; only a visible tray icon can show a balloon.
