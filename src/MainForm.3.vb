@@ -223,6 +223,7 @@ aaa:
         If r = 0 Then
             MsgBox("There is No Such Database in the Name of " & Trim(compcode), MsgBoxStyle.Critical, "SKSUN")
         End If
+        myconb.Dispose()
 
     End Sub
 End Class
