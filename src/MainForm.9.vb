@@ -9,7 +9,7 @@ Partial Public Class MainForm
         If VfrmSavBalanceSheet = False Then
             FormCode = FormCode + 1
             ' Moving ViewCode forward puts the current position at the screen just opened.
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             ' Deleting before inserting keeps one row per workstation and view name, and moves a
             ' reopened screen to the newest position. Doubling quotes keeps a value like "St.
             ' Mary's" inside the SQL literal as "St. Mary''s".
@@ -97,9 +97,9 @@ Partial Public Class MainForm
         VISIBLES()
 
 
-        reportform.LblMain.Text = "Birth and Wedding Date Wise Report"
         ' The report form is closed and shown again on every click rather than restored.
         reportform.Close()
+        reportform.LblMain.Text = "Birth and Wedding Date Wise Report"
         reportform.Show()
     End Sub
 
@@ -199,6 +199,7 @@ Partial Public Class MainForm
                 drs = SKDATA("select * from SecurityMast with (nolock) where isnull(visible,'')='Y' and ControlCode='" & Replace(mnu.Tag, "'", "''") & "' and Oper_Code=" & Val(StrUserCode), MainCon)
                 If drs.Read Then
                     If mnu.Visible And mnu.Tag = StrMenuName Then
+                        drs.Close()
                         mnu.PerformClick()
                         MenuVisibleShow = True
                         MenuShow = MenuVisibleShow
@@ -236,6 +237,7 @@ ErrHand:
                 drs = SKDATA("select * from SecurityMast with (nolock) where isnull(visible,'')='Y' and ControlCode='" & Replace(SubItem.Tag, "'", "''") & "' and Oper_Code=" & Val(StrUserCode), MainCon)
                 If drs.Read Then
                     If SubItem.Visible And SubItem.Tag = StrMenuName Then
+                        drs.Close()
                         SubItem.PerformClick()
                         MenuShow = True
                         Exit Sub
