@@ -176,6 +176,10 @@ Partial Friend Class reportform
                 Msf.Cols(10).Visible = False
                 Msf.Cols(11).Visible = False
                 Msf.Cols(12).Visible = False
+            Else
+                For I = 2 To 12
+                    Msf.Cols(I).Visible = True
+                Next
             End If
             With LstAll
                 ' R indexes Items directly, so it must start at 0 and the list must have been
@@ -221,6 +225,7 @@ Partial Friend Class reportform
                     R = R + 1
                 End While
             End With
+            MainForm.RSS.Close()
             ' Sized once after all rows are in, so column widths fit the longest value.
             Msf.AutoSizeCols()
         End If
