@@ -29,9 +29,9 @@ Partial Friend Class reportform
             ' below then drop 1 to 9 March and 6 to 30 April.
             StrStr = "select cd.Rno,CD.DateOfBirth,isnull(SalutationD,'') Salutation," & _
                      "(case when isnull(initialD,'')<>'' then isnull(initialD,'')+'.' else '' end) + isnull(PersonName,'') CusName,Person,cd.Cuscode,C.Phone,C.Cell,C.EMAIL into SKBdate" & Node_Id & _
-                     " from customerdetails CD inner join customer C on c.cuscode=cd.cuscode where month(CD.DateOfBirth) between '" & _
-                     DtpFrDate.Value.ToString("MM") & "' and '" & _
-                     DtpToDate.Value.ToString("MM") & "' and isnull(cd.de,'')<>'Y' and isnull(c.baddebts,'')<>'Y' "
+                     " from customerdetails CD inner join customer C on c.cuscode=cd.cuscode where (month(CD.DateOfBirth)+12-" & _
+                     DtpFrDate.Value.ToString("MM") & ")%12 <= (" & _
+                     DtpToDate.Value.ToString("MM") & "+12-" & DtpFrDate.Value.ToString("MM") & ")%12 and isnull(cd.de,'')<>'Y' and isnull(c.baddebts,'')<>'Y' "
             SKCREATE(StrStr, MainCon)
             ' Only month and day are compared, so the birth year never affects whether a person is
             ' listed.
@@ -70,9 +70,9 @@ Partial Friend Class reportform
             ' WeddingDate is aliased as DateOfBirth so the same day-trimming deletes and the same
             ' display code work on both work tables.
             StrStr = "Select cd.Rno,WeddingDate DateOfBirth,isnull(SalutationD,'') Salutation,(case when isnull(initialD,'')<>'' then isnull(initialD,'')+'.' else '' end) + isnull(PersonName,'') CusName,Person,cd.Cuscode,C.Phone,C.Cell,C.EMAIL into SKWdate" & Node_Id & _
-                     " from customerdetails CD inner join customer C on c.cuscode=cd.cuscode where month(WeddingDate) between '" & _
-                     DtpFrDate.Value.ToString("MM") & "' and '" & _
-                     DtpToDate.Value.ToString("MM") & "' and isnull(cd.de,'')<>'Y' and isnull(c.baddebts,'')<>'Y' "
+                     " from customerdetails CD inner join customer C on c.cuscode=cd.cuscode where (month(WeddingDate)+12-" & _
+                     DtpFrDate.Value.ToString("MM") & ")%12 <= (" & _
+                     DtpToDate.Value.ToString("MM") & "+12-" & DtpFrDate.Value.ToString("MM") & ")%12 and isnull(cd.de,'')<>'Y' and isnull(c.baddebts,'')<>'Y' "
             SKCREATE(StrStr, MainCon)
             StrStr = "Delete from SKWdate" & Node_Id & " where month(DateOfBirth)='" & _
                      DtpFrDate.Value.ToString("MM") & "' and day(DateOfBirth)<" & _
@@ -110,9 +110,9 @@ Partial Friend Class reportform
             SKCLEAR("SKBdate" & Node_Id, MainCon)
             StrStr = "select cd.Rno,CD.DateOfBirth,isnull(SalutationD,'') Salutation," & _
                      "(case when isnull(initialD,'')<>'' then isnull(initialD,'')+'.' else '' end) + isnull(PersonName,'') CusName,Person,cd.Cuscode,C.Phone,C.Cell,C.EMAIL into SKBdate" & Node_Id & _
-                     " from customerdetails CD inner join customer C on c.cuscode=cd.cuscode where month(CD.DateOfBirth) between '" & _
-                     DtpFrDate.Value.ToString("MM") & "' and '" & _
-                     DtpToDate.Value.ToString("MM") & "' and isnull(cd.de,'')<>'Y' and isnull(c.baddebts,'')<>'Y' "
+                     " from customerdetails CD inner join customer C on c.cuscode=cd.cuscode where (month(CD.DateOfBirth)+12-" & _
+                     DtpFrDate.Value.ToString("MM") & ")%12 <= (" & _
+                     DtpToDate.Value.ToString("MM") & "+12-" & DtpFrDate.Value.ToString("MM") & ")%12 and isnull(cd.de,'')<>'Y' and isnull(c.baddebts,'')<>'Y' "
             SKCREATE(StrStr, MainCon)
             StrStr = "Delete from SKBdate" & Node_Id & " where month(DateOfBirth)='" & _
                      DtpFrDate.Value.ToString("MM") & "' and day(DateOfBirth)<" & _
@@ -125,9 +125,9 @@ Partial Friend Class reportform
             SKCLEAR("SKWdate" & Node_Id, MainCon)
             StrStr = "Select cd.Rno,WeddingDate DateOfBirth,isnull(SalutationD,'') Salutation," & _
                      "(case when isnull(initialD,'')<>'' then isnull(initialD,'')+'.' else '' end) + isnull(PersonName,'') CusName,Person,cd.Cuscode,C.Phone,C.Cell,C.EMAIL into SKWdate" & Node_Id & _
-                     " from customerdetails CD inner join customer C on c.cuscode=cd.cuscode where month(WeddingDate) between '" & _
-                     DtpFrDate.Value.ToString("MM") & "' and '" & _
-                     DtpToDate.Value.ToString("MM") & "' and isnull(cd.de,'')<>'Y' and isnull(c.baddebts,'')<>'Y' "
+                     " from customerdetails CD inner join customer C on c.cuscode=cd.cuscode where (month(WeddingDate)+12-" & _
+                     DtpFrDate.Value.ToString("MM") & ")%12 <= (" & _
+                     DtpToDate.Value.ToString("MM") & "+12-" & DtpFrDate.Value.ToString("MM") & ")%12 and isnull(cd.de,'')<>'Y' and isnull(c.baddebts,'')<>'Y' "
             SKCREATE(StrStr, MainCon)
             StrStr = "Delete from SKWdate" & Node_Id & " where month(DateOfBirth)='" & _
                      DtpFrDate.Value.ToString("MM") & "' and day(DateOfBirth)<" & _
@@ -259,8 +259,8 @@ Partial Friend Class reportform
                             Person = "W/o."
                         End If
                     End If
-                    ' The relation subitem is added only when sof1 is not blank.
-                    If Trim(IIf(DRR("sof1") & "" = "", "", DRR("sof1") & "")) <> "" Then LstAll.Items(R).SubItems.Add(1).Text = Person & IIf(DRR("sof1") & "" = "", "", DRR("sof1") & "")
+                    ' The relation subitem is filled only when sof1 is not blank.
+                    LstAll.Items(R).SubItems.Add(1).Text = IIf(Trim(IIf(DRR("sof1") & "" = "", "", DRR("sof1") & "")) <> "", Person & IIf(DRR("sof1") & "" = "", "", DRR("sof1") & ""), "")
                 End If
                 ' An empty cof gives an empty cell, not a bare "C/o.".
                 LstAll.Items(R).SubItems.Add(2).Text = IIf(DRR("cof") & "" = "", "", "C/o." & DRR("cof"))
