@@ -87,7 +87,7 @@ Partial Public Class FrmGiftVoucherAudit
         End If
 
         ' Nothing is shown if the work table can't be built.
-        If SKCREATE(StrSql, TranCon) = False Then MsgBox("Create Error Kindly ReTry") : Exit Sub
+        If SKCREATE(StrSql, TranCon) = False Then MsgBox("Create Error Kindly ReTry") : CN.Close() : Exit Sub
 
         If ChkSummary.Checked = True Then
             If ChkDateWise.Checked = True Then
@@ -401,6 +401,7 @@ Partial Public Class FrmGiftVoucherAudit
 
         Next I
 
+        CN.Close()
     End Sub
 
 End Class
