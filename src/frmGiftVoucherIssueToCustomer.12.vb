@@ -65,7 +65,8 @@ Partial Public Class FrmGiftVoucherIssueToCustomer
                 ' cell text stays inside the SQL literal.
                 StrPrintHead = "select * from GiftVoucher C where isnull(de,'')<>'Y' and isnull(Adjt,'') ='Y' and CIrefno=" & Val(.Item(.Row, "RefNo") & "") & " and CIRecIssNo=" & Val(.Item(.Row, "RecIssNo") & "") & " and CIBranch=" & Val(.Item(.Row, "Branch") & "") & " and CIYearControl='" & Replace(Trim(.Item(.Row, "YearControl") & ""), "'", "''") & "' and CIDate='" & Format(.Item(.Row, "RDate"), "dd/MMM/yyyy") & "' and CIBillNo='" & Replace(Trim(.Item(.Row, "BillNo") & ""), "'", "''") & "'"
                 RsTemp = SKDATA(StrPrintHead, MainCon)
-                If RsTemp.Read = True Then MsgBox("Not Allow Delete.Because This Transaction Already Received") : Exit Sub
+                If RsTemp.Read = True Then RsTemp.Close() : MsgBox("Not Allow Delete.Because This Transaction Already Received") : Exit Sub
+                RsTemp.Close()
             End With
             If MsgBox("Confirm Delete", MsgBoxStyle.YesNo, "J.Doe") = vbYes Then
                 Dim blnDeleted As Boolean = False
