@@ -122,6 +122,10 @@ Partial Friend Class reportform
                         Else
                             ss = Trim(dtradd.Item("add3") & "")
                         End If
+                        If Trim(ss) <> "" Then
+                            rLine = rLine + 1
+                            e.Graphics.DrawString(ss, dd1, Brushes.Black, 200, rLine * 25)
+                        End If
                         ss = Trim(dtradd.Item("area") & "")
                         If Trim(ss) <> "" Then
                             ss = Trim(ss) & ", " & Trim(dtradd.Item("city") & "")
@@ -173,6 +177,7 @@ Partial Friend Class reportform
                     End If
                 End If
             End With
+            DisposeAll(p1, p2, dd1, dd2, dd3, dd4, df, mf)
 
             e.HasMorePages = False
             Exit Sub
@@ -220,7 +225,7 @@ Partial Friend Class reportform
             If UCase(Trim(compcode)) = "SRRA8" Then
                 sss6 = ""
                 sss6 = Trim(LstAll.Items(BB).SubItems(1).Text)
-                If Trim(sss6) <> " then" Then
+                If Trim(sss6) <> "" Then
                     ' Lines are 30 units apart, starting at OTOP. prnth starts at 0 here, so the
                     ' first line prints at y = OTOP.
                     e.Graphics.DrawString(sss6, TextBox2.Font, Brushes.Blue, OLEFT + 0, prnth * 30 + OTOP)
@@ -244,7 +249,7 @@ Partial Friend Class reportform
                     Else
                         ' Otherwise the list name and the database name print on separate lines.
                         sss6 = Trim(LstAll.Items(BB).SubItems(1).Text)
-                        If Trim(sss6) <> " then" Then
+                        If Trim(sss6) <> "" Then
                             e.Graphics.DrawString(sss6, TxtFont1.Font, Brushes.Blue, OLEFT + 0, prnth * 30 + OTOP)
                             prnth = prnth + 1
                         End If
@@ -304,6 +309,8 @@ Partial Friend Class reportform
                     End If
                 End If
             End If
+            MainForm.RSS.Close()
+            linefont.Dispose()
             e.HasMorePages = False
             Exit Sub
         End If
@@ -324,6 +331,7 @@ Partial Friend Class reportform
                     Currow = intLoop
                     prnth = 0
                     e.HasMorePages = True
+                    linefont.Dispose()
                     Exit Sub
                 End If
 
@@ -352,6 +360,7 @@ Partial Friend Class reportform
 
             ' Every remaining sticker row fit on this page, so no further page is requested.
             e.HasMorePages = False
+            linefont.Dispose()
         End With
     End Sub
 
