@@ -4,7 +4,7 @@ Partial Class reportform
     Dim mail As New System.Net.Mail.MailMessage()
     Dim StrStr As String = ""
     Private Sub PassBookPrint()
-        Me.SKPrintDialog.ShowDialog()
+        If Me.SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         Me.SKPrint.PrinterSettings.PrinterName = Me.SKPrintDialog.PrinterSettings.PrinterName
         Me.SKPrint.PrinterSettings.Copies = 1
         Me.SKPrint.Print()
