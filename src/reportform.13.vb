@@ -36,14 +36,15 @@ Partial Friend Class reportform
             ' is 14, before the actual anniversary.
             StrStr = "select GenderD,(floor(DATEDIFF(MONTH,cd.WeddingDate,GETDATE()))/12) Age,cd.Rno,CD.WeddingDate DateOfBirth,isnull(SalutationD,'') Salutation,PersonName CusName,Person,cd.Cuscode,C.Phone,C.Cell,C.EMAIL into SKBdate" & Node_Id & " from customerdetails CD inner join customer C on c.cuscode=cd.cuscode where isnull(cd.de,'')<>'Y' and isnull(c.baddebts,'')<>'Y' and isnull(cd.WeddingDate,'')<>'' "
             ' Val gives 0 for blank or non-numeric text, so the filter applies when either bound
-            ' is nonzero. Both bounds go into Between as entered.
+            ' is nonzero. Both bounds go into Between as entered, and a blank upper bound leaves
+            ' the range open above the lower one.
             If Val(TxtFrAge.Text) <> 0 Or Val(TxtToAge.Text) <> 0 Then
-                StrStr = StrStr & " and floor(DATEDIFF(MONTH,cd.WeddingDate,GETDATE()))/12 Between " & Val(TxtFrAge.Text) & " and " & Val(TxtToAge.Text) & ""
+                StrStr = StrStr & " and floor(DATEDIFF(MONTH,cd.WeddingDate,GETDATE()))/12 " & IIf(Val(TxtToAge.Text) = 0, ">= " & Val(TxtFrAge.Text), "Between " & Val(TxtFrAge.Text) & " and " & Val(TxtToAge.Text)) & ""
             End If
         Else
             StrStr = "select GenderD,(floor(DATEDIFF(MONTH,cd.DateOfBirth,GETDATE()))/12) Age,cd.Rno,CD.DateOfBirth,isnull(SalutationD,'') Salutation,PersonName CusName,Person,cd.Cuscode,C.Phone,C.Cell,C.EMAIL into SKBdate" & Node_Id & " from customerdetails CD inner join customer C on c.cuscode=cd.cuscode where isnull(cd.de,'')<>'Y' and isnull(c.baddebts,'')<>'Y' and isnull(cd.DateOfBirth,'')<>'' "
             If Val(TxtFrAge.Text) <> 0 Or Val(TxtToAge.Text) <> 0 Then
-                StrStr = StrStr & " and floor(DATEDIFF(MONTH,cd.DateOfBirth,GETDATE()))/12 Between " & Val(TxtFrAge.Text) & " and " & Val(TxtToAge.Text) & ""
+                StrStr = StrStr & " and floor(DATEDIFF(MONTH,cd.DateOfBirth,GETDATE()))/12 " & IIf(Val(TxtToAge.Text) = 0, ">= " & Val(TxtFrAge.Text), "Between " & Val(TxtFrAge.Text) & " and " & Val(TxtToAge.Text)) & ""
             End If
         End If
         Call conset.SKCREATE(StrStr, MainCon)
