@@ -44,15 +44,16 @@ Partial Friend Class reportform
             Else
                 .Columns.Add("Details", 570, HorizontalAlignment.Left)
             End If
-            R = 0
+            R = -1
             While (MainForm.RSS.Read())
                 ' Appending "" turns DBNull into an empty string, so null and blank are treated
                 ' alike.
                 If Trim(IIf(MainForm.RSS("CusNames") & "" = "", "", MainForm.RSS("CusNames"))) <> "" Then
+                    R = R + 1
                     .Items.Add("")
                     ' With no salutation this gives "Mr/Mrs.A.John". The 0 passed to Add is
                     ' replaced by the Text assignment.
-                    .Items(0).SubItems.Add(0).Text = IIf(MainForm.RSS("Salutation") & "" = "", "Mr/Mrs", MainForm.RSS("Salutation")) & "." & IIf(MainForm.RSS("CusNames") & "" = "", "", MainForm.RSS("CusNames"))
+                    .Items(R).SubItems.Add(0).Text = IIf(MainForm.RSS("Salutation") & "" = "", "Mr/Mrs", MainForm.RSS("Salutation")) & "." & IIf(MainForm.RSS("CusNames") & "" = "", "", MainForm.RSS("CusNames"))
                 End If
                 If Trim(IIf(MainForm.RSS("sof") & "" = "", "", MainForm.RSS("sof"))) <> "" Then
                     R = R + 1
@@ -123,9 +124,8 @@ Partial Friend Class reportform
 
                     ' Members with a blank Person are skipped and do not advance R.
                     If Trim(IIf(MainForm.RSS("Person") & "" = "", "", MainForm.RSS("Person"))) <> "" Then
-                        ' After each added row, the list holds at least R + 1 items, so Items(R)
-                        ' exists.
-                        .Items.Add("")
+                        ' A row is added only when none exists at R, so Items(R) exists.
+                        If .Items.Count <= R Then .Items.Add("").SubItems.Add("")
                         .Items(R).SubItems.Add(1).Text = IIf(MainForm.RSS("Person") & "" = "", "", MainForm.RSS("Person"))
                         .Items(R).SubItems.Add(2).Text = IIf(MainForm.RSS("PersonNames") & "" = "", "", MainForm.RSS("PersonNames"))
 
@@ -154,6 +154,7 @@ Partial Friend Class reportform
 
                 End While
             End If
+            MainForm.RSS.Close()
         End With
     End Sub
     Private Sub DtpFrDate_Enter(sender As Object, e As System.EventArgs) Handles DtpFrDate.Enter
