@@ -6,6 +6,7 @@ Partial Public Class FrmBurialEntry
 #Region " Code to snap an image"
     Private Sub cmdSnap_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSnap.Click
         Dim myCapture As New SKWEBCAMARA.SKWEBCAM 'Reference
+        If hCap = 0 Then Exit Sub
         ''take picture
         SendMessage(hCap, 1074, 0, 0)
         ' The capture is saved under this node's id, and that same file is then shown in the

@@ -22,6 +22,7 @@ Partial Public Class FrmSubscriptionEntry
         Dim TransStart As Integer
         Dim AutoRow As Integer, SeeBillRecIss As Double
         Dim SeeStr As Double
+        Dim PrintFileNo As Integer
         Mauto = New ADODB.Recordset
 
         If Trim(CboCashCounter.Text) = "" Then
@@ -552,21 +553,26 @@ SkipErr:
                 End If
             Else
                 Call TRANS.Commit()
-                On Error GoTo 0
+                On Error GoTo PrintErr
                 If AutoSave = False Then
                     MsgBox("ReceiptNo : " & ReceiptNo, MsgBoxStyle.Information + MsgBoxStyle.OkOnly + MsgBoxStyle.MsgBoxSetForeground, "S.Solsatro")
                 End If
-                FileOpen(1, Conset.SKCurDir & "\SupSalPrint.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
-                PrintLine(1, "RefNo" & Space(7) & ":" & Val(PRefNo))
-                PrintLine(1, "RecIssNo" & Space(4) & ":" & Val(ReceiptNo))
-                PrintLine(1, "BillType" & Space(4) & ":J")
-                PrintLine(1, "YearControl" & Space(1) & ":" & Trim(AYearControl))
-                PrintLine(1, "BillDate" & Space(4) & ":" & Format(DtpTranDate.Value, "dd/MMM/yyyy"))
-                FileClose(1)
+                PrintFileNo = FreeFile()
+                FileOpen(PrintFileNo, Conset.SKCurDir & "\SupSalPrint.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
+                PrintLine(PrintFileNo, "RefNo" & Space(7) & ":" & Val(PRefNo))
+                PrintLine(PrintFileNo, "RecIssNo" & Space(4) & ":" & Val(ReceiptNo))
+                PrintLine(PrintFileNo, "BillType" & Space(4) & ":J")
+                PrintLine(PrintFileNo, "YearControl" & Space(1) & ":" & Trim(AYearControl))
+                PrintLine(PrintFileNo, "BillDate" & Space(4) & ":" & Format(DtpTranDate.Value, "dd/MMM/yyyy"))
+                FileClose(PrintFileNo)
                 CmdAdd_Click(CmdAdd, Conset.SKClick)
                 If AutoSave = False Then
                 End If
             End If
+            Exit Sub
+PrintErr:
+            MsgBox(Err.Description)
+            FileClose(PrintFileNo)
             Exit Sub
 Skip:
             MsgBox("No Record Save")

@@ -429,6 +429,11 @@ Partial Public Class FrmSubsriptionMaster
         Dim result As Integer
 
         result = SendMessage(hCap, 1035, 0, 0)
+        ' WM_CLOSE destroys the capture window, so the next open creates a fresh one.
+        If hCap <> 0 Then
+            SendMessage(hCap, 16, 0, 0)
+            hCap = 0
+        End If
 
         ' This swaps back from the live window to the stored photo. cmdSnap calls it after every
         ' shot.
@@ -441,6 +446,10 @@ Partial Public Class FrmSubsriptionMaster
         Dim objSkweb As New SKWEBCAMARA.SKWEBCAM
         Dim Rcount As Integer
 
+
+        If hCap = 0 Then
+            Exit Sub
+        End If
 
         ' The preview rate is set to 0 around the save and set back to 66 afterwards.
         SendMessage(hCap, WM_CAP_SET_PREVIEWRATE, 0, 0)

@@ -230,7 +230,7 @@ L0:
                                 PStrColumn = PStrColumn & "upstaff," : PStrInsert = PStrInsert & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ","
                                 PStrColumn = PStrColumn & "uptime," : PStrInsert = PStrInsert & "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',"
                                 PStrColumn = PStrColumn & "edi," : PStrInsert = PStrInsert & "'N',"
-                                StrColumn = StrColumn & "Branch," : StrInsert = StrInsert & Val(DefaultBranch) & ","
+                                PStrColumn = PStrColumn & "Branch," : PStrInsert = PStrInsert & Val(DefaultBranch) & ","
                                 PStrColumn = PStrColumn & "de" : PStrInsert = PStrInsert & "'N'"
                                 CMD1.CommandText = "insert into CustomerDetails(" & PStrColumn & ") values (" & PStrInsert & ")" : CMD1.ExecuteNonQuery()
                             End If
@@ -378,7 +378,7 @@ L1:
                 CMD1.CommandText = "update Customer set Oper_ShName=" & Ecuscode & " where cuscode=" & Ecuscode & " and isnull(Oper_ShName,'')='' " : CMD1.ExecuteNonQuery()
                 CMD1.CommandText = "update CustomerDetails set De='Y',Transfered='',BckUp='',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DeStaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & " where cuscode=" & Ecuscode : CMD1.ExecuteNonQuery()
                 If ReturnSet = "SAVINGSPROPOSED" Then
-                    StrColumn = "cusCode," : StrInsert = cuscode & ","
+                    StrColumn = "cusCode," : StrInsert = Ecuscode & ","
                     StrColumn = StrColumn & "Amount," : StrInsert = StrInsert & Val(Trim(TxtAmount.Text)) & ","
                     StrColumn = StrColumn & "SchemeCode," : StrInsert = StrInsert & Val(Trim(Mid(CboScheme.Text, InStr(Trim(CboScheme.Text), "`") + 1))) & ","
                     StrColumn = StrColumn & "DueDate," : StrInsert = StrInsert & "'" & Format(DtpDueDate.Value, "dd/MMM/yyyy") & "',"
@@ -415,7 +415,7 @@ L1:
                                 PStrColumn = PStrColumn & "upstaff," : PStrInsert = PStrInsert & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ","
                                 PStrColumn = PStrColumn & "uptime," : PStrInsert = PStrInsert & "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',"
                                 PStrColumn = PStrColumn & "edi," : PStrInsert = PStrInsert & "'N',"
-                                StrColumn = StrColumn & "Branch," : StrInsert = StrInsert & Val(EdiBranch) & ","
+                                PStrColumn = PStrColumn & "Branch," : PStrInsert = PStrInsert & Val(EdiBranch) & ","
                                 PStrColumn = PStrColumn & "de" : PStrInsert = PStrInsert & "'N'"
                                 CMD1.CommandText = "insert into CustomerDetails(" & PStrColumn & ") values (" & PStrInsert & ")" : CMD1.ExecuteNonQuery()
                             End If

@@ -93,6 +93,7 @@ Public Class FrmTombMaster
         SkDs = New DataSet
         ' The table name carries Node_Id, and the same name is used to read it back below.
         SkDa.Fill(SkDs, "SKTombMaster" & Node_Id)
+        HeadCon.Close()
         With MsfReport
             .DataSource = Nothing
             .Visible = True
@@ -227,6 +228,8 @@ ErrLab:
                     Call CmdView_Click(CmdView, SKClick)
                     Call CmdAdd_Click(CmdAdd, SKClick)
                 End If
+                If HeadCon IsNot Nothing Then HeadCon.Close()
+                If StkCon IsNot Nothing Then StkCon.Close()
             End If
             If EntMode = 2 Then
                 Dim HeadCon As SqlConnection
@@ -309,6 +312,8 @@ ErrLab2:
                     Call CmdView_Click(CmdView, SKClick)
                     Call CmdAdd_Click(CmdAdd, SKClick)
                 End If
+                If HeadCon IsNot Nothing Then HeadCon.Close()
+                If StkCon IsNot Nothing Then StkCon.Close()
             End If
         End If
     End Sub
@@ -348,12 +353,15 @@ ErrLab2:
             If Val(TxtPcounterCode.Text) <> 0 Then
                 RsPC = Nothing
                 RsPC = SKDATA("select * from TombMaster where TombCode=" & Val(TxtPcounterCode.Text), HeadMainCon)
-                If (RsPC.Read = True) And EntMode = 1 Then
+                Dim CodeFound As Boolean = RsPC.Read
+                RsPC.Close()
+                If CodeFound And EntMode = 1 Then
                     If (MsgBox("This Tomb Code Already Exist Are You Auto Generate Tomb Code", MsgBoxStyle.YesNo)) = MsgBoxResult.Yes Then
                         RsPC = SKDATA("select max(TombCode) TombCode from TombMaster ", HeadMainCon)
                         If (RsPC.Read = True) Then
                             TxtPcounterCode.Text = Val(RsPC("TombCode") & "") + 1
                         End If
+                        RsPC.Close()
                     Else
                         TxtPcounterCode.Focus()
                     End If
@@ -385,6 +393,7 @@ ErrLab2:
                 Else
                     chkActive.Focus()
                 End If
+                RS.Close()
             Else
                 MsgBox("Invalid Tomb")
                 TxtPCounterName.Focus()

@@ -145,6 +145,9 @@ Partial Friend Class reportform
 
                         Catch ex As Exception
                             MsgBox(ex.ToString())
+                        Finally
+                            mail.Dispose()
+                            smtp.Dispose()
                         End Try
 
                     End If

@@ -207,10 +207,10 @@ Partial Friend Class reportform
                 R = 0
                 For I = 0 To LstSticker.Items.Count - 1
                     ' After TxtNoLinesPrintPerPageH lines, blank lines are written for z from R to
-                    ' TxtNoLinesPerPageH inclusive. Example: 60 printed out of 66 writes 7 blank
+                    ' TxtNoLinesPerPageH - 1. Example: 60 printed out of 66 writes 6 blank
                     ' lines.
                     If R >= Val(TxtNoLinesPrintPerPageH.Text) Then
-                        For z = R To Val(TxtNoLinesPerPageH.Text)
+                        For z = R To Val(TxtNoLinesPerPageH.Text) - 1
                             PrintLine(1, "")
                         Next
                         R = 0

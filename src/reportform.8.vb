@@ -52,8 +52,9 @@ Partial Friend Class reportform
                 Excel.Workbooks.Open(strFile)
                 Excel.Visible = True
             ElseIf e.KeyCode = Keys.F2 Then
-                MsgBox("No Of Records [ " & LstAll.Items.Count - 1 & " ]")
+                MsgBox("No Of Records [ " & LstAll.Items.Count & " ]")
             ElseIf e.KeyCode = Keys.Space Then
+                If .SelectedItems.Count = 0 Then Exit Sub
                 Ind = .SelectedItems(0).Index
                 If Not .Items(Ind).Checked = True Then
                     .Items(Ind).Checked = True

@@ -8,9 +8,8 @@
 ' messages the code sends (connect 1034, disconnect 1035, preview 1074, preview rate 1076,
 ' save 1049), and SKWeb writes the current frame, a plain black frame of the capture window's
 ' size, as a real JPEG to the path given. No window is drawn.
-' The callers give the window's size in twips (pixels x 15) where pixels are meant, so the
-' window reaches far outside the picture box it is a child of; as on Windows, only the part
-' inside its parent shows, and that visible part is the size of the frame.
+' As on Windows, only the part of the window inside its parent shows, and that visible part is
+' the size of the frame.
 Imports System.Windows.Forms
 
 Namespace SKWEBCAMARA
