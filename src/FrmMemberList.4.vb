@@ -515,11 +515,10 @@ Partial Public Class FrmMemberList
                 End With
                 ' "XXX" means no remarks filter: either item 0 (all) is checked or the list is
                 ' empty. If item 0 is unchecked and nothing else is checked, qstring is empty
-                ' here. Mid is then called with start 0, which raises an error and sends control
-                ' to L1 with only the headings built.
+                ' here, and no filter is added either.
                 If Trim(qstring) = "XXX" Then
                     LOC = LOC & " "
-                ElseIf Trim(qstring) = "0" Then
+                ElseIf Trim(qstring) = "0" Or Trim(qstring) = "" Then
                     LOC = LOC & " "
                 ElseIf Mid(Trim(qstring), Len(Trim(qstring)), 1) = "," Then
                     qstring = Mid(RTrim(qstring), 1, Len(RTrim(qstring)) - 1)
@@ -542,7 +541,7 @@ Partial Public Class FrmMemberList
                 ' numbers become 9999999999 and a zero or null CusOrder becomes 999999999, so
                 ' those rows sort last. For example, '12.7' sorts as 12 and 'A7' sorts after every
                 ' number.
-                Str = "select isnull(C.Latitude,'') Latitude,isnull(C.Longitude,'') Longitude,(Case when isnull(C.Latitude,'')<>'' and isnull(C.Longitude,'')<>'' then 'Y' else 'N' end) Locations,C.BadDebtsReason,Ct.SalutationT Salutation,Ct.InitialT Initial,C.MemberNo,(case when ISNUMERIC(C.MemberNo) = 1 then cast(floor(C.MemberNo) as decimal(20,5)) else 9999999999 end) CoverNos,(case when ISNUMERIC(C.MemberEmployeeNo) = 1 then cast(floor(C.MemberEmployeeNo) as decimal(20,5)) else 9999999999 end) FamilyNos,C.EmployeeNo,C.MemberEmployeeNo,(case when isnull(C.CusOrder,0)=0 then 999999999 else C.CusOrder end) CusOrder,CT.CusNameT Name,C.MemberJDate,C.Cell,CT.DoorNoT DoorNo,CT.Add1T Add1,CT.Add2T Add2,CT.Add3T Add3,(Select top 1 AreaNameT from AreaMaster where AreaCode=C.AreaCode) Area,CT.CityT City,CT.PincodeT PinCode,C.Cuscode,(Select top 1 AreaName from AreaMaster where AreaCode=C.AreaCode) Areas,(Select top 1 AreaOrder from AreaMaster where AreaCode=C.AreaCode) AreaOrder,1 Sno,isnull((Select count(*) from CustomerDetails where isnull(de,'')<>'Y' and CusCode=C.CusCode),0) CustDetailsCnt from Customer C inner join CustomerT Ct on C.CusCode=CT.CusCode where isnull(C.de,'')<>'Y' and isnull(CT.de,'')<>'Y' "
+                Str = "select isnull(C.Latitude,'') Latitude,isnull(C.Longitude,'') Longitude,(Case when isnull(C.Latitude,'')<>'' and isnull(C.Longitude,'')<>'' then 'Y' else 'N' end) Locations,C.BadDebtsReason,Ct.SalutationT Salutation,Ct.InitialT Initial,C.MemberNo,(case when ISNUMERIC(C.MemberNo + 'e0') = 1 then cast(floor(C.MemberNo) as decimal(20,5)) else 9999999999 end) CoverNos,(case when ISNUMERIC(C.MemberEmployeeNo + 'e0') = 1 then cast(floor(C.MemberEmployeeNo) as decimal(20,5)) else 9999999999 end) FamilyNos,C.EmployeeNo,C.MemberEmployeeNo,(case when isnull(C.CusOrder,0)=0 then 999999999 else C.CusOrder end) CusOrder,CT.CusNameT Name,C.MemberJDate,C.Cell,CT.DoorNoT DoorNo,CT.Add1T Add1,CT.Add2T Add2,CT.Add3T Add3,(Select top 1 AreaNameT from AreaMaster where AreaCode=C.AreaCode) Area,CT.CityT City,CT.PincodeT PinCode,C.Cuscode,(Select top 1 AreaName from AreaMaster where AreaCode=C.AreaCode) Areas,(Select top 1 AreaOrder from AreaMaster where AreaCode=C.AreaCode) AreaOrder,1 Sno,isnull((Select count(*) from CustomerDetails where isnull(de,'')<>'Y' and CusCode=C.CusCode),0) CustDetailsCnt from Customer C inner join CustomerT Ct on C.CusCode=CT.CusCode where isnull(C.de,'')<>'Y' and isnull(CT.de,'')<>'Y' "
                 ' Format drops the time part, so both ends match at midnight and Between includes
                 ' both. The month abbreviation follows the current culture and has to be readable
                 ' by SQL Server in its session language. Rows with a null MemberJDate never match
@@ -624,7 +623,7 @@ Partial Public Class FrmMemberList
                 End If
             Else
 
-                Str = "select isnull(C.Latitude,'') Latitude,isnull(C.Longitude,'') Longitude,(Case when isnull(C.Latitude,'')<>'' and isnull(C.Longitude,'')<>'' then 'Y' else 'N' end) Locations,C.BadDebtsReason,C.Salutation Salutation,C.Initial,C.MemberNo,(case when ISNUMERIC(C.MemberNo) = 1 then cast(floor(C.MemberNo) as decimal(20,5)) else 9999999999 end) CoverNos,(case when ISNUMERIC(C.MemberEmployeeNo) = 1 then cast(floor(C.MemberEmployeeNo) as decimal(20,5)) else 9999999999 end) FamilyNos,EmployeeNo,MemberEmployeeNo,(case when isnull(CusOrder,0)=0 then 999999999 else CusOrder end) CusOrder,CusName Name,MemberJDate,Cell,DoorNo,Add1,Add2,Add3,(Select top 1 AreaName from AreaMaster where AreaCode=C.AreaCode) Area,City,Pincode,Cuscode,(Select top 1 AreaName from AreaMaster where AreaCode=C.AreaCode) Areas,(Select top 1 AreaOrder from AreaMaster where AreaCode=isnull(C.AreaCode,'')) AreaOrder,1 Sno,isnull((Select count(*) from CustomerDetails where isnull(de,'')<>'Y' and CusCode=C.CusCode),0) CustDetailsCnt from Customer C where isnull(de,'')<>'Y' "
+                Str = "select isnull(C.Latitude,'') Latitude,isnull(C.Longitude,'') Longitude,(Case when isnull(C.Latitude,'')<>'' and isnull(C.Longitude,'')<>'' then 'Y' else 'N' end) Locations,C.BadDebtsReason,C.Salutation Salutation,C.Initial,C.MemberNo,(case when ISNUMERIC(C.MemberNo + 'e0') = 1 then cast(floor(C.MemberNo) as decimal(20,5)) else 9999999999 end) CoverNos,(case when ISNUMERIC(C.MemberEmployeeNo + 'e0') = 1 then cast(floor(C.MemberEmployeeNo) as decimal(20,5)) else 9999999999 end) FamilyNos,EmployeeNo,MemberEmployeeNo,(case when isnull(CusOrder,0)=0 then 999999999 else CusOrder end) CusOrder,CusName Name,MemberJDate,Cell,DoorNo,Add1,Add2,Add3,(Select top 1 AreaName from AreaMaster where AreaCode=C.AreaCode) Area,City,Pincode,Cuscode,(Select top 1 AreaName from AreaMaster where AreaCode=C.AreaCode) Areas,(Select top 1 AreaOrder from AreaMaster where AreaCode=isnull(C.AreaCode,'')) AreaOrder,1 Sno,isnull((Select count(*) from CustomerDetails where isnull(de,'')<>'Y' and CusCode=C.CusCode),0) CustDetailsCnt from Customer C where isnull(de,'')<>'Y' "
 
                 Str = Str & " and MemberJDate Between '" & Format(DtpJoinFrom.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpJoinTo.Value, "dd/MMM/yyyy") & "'"
 
