@@ -69,7 +69,9 @@ Partial Public Class FrmSubsriptionMaster
             If Trim(MainForm.RSS("UpDated") & "") <> "" Then DtpJDate.Text = Format(MainForm.RSS("UpDated"), "dd/MMM/yyyy")
             If Trim(MainForm.RSS("MemberJDate") & "") <> "" Then DtpJDate.Text = Format(MainForm.RSS("MemberJDate"), "dd/MMM/yyyy")
             ' The date is formatted to day, month and year and then converted back to a Date, so
-            ' any time of day stored in the column is dropped.
+            ' any time of day stored in the column is dropped. Without a value they show today.
+            DtpTranDate.Value = Today
+            DtpBadDebtsDate.Value = Today
             If Trim(MainForm.RSS("MemberJDate") & "") <> "" Then DtpTranDate.Value = Format(MainForm.RSS("MemberJDate"), "dd/MMM/yyyy")
             If Trim(MainForm.RSS("RefundDateTime") & "") <> "" Then DtpBadDebtsDate.Value = Format(MainForm.RSS("RefundDateTime"), "dd/MMM/yyyy")
             ' SMS defaults to on and is turned off only by an "N". A null or blank column leaves
@@ -92,7 +94,7 @@ Partial Public Class FrmSubsriptionMaster
             ' The connection runs one reader at a time, so the member's reader is closed first.
             MainForm.RSS.Close()
             ' The second-language fields come from customerT under the same cuscode. If there is
-            ' no row there, these fields keep whatever they showed before.
+            ' no row there, these fields are cleared.
             STR = "select * from customerT B where cuscode=" & Val(Ecuscode)
             Dim r As SqlClient.SqlDataReader
             r = SKDATA(STR, MainCon)
@@ -112,6 +114,8 @@ Partial Public Class FrmSubsriptionMaster
                 CboDistrictT.Text = Trim(r("DistrictT") & "")
                 CboStateT.Text = Trim(r("StateT") & "")
                 CboCountryT.Text = Trim(r("CountryT") & "")
+            Else
+                ClearFieldsT()
             End If
 
             FillDet1()
