@@ -9,7 +9,7 @@ Partial Public Class MainForm
     Private Sub MnuJournalAccounts_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuJournalAccounts.Click
         If VFrmJournalTallyMethod = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             ' The delete runs before the insert so each Node_Id and ViewName pair keeps at most
             ' one ViewMaster row. Single quotes are doubled so they stay inside the SQL string
             ' literals.
@@ -34,7 +34,7 @@ Partial Public Class MainForm
     Private Sub MnuVoucherMaster_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuVoucherMaster.Click
         If VFrmVoucher = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(Node_Id), "'", "''") & "' and ViewName='" & Replace(CStr(MnuVoucherMaster.Tag), "'", "''") & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(CStr(MnuVoucherMaster.Tag), "'", "''") & "'," & Val(FormCode) & ",'" & Replace(Trim(Node_Id), "'", "''") & "','" & Replace(MnuVoucherMaster.Text, "'", "''") & "')", MainCon)
         End If
@@ -81,7 +81,7 @@ L0:
     Private Sub MnuTrialBalanceGroup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuTrialBalanceGroup.Click
         If VFrmTrialBalances = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(Node_Id), "'", "''") & "' and ViewName='" & Replace(CStr(MnuTrialBalanceGroup.Tag), "'", "''") & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(CStr(MnuTrialBalanceGroup.Tag), "'", "''") & "'," & Val(FormCode) & ",'" & Replace(Trim(Node_Id), "'", "''") & "','" & Replace(MnuTrialBalanceGroup.Text, "'", "''") & "')", MainCon)
 
@@ -126,7 +126,7 @@ L0:
     Private Sub MnuMessages_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuMessages.Click
         If VFrmPendingMessages = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(Node_Id), "'", "''") & "' and ViewName='" & Replace(CStr(MnuMessages.Tag), "'", "''") & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(CStr(MnuMessages.Tag), "'", "''") & "'," & Val(FormCode) & ",'" & Replace(Trim(Node_Id), "'", "''") & "','" & Replace(MnuMessages.Text, "'", "''") & "')", MainCon)
         End If
@@ -140,7 +140,7 @@ L0:
     Private Sub MnuBankBook_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuBankBook.Click
         If VFrmBankBook = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(Node_Id), "'", "''") & "' and ViewName='" & Replace(CStr(MnuBankBook.Tag), "'", "''") & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(CStr(MnuBankBook.Tag), "'", "''") & "'," & Val(FormCode) & ",'" & Replace(Trim(Node_Id), "'", "''") & "','" & Replace(MnuBankBook.Text, "'", "''") & "')", MainCon)
         End If
@@ -165,7 +165,7 @@ L0:
 
         If VFrmGSTR2 = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(Node_Id), "'", "''") & "' and ViewName='" & Replace(CStr(MnuGSTR2.Tag), "'", "''") & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(CStr(MnuGSTR2.Tag), "'", "''") & "'," & Val(FormCode) & ",'" & Replace(Trim(Node_Id), "'", "''") & "','" & Replace(MnuGSTR2.Text, "'", "''") & "')", MainCon)
         End If
@@ -182,7 +182,7 @@ L0:
 
         If VFrmGSTR1 = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(Node_Id), "'", "''") & "' and ViewName='" & Replace(CStr(MnuGSTR1.Tag), "'", "''") & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(CStr(MnuGSTR1.Tag), "'", "''") & "'," & Val(FormCode) & ",'" & Replace(Trim(Node_Id), "'", "''") & "','" & Replace(MnuGSTR1.Text, "'", "''") & "')", MainCon)
         End If
@@ -199,7 +199,7 @@ L0:
 
         If VFrmGSTR3 = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(Node_Id), "'", "''") & "' and ViewName='" & Replace(CStr(MnuGSTR3.Tag), "'", "''") & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(CStr(MnuGSTR3.Tag), "'", "''") & "'," & Val(FormCode) & ",'" & Replace(Trim(Node_Id), "'", "''") & "','" & Replace(MnuGSTR3.Text, "'", "''") & "')", MainCon)
         End If
@@ -216,7 +216,7 @@ L0:
 
         If VFrmStyleMaster = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(Node_Id), "'", "''") & "' and ViewName='" & Replace(CStr(MnuStyleMaster.Tag), "'", "''") & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(CStr(MnuStyleMaster.Tag), "'", "''") & "'," & Val(FormCode) & ",'" & Replace(Trim(Node_Id), "'", "''") & "','" & Replace(MnuStyleMaster.Text, "'", "''") & "')", MainCon)
         End If
@@ -233,7 +233,7 @@ L0:
 
         If VFrmHSNSummary = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(Node_Id), "'", "''") & "' and ViewName='" & Replace(CStr(MnuHSNSummary.Tag), "'", "''") & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(CStr(MnuHSNSummary.Tag), "'", "''") & "'," & Val(FormCode) & ",'" & Replace(Trim(Node_Id), "'", "''") & "','" & Replace(MnuHSNSummary.Text, "'", "''") & "')", MainCon)
         End If

@@ -12,7 +12,7 @@ Partial Public Class MainForm
             ' Both counters rise by one per new opening. For example, FormCode 4 before the click
             ' becomes 5, and 5 is the value written to the row below.
             conset.FormCode += 1
-            conset.ViewCode += 1
+            conset.ViewCode = conset.FormCode
             ' The old row for this workstation and Tag is removed first, so the insert leaves one
             ' row from this path instead of piling up duplicates. Node_Id is trimmed in both
             ' statements so that the delete matches rows the insert wrote.
@@ -34,7 +34,7 @@ Partial Public Class MainForm
     Private Sub MnuAcBankDetails_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuAcBankDetails.Click
         If conset.VFrmAcMaster = False Then
             conset.FormCode += 1
-            conset.ViewCode += 1
+            conset.ViewCode = conset.FormCode
             conset.SKCREATE("Delete from ViewMaster where node_Id='" & Trim(conset.Node_Id) & "' and ViewName='" & MnuAcBankDetails.Tag & "'", conset.MainCon)
             conset.SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuAcBankDetails.Tag & "'," & Val(conset.FormCode) & ",'" & Trim(conset.Node_Id) & "','" & MnuAcBankDetails.Text & "')", conset.MainCon)
         End If
@@ -52,7 +52,7 @@ Partial Public Class MainForm
     Public Sub MnuCashReceipt_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuCashReceipt.Click
         If conset.VFrmCashChequeReciptsPayments = False Then
             conset.FormCode += 1
-            conset.ViewCode += 1
+            conset.ViewCode = conset.FormCode
             conset.SKCREATE("Delete from ViewMaster where node_Id='" & Trim(conset.Node_Id) & "' and ViewName='" & MnuCashReceipt.Tag & "'", conset.MainCon)
             conset.SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuCashReceipt.Tag & "'," & Val(conset.FormCode) & ",'" & Trim(conset.Node_Id) & "','" & MnuCashReceipt.Text & "')", conset.MainCon)
         End If
@@ -66,7 +66,7 @@ Partial Public Class MainForm
     Public Sub MnuCashPayment_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuCashPayment.Click
         If conset.VFrmCashPayments = False Then
             conset.FormCode += 1
-            conset.ViewCode += 1
+            conset.ViewCode = conset.FormCode
             conset.SKCREATE("Delete from ViewMaster where node_Id='" & Trim(conset.Node_Id) & "' and ViewName='" & MnuCashPayment.Tag & "'", conset.MainCon)
             conset.SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuCashPayment.Tag & "'," & Val(conset.FormCode) & ",'" & Trim(conset.Node_Id) & "','" & MnuCashPayment.Text & "')", conset.MainCon)
         End If
@@ -80,7 +80,7 @@ Partial Public Class MainForm
     Public Sub MnuBankReceipt_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuBankReceipt.Click
         If conset.VFrmBankReceipts = False Then
             conset.FormCode += 1
-            conset.ViewCode += 1
+            conset.ViewCode = conset.FormCode
             conset.SKCREATE("Delete from ViewMaster where node_Id='" & Trim(conset.Node_Id) & "' and ViewName='" & MnuBankReceipt.Tag & "'", conset.MainCon)
             conset.SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuBankReceipt.Tag & "'," & Val(conset.FormCode) & ",'" & Trim(conset.Node_Id) & "','" & MnuBankReceipt.Text & "')", conset.MainCon)
         End If
@@ -94,7 +94,7 @@ Partial Public Class MainForm
     Public Sub MnuBankPayment_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuBankPayment.Click
         If conset.VFrmBankPayments = False Then
             conset.FormCode += 1
-            conset.ViewCode += 1
+            conset.ViewCode = conset.FormCode
             conset.SKCREATE("Delete from ViewMaster where node_Id='" & Trim(conset.Node_Id) & "' and ViewName='" & MnuBankPayment.Tag & "'", conset.MainCon)
             conset.SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuBankPayment.Tag & "'," & Val(conset.FormCode) & ",'" & Trim(conset.Node_Id) & "','" & MnuBankPayment.Text & "')", conset.MainCon)
         End If
@@ -109,7 +109,7 @@ Partial Public Class MainForm
         ' The flag and the form share the spelling VFrmCustomerMasterS / FrmCustomerMasterS.
         If conset.VFrmCustomerMasterS = False Then
             conset.FormCode += 1
-            conset.ViewCode += 1
+            conset.ViewCode = conset.FormCode
             conset.SKCREATE("Delete from ViewMaster where node_Id='" & Trim(conset.Node_Id) & "' and ViewName='" & MnuCustomerMasters.Tag & "'", conset.MainCon)
             conset.SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuCustomerMasters.Tag & "'," & Val(conset.FormCode) & ",'" & Trim(conset.Node_Id) & "','" & MnuCustomerMasters.Text & "')", conset.MainCon)
         End If
@@ -125,7 +125,7 @@ Partial Public Class MainForm
         ' MnuGstGeneralEntry.
         If conset.VFrmGeneralGstEntry = False Then
             conset.FormCode += 1
-            conset.ViewCode += 1
+            conset.ViewCode = conset.FormCode
             conset.SKCREATE("Delete from ViewMaster where node_Id='" & Trim(conset.Node_Id) & "' and ViewName='" & MnuGstGeneralEntry.Tag & "'", conset.MainCon)
             conset.SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuGstGeneralEntry.Tag & "'," & Val(conset.FormCode) & ",'" & Trim(conset.Node_Id) & "','" & MnuGstGeneralEntry.Text & "')", conset.MainCon)
         End If
@@ -141,7 +141,7 @@ Partial Public Class MainForm
         ' MnuGSTJournal.
         If conset.VFrmJournalGST = False Then
             conset.FormCode += 1
-            conset.ViewCode += 1
+            conset.ViewCode = conset.FormCode
             conset.SKCREATE("Delete from ViewMaster where node_Id='" & Trim(conset.Node_Id) & "' and ViewName='" & MnuGSTJournal.Tag & "'", conset.MainCon)
             conset.SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuGSTJournal.Tag & "'," & Val(conset.FormCode) & ",'" & Trim(conset.Node_Id) & "','" & MnuGSTJournal.Text & "')", conset.MainCon)
         End If
@@ -155,7 +155,7 @@ Partial Public Class MainForm
     Public Sub MnuReceipt_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuReceipt.Click
         If conset.VFrmReceipts = False Then
             conset.FormCode += 1
-            conset.ViewCode += 1
+            conset.ViewCode = conset.FormCode
             conset.SKCREATE("Delete from ViewMaster where node_Id='" & Trim(conset.Node_Id) & "' and ViewName='" & MnuReceipt.Tag & "'", conset.MainCon)
             conset.SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuReceipt.Tag & "'," & Val(conset.FormCode) & ",'" & Trim(conset.Node_Id) & "','" & MnuReceipt.Text & "')", conset.MainCon)
         End If
@@ -169,7 +169,7 @@ Partial Public Class MainForm
     Private Sub MnuPayment_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuPayment.Click
         If conset.VFrmPayments = False Then
             conset.FormCode += 1
-            conset.ViewCode += 1
+            conset.ViewCode = conset.FormCode
             conset.SKCREATE("Delete from ViewMaster where node_Id='" & Trim(conset.Node_Id) & "' and ViewName='" & MnuPayment.Tag & "'", conset.MainCon)
             conset.SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuPayment.Tag & "'," & Val(conset.FormCode) & ",'" & Trim(conset.Node_Id) & "','" & MnuPayment.Text & "')", conset.MainCon)
         End If
@@ -185,7 +185,7 @@ Partial Public Class MainForm
         ' MnuAccountGroupChange. Searching by the menu name will not find them.
         If conset.VFrmAccountHeadChange = False Then
             conset.FormCode += 1
-            conset.ViewCode += 1
+            conset.ViewCode = conset.FormCode
             conset.SKCREATE("Delete from ViewMaster where node_Id='" & Trim(conset.Node_Id) & "' and ViewName='" & MnuAccountGroupChange.Tag & "'", conset.MainCon)
             conset.SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuAccountGroupChange.Tag & "'," & Val(conset.FormCode) & ",'" & Trim(conset.Node_Id) & "','" & MnuAccountGroupChange.Text & "')", conset.MainCon)
         End If

@@ -11,7 +11,7 @@ Partial Public Class MainForm
             ' Both counters step up only on a first open, before the Insert, so the row gets the
             ' new FormCode value. For example, FormCode 4 becomes 5 and 5 is stored.
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             ' Single quotes are doubled so the text can sit inside a SQL string literal. For
             ' example, a Tag of "St. Mary's" is sent as 'St. Mary''s'. The Trim must match the one
             ' in the Insert, or a later Delete would miss the stored row.
@@ -33,7 +33,7 @@ Partial Public Class MainForm
     Public Sub MnuSubscriptionEntry_Click(sender As Object, e As EventArgs) Handles MnuSubscriptionEntry.Click
         If Not VFrmSubscriptionEntry Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(Node_Id), "'", "''") & "' and ViewName='" & Replace(MnuSubscriptionEntry.Tag, "'", "''") & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(MnuSubscriptionEntry.Tag, "'", "''") & "'," & Val(FormCode) & ",'" & Replace(Trim(Node_Id), "'", "''") & "','" & Replace(MnuSubscriptionEntry.Text, "'", "''") & "')", MainCon)
         End If
@@ -47,7 +47,7 @@ Partial Public Class MainForm
     Private Sub MnuSubscriptionAudit_Click(sender As Object, e As EventArgs) Handles MnuSubscriptionAudit.Click
         If Not VFrmSubscriptionAudit Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(Node_Id), "'", "''") & "' and ViewName='" & Replace(MnuSubscriptionAudit.Tag, "'", "''") & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(MnuSubscriptionAudit.Tag, "'", "''") & "'," & Val(FormCode) & ",'" & Replace(Trim(Node_Id), "'", "''") & "','" & Replace(MnuSubscriptionAudit.Text, "'", "''") & "')", MainCon)
         End If
@@ -61,7 +61,7 @@ Partial Public Class MainForm
     Public Sub MnuSubscriptionStatusReport_Click(sender As Object, e As EventArgs) Handles MnuSubscriptionStatusReport.Click
         If Not VFrmSubscriptionStatusReport Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(Node_Id), "'", "''") & "' and ViewName='" & Replace(MnuSubscriptionStatusReport.Tag, "'", "''") & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(MnuSubscriptionStatusReport.Tag, "'", "''") & "'," & Val(FormCode) & ",'" & Replace(Trim(Node_Id), "'", "''") & "','" & Replace(MnuSubscriptionStatusReport.Text, "'", "''") & "')", MainCon)
         End If
@@ -78,7 +78,7 @@ Partial Public Class MainForm
         If Not MnuHarvestReceipt.Visible Then Exit Sub
         If Not VFrmHarvestReceipt Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(Node_Id), "'", "''") & "' and ViewName='" & Replace(MnuHarvestReceipt.Tag, "'", "''") & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(MnuHarvestReceipt.Tag, "'", "''") & "'," & Val(FormCode) & ",'" & Replace(Trim(Node_Id), "'", "''") & "','" & Replace(MnuHarvestReceipt.Text, "'", "''") & "')", MainCon)
         End If
@@ -94,7 +94,7 @@ Partial Public Class MainForm
     Public Sub MnuHarvestEntry_Click(sender As Object, e As EventArgs) Handles MnuHarvestEntry.Click
         If Not VFrmHarvestEntry Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(Node_Id), "'", "''") & "' and ViewName='" & Replace(MnuHarvestEntry.Tag, "'", "''") & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(MnuHarvestEntry.Tag, "'", "''") & "'," & Val(FormCode) & ",'" & Replace(Trim(Node_Id), "'", "''") & "','" & Replace(MnuHarvestEntry.Text, "'", "''") & "')", MainCon)
         End If
@@ -110,7 +110,7 @@ Partial Public Class MainForm
     Public Sub MnuMemberList_Click(sender As Object, e As EventArgs) Handles MnuMemberList.Click
         If Not VFrmMemberList Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(Node_Id), "'", "''") & "' and ViewName='" & Replace(MnuMemberList.Tag, "'", "''") & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(MnuMemberList.Tag, "'", "''") & "'," & Val(FormCode) & ",'" & Replace(Trim(Node_Id), "'", "''") & "','" & Replace(MnuMemberList.Text, "'", "''") & "')", MainCon)
         End If
@@ -123,7 +123,7 @@ Partial Public Class MainForm
     Private Sub MnuFestivalMasters_Click(sender As Object, e As EventArgs) Handles MnuFestivalMasters.Click
         If Not VFrmFestivalMasterChurch Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(Node_Id), "'", "''") & "' and ViewName='" & Replace(MnuFestivalMasters.Tag, "'", "''") & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(MnuFestivalMasters.Tag, "'", "''") & "'," & Val(FormCode) & ",'" & Replace(Trim(Node_Id), "'", "''") & "','" & Replace(MnuFestivalMasters.Text, "'", "''") & "')", MainCon)
         End If
@@ -152,7 +152,7 @@ Partial Public Class MainForm
     Public Sub MnuMemberCollectionReport_Click(sender As Object, e As EventArgs) Handles MnuMemberCollectionReport.Click
         If Not VFrmMemberCollectionReport Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(Node_Id), "'", "''") & "' and ViewName='" & Replace(MnuMemberCollectionReport.Tag, "'", "''") & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(MnuMemberCollectionReport.Tag, "'", "''") & "'," & Val(FormCode) & ",'" & Replace(Trim(Node_Id), "'", "''") & "','" & Replace(MnuMemberCollectionReport.Text, "'", "''") & "')", MainCon)
         End If
@@ -165,7 +165,7 @@ Partial Public Class MainForm
     Private Sub MnuBranchCashTransfer_Click(sender As Object, e As EventArgs) Handles MnuBranchCashTransfer.Click
         If Not VFrmBranchCashTransfer Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(Node_Id), "'", "''") & "' and ViewName='" & Replace(MnuBranchCashTransfer.Tag, "'", "''") & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(MnuBranchCashTransfer.Tag, "'", "''") & "'," & Val(FormCode) & ",'" & Replace(Trim(Node_Id), "'", "''") & "','" & Replace(MnuBranchCashTransfer.Text, "'", "''") & "')", MainCon)
         End If
@@ -263,7 +263,7 @@ Partial Public Class MainForm
     Public Sub MnuLedger_Click(sender As Object, e As EventArgs) Handles MnuLedger.Click
         If Not VFrmCashLedger Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(Node_Id), "'", "''") & "' and ViewName='" & Replace(MnuLedger.Tag, "'", "''") & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(MnuLedger.Tag, "'", "''") & "'," & Val(FormCode) & ",'" & Replace(Trim(Node_Id), "'", "''") & "','" & Replace(MnuLedger.Text, "'", "''") & "')", MainCon)
         End If

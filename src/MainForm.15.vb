@@ -34,7 +34,7 @@ Partial Public Class MainForm
             ' The two counters rise by one for each view recorded this way. For example, FormCode
             ' 4 becomes 5 before it is written.
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             ' The delete runs first so that each node keeps at most one ViewMaster row per view
             ' name. Reopening after a restart replaces the old row instead of adding a duplicate.
             ' Both statements are keyed on the same Tag text and the same trimmed Node_Id.

@@ -335,7 +335,7 @@ Err_Handler:
                 ' The inserted ViewCode is the incremented FormCode. Deleting before inserting
                 ' keeps one ViewMaster row per node and view name.
                 FormCode = FormCode + 1
-                ViewCode = ViewCode + 1
+                ViewCode = FormCode
                 SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(Node_Id), "'", "''") & "' and ViewName='" & Replace(CStr(MnuDataBaseUtility.Tag), "'", "''") & "'", MainCon)
                 SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(CStr(MnuDataBaseUtility.Tag), "'", "''") & "'," & Val(FormCode) & ",'" & Replace(Trim(Node_Id), "'", "''") & "','" & Replace(MnuDataBaseUtility.Text, "'", "''") & "')", MainCon)
             End If

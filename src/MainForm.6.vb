@@ -60,7 +60,7 @@ Partial Public Class MainForm
         ' flag is set after Show, so later clicks just restore the existing window.
         If Not conset.VFrmSecurity Then
             conset.FormCode = conset.FormCode + 1
-            conset.ViewCode = conset.ViewCode + 1
+            conset.ViewCode = conset.FormCode
             ' The delete runs before the insert, so reopening a module replaces this workstation's
             ' row for the menu's Tag rather than adding a second one.
             conset.SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(conset.Node_Id), "'", "''") & "' and ViewName='" & Replace(CStr(MnuSecurityMaster.Tag), "'", "''") & "'", conset.MainCon)
@@ -80,7 +80,7 @@ Partial Public Class MainForm
     Private Sub MnuOperator_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuOperator.Click
         If Not conset.VfrmOperator Then
             conset.FormCode = conset.FormCode + 1
-            conset.ViewCode = conset.ViewCode + 1
+            conset.ViewCode = conset.FormCode
             conset.SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(conset.Node_Id), "'", "''") & "' and ViewName='" & Replace(CStr(MnuOperator.Tag), "'", "''") & "'", conset.MainCon)
             conset.SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(CStr(MnuOperator.Tag), "'", "''") & "'," & Val(conset.FormCode) & ",'" & Replace(Trim(conset.Node_Id), "'", "''") & "','" & Replace(MnuOperator.Text, "'", "''") & "')", conset.MainCon)
         End If
@@ -96,7 +96,7 @@ Partial Public Class MainForm
     Private Sub MnuParamControl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuParamControl.Click
         If Not conset.VFrmParamControl Then
             conset.FormCode = conset.FormCode + 1
-            conset.ViewCode = conset.ViewCode + 1
+            conset.ViewCode = conset.FormCode
             conset.SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(conset.Node_Id), "'", "''") & "' and ViewName='" & Replace(CStr(MnuParamControl.Tag), "'", "''") & "'", conset.MainCon)
             conset.SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(CStr(MnuParamControl.Tag), "'", "''") & "'," & Val(conset.FormCode) & ",'" & Replace(Trim(conset.Node_Id), "'", "''") & "','" & Replace(MnuParamControl.Text, "'", "''") & "')", conset.MainCon)
         End If
@@ -113,7 +113,7 @@ Partial Public Class MainForm
         ' Remarks has no open flag, so every click increments both counters and rewrites its
         ' ViewMaster row.
         conset.FormCode = conset.FormCode + 1
-        conset.ViewCode = conset.ViewCode + 1
+        conset.ViewCode = conset.FormCode
         conset.SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(conset.Node_Id), "'", "''") & "' and ViewName='" & Replace(CStr(MnuRemarks.Tag), "'", "''") & "'", conset.MainCon)
         conset.SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(CStr(MnuRemarks.Tag), "'", "''") & "'," & Val(conset.FormCode) & ",'" & Replace(Trim(conset.Node_Id), "'", "''") & "','" & Replace(MnuRemarks.Text, "'", "''") & "')", conset.MainCon)
         Picture1.Visible = False
@@ -128,7 +128,7 @@ Partial Public Class MainForm
     Private Sub MnuHeadCreation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuHeadCreation.Click
         If Not conset.VCustomerform Then
             conset.FormCode = conset.FormCode + 1
-            conset.ViewCode = conset.ViewCode + 1
+            conset.ViewCode = conset.FormCode
             conset.SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(conset.Node_Id), "'", "''") & "' and ViewName='" & Replace(CStr(MnuHeadCreation.Tag), "'", "''") & "'", conset.MainCon)
             conset.SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(CStr(MnuHeadCreation.Tag), "'", "''") & "'," & Val(conset.FormCode) & ",'" & Replace(Trim(conset.Node_Id), "'", "''") & "','" & Replace(MnuHeadCreation.Text, "'", "''") & "')", conset.MainCon)
         End If
@@ -148,7 +148,7 @@ Partial Public Class MainForm
         If conset.UserName = "ANDREW.M" And Val(conset.UserCode) = 1 Then
             If Not conset.VfrmBranch Then
                 conset.FormCode = conset.FormCode + 1
-                conset.ViewCode = conset.ViewCode + 1
+                conset.ViewCode = conset.FormCode
                 conset.SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(conset.Node_Id), "'", "''") & "' and ViewName='" & Replace(CStr(MnuBranch.Tag), "'", "''") & "'", conset.MainCon)
                 conset.SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(CStr(MnuBranch.Tag), "'", "''") & "'," & Val(conset.FormCode) & ",'" & Replace(Trim(conset.Node_Id), "'", "''") & "','" & Replace(MnuBranch.Text, "'", "''") & "')", conset.MainCon)
             End If
@@ -171,7 +171,7 @@ Partial Public Class MainForm
     Private Sub MnuCashCounter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuCashCounter.Click
         If Not conset.VfrmCashCounter Then
             conset.FormCode = conset.FormCode + 1
-            conset.ViewCode = conset.ViewCode + 1
+            conset.ViewCode = conset.FormCode
             conset.SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(conset.Node_Id), "'", "''") & "' and ViewName='" & Replace(CStr(MnuCashCounter.Tag), "'", "''") & "'", conset.MainCon)
             conset.SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(CStr(MnuCashCounter.Tag), "'", "''") & "'," & Val(conset.FormCode) & ",'" & Replace(Trim(conset.Node_Id), "'", "''") & "','" & Replace(MnuCashCounter.Text, "'", "''") & "')", conset.MainCon)
         End If
@@ -188,7 +188,7 @@ Partial Public Class MainForm
         ' Opening Balance also has no open flag: each click increments both counters and rewrites
         ' the row.
         conset.FormCode = conset.FormCode + 1
-        conset.ViewCode = conset.ViewCode + 1
+        conset.ViewCode = conset.FormCode
         conset.SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(conset.Node_Id), "'", "''") & "' and ViewName='" & Replace(CStr(MnuOpeningBalance.Tag), "'", "''") & "'", conset.MainCon)
         conset.SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(CStr(MnuOpeningBalance.Tag), "'", "''") & "'," & Val(conset.FormCode) & ",'" & Replace(Trim(conset.Node_Id), "'", "''") & "','" & Replace(MnuOpeningBalance.Text, "'", "''") & "')", conset.MainCon)
         Picture1.Visible = False
@@ -203,7 +203,7 @@ Partial Public Class MainForm
     Private Sub MnuDayBook_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuDayBook.Click
         If Not conset.VFrmSavDayBook Then
             conset.FormCode = conset.FormCode + 1
-            conset.ViewCode = conset.ViewCode + 1
+            conset.ViewCode = conset.FormCode
             conset.SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(conset.Node_Id), "'", "''") & "' and ViewName='" & Replace(CStr(MnuDayBook.Tag), "'", "''") & "'", conset.MainCon)
             conset.SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(CStr(MnuDayBook.Tag), "'", "''") & "'," & Val(conset.FormCode) & ",'" & Replace(Trim(conset.Node_Id), "'", "''") & "','" & Replace(MnuDayBook.Text, "'", "''") & "')", conset.MainCon)
         End If
@@ -219,7 +219,7 @@ Partial Public Class MainForm
     Sub MnuPartyLedger_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuPartyLedger.Click
         If Not conset.VLedgerfrm Then
             conset.FormCode = conset.FormCode + 1
-            conset.ViewCode = conset.ViewCode + 1
+            conset.ViewCode = conset.FormCode
             conset.SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(conset.Node_Id), "'", "''") & "' and ViewName='" & Replace(CStr(MnuPartyLedger.Tag), "'", "''") & "'", conset.MainCon)
             conset.SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(CStr(MnuPartyLedger.Tag), "'", "''") & "'," & Val(conset.FormCode) & ",'" & Replace(Trim(conset.Node_Id), "'", "''") & "','" & Replace(MnuPartyLedger.Text, "'", "''") & "')", conset.MainCon)
         End If
@@ -235,7 +235,7 @@ Partial Public Class MainForm
     Private Sub MnuGeneralSms_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuGeneralSms.Click
         If Not conset.VFrmGeneralSms Then
             conset.FormCode = conset.FormCode + 1
-            conset.ViewCode = conset.ViewCode + 1
+            conset.ViewCode = conset.FormCode
             conset.SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(conset.Node_Id), "'", "''") & "' and ViewName='" & Replace(CStr(MnuGeneralSms.Tag), "'", "''") & "'", conset.MainCon)
             conset.SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(CStr(MnuGeneralSms.Tag), "'", "''") & "'," & Val(conset.FormCode) & ",'" & Replace(Trim(conset.Node_Id), "'", "''") & "','" & Replace(MnuGeneralSms.Text, "'", "''") & "')", conset.MainCon)
         End If

@@ -20,7 +20,7 @@ Partial Public Class MainForm
         ' and just bring the screen back to normal size.
         If VFrmSavProfitLoss = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             ' The delete runs before the insert so each workstation has at most one ViewMaster row
             ' per screen Tag. A screen that is opened again replaces its row instead of adding a
             ' duplicate.
@@ -48,7 +48,7 @@ Partial Public Class MainForm
 
         If VfrmCustomerForm = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & SqlQuote(Trim(Node_Id)) & "' and ViewName='" & SqlQuote(MnuCustomer.Tag) & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & SqlQuote(MnuCustomer.Tag) & "'," & Val(FormCode) & ",'" & SqlQuote(Trim(Node_Id)) & "','" & SqlQuote(MnuCustomer.Text) & "')", MainCon)
         End If
@@ -69,7 +69,7 @@ Partial Public Class MainForm
 
         If VfrmAgentMaster = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & SqlQuote(Trim(Node_Id)) & "' and ViewName='" & SqlQuote(MnuAgentMaster.Tag) & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & SqlQuote(MnuAgentMaster.Tag) & "'," & Val(FormCode) & ",'" & SqlQuote(Trim(Node_Id)) & "','" & SqlQuote(MnuAgentMaster.Text) & "')", MainCon)
         End If
@@ -93,7 +93,7 @@ Partial Public Class MainForm
     Private Sub MnuArea_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuArea.Click
 
         FormCode = FormCode + 1
-        ViewCode = ViewCode + 1
+        ViewCode = FormCode
         SKCREATE("Delete from ViewMaster where node_Id='" & SqlQuote(Trim(Node_Id)) & "' and ViewName='" & SqlQuote(MnuArea.Tag) & "'", MainCon)
         SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & SqlQuote(MnuArea.Tag) & "'," & Val(FormCode) & ",'" & SqlQuote(Trim(Node_Id)) & "','" & SqlQuote(MnuArea.Text) & "')", MainCon)
         Picture1.Visible = False
@@ -113,7 +113,7 @@ Partial Public Class MainForm
     Private Sub MnuCity_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuCity.Click
 
         FormCode = FormCode + 1
-        ViewCode = ViewCode + 1
+        ViewCode = FormCode
         SKCREATE("Delete from ViewMaster where node_Id='" & SqlQuote(Trim(Node_Id)) & "' and ViewName='" & SqlQuote(MnuCity.Tag) & "'", MainCon)
         SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & SqlQuote(MnuCity.Tag) & "'," & Val(FormCode) & ",'" & SqlQuote(Trim(Node_Id)) & "','" & SqlQuote(MnuCity.Text) & "')", MainCon)
 
@@ -129,7 +129,7 @@ Partial Public Class MainForm
     Private Sub MnuCategory_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuCategory.Click
 
         FormCode = FormCode + 1
-        ViewCode = ViewCode + 1
+        ViewCode = FormCode
         SKCREATE("Delete from ViewMaster where node_Id='" & SqlQuote(Trim(Node_Id)) & "' and ViewName='" & SqlQuote(MnuCategory.Tag) & "'", MainCon)
         SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & SqlQuote(MnuCategory.Tag) & "'," & Val(FormCode) & ",'" & SqlQuote(Trim(Node_Id)) & "','" & SqlQuote(MnuCategory.Text) & "')", MainCon)
 
@@ -145,7 +145,7 @@ Partial Public Class MainForm
     Private Sub MnuBloodGroup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuBloodGroup.Click
 
         FormCode = FormCode + 1
-        ViewCode = ViewCode + 1
+        ViewCode = FormCode
         SKCREATE("Delete from ViewMaster where node_Id='" & SqlQuote(Trim(Node_Id)) & "' and ViewName='" & SqlQuote(MnuBloodGroup.Tag) & "'", MainCon)
         SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & SqlQuote(MnuBloodGroup.Tag) & "'," & Val(FormCode) & ",'" & SqlQuote(Trim(Node_Id)) & "','" & SqlQuote(MnuBloodGroup.Text) & "')", MainCon)
 
@@ -160,7 +160,7 @@ Partial Public Class MainForm
     Private Sub MnuReligion_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuReligion.Click
 
         FormCode = FormCode + 1
-        ViewCode = ViewCode + 1
+        ViewCode = FormCode
         SKCREATE("Delete from ViewMaster where node_Id='" & SqlQuote(Trim(Node_Id)) & "' and ViewName='" & SqlQuote(MnuReligion.Tag) & "'", MainCon)
         SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & SqlQuote(MnuReligion.Tag) & "'," & Val(FormCode) & ",'" & SqlQuote(Trim(Node_Id)) & "','" & SqlQuote(MnuReligion.Text) & "')", MainCon)
 
@@ -175,7 +175,7 @@ Partial Public Class MainForm
     Private Sub MnuOccupation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuOccupation.Click
 
         FormCode = FormCode + 1
-        ViewCode = ViewCode + 1
+        ViewCode = FormCode
         SKCREATE("Delete from ViewMaster where node_Id='" & SqlQuote(Trim(Node_Id)) & "' and ViewName='" & SqlQuote(MnuOccupation.Tag) & "'", MainCon)
         SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & SqlQuote(MnuOccupation.Tag) & "'," & Val(FormCode) & ",'" & SqlQuote(Trim(Node_Id)) & "','" & SqlQuote(MnuOccupation.Text) & "')", MainCon)
 
@@ -190,7 +190,7 @@ Partial Public Class MainForm
     Private Sub MnuMember_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuMember.Click
 
         FormCode = FormCode + 1
-        ViewCode = ViewCode + 1
+        ViewCode = FormCode
         SKCREATE("Delete from ViewMaster where node_Id='" & SqlQuote(Trim(Node_Id)) & "' and ViewName='" & SqlQuote(MnuMember.Tag) & "'", MainCon)
         SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & SqlQuote(MnuMember.Tag) & "'," & Val(FormCode) & ",'" & SqlQuote(Trim(Node_Id)) & "','" & SqlQuote(MnuMember.Text) & "')", MainCon)
         Picture1.Visible = False
@@ -204,7 +204,7 @@ Partial Public Class MainForm
     Private Sub MnuGreetings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuGreetings.Click
 
         FormCode = FormCode + 1
-        ViewCode = ViewCode + 1
+        ViewCode = FormCode
         SKCREATE("Delete from ViewMaster where node_Id='" & SqlQuote(Trim(Node_Id)) & "' and ViewName='" & SqlQuote(MnuGreetings.Tag) & "'", MainCon)
         SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & SqlQuote(MnuGreetings.Tag) & "'," & Val(FormCode) & ",'" & SqlQuote(Trim(Node_Id)) & "','" & SqlQuote(MnuGreetings.Text) & "')", MainCon)
         ' Greetings opens no form. Picture1 is shown after VISIBLES runs, the reverse of the other
@@ -217,7 +217,7 @@ Partial Public Class MainForm
     Private Sub MnuNameWise_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuNameWise.Click
 
         FormCode = FormCode + 1
-        ViewCode = ViewCode + 1
+        ViewCode = FormCode
         SKCREATE("Delete from ViewMaster where node_Id='" & SqlQuote(Trim(Node_Id)) & "' and ViewName='" & SqlQuote(MnuNameWise.Tag) & "'", MainCon)
         SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & SqlQuote(MnuNameWise.Tag) & "'," & Val(FormCode) & ",'" & SqlQuote(Trim(Node_Id)) & "','" & SqlQuote(MnuNameWise.Text) & "')", MainCon)
 
@@ -236,7 +236,7 @@ Partial Public Class MainForm
     Private Sub MnuSofWise_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuSofWise.Click
 
         FormCode = FormCode + 1
-        ViewCode = ViewCode + 1
+        ViewCode = FormCode
         SKCREATE("Delete from ViewMaster where node_Id='" & SqlQuote(Trim(Node_Id)) & "' and ViewName='" & SqlQuote(MnuSofWise.Tag) & "'", MainCon)
         SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & SqlQuote(MnuSofWise.Tag) & "'," & Val(FormCode) & ",'" & SqlQuote(Trim(Node_Id)) & "','" & SqlQuote(MnuSofWise.Text) & "')", MainCon)
 
@@ -250,7 +250,7 @@ Partial Public Class MainForm
     Private Sub MnuCofWise_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuCofWise.Click
 
         FormCode = FormCode + 1
-        ViewCode = ViewCode + 1
+        ViewCode = FormCode
         SKCREATE("Delete from ViewMaster where node_Id='" & SqlQuote(Trim(Node_Id)) & "' and ViewName='" & SqlQuote(MnuCofWise.Tag) & "'", MainCon)
         SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & SqlQuote(MnuCofWise.Tag) & "'," & Val(FormCode) & ",'" & SqlQuote(Trim(Node_Id)) & "','" & SqlQuote(MnuCofWise.Text) & "')", MainCon)
 

@@ -38,7 +38,7 @@ Partial Public Class MainForm
     Private Sub MnuCashBook_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuCashBook.Click
         If VFrmCashBook = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(Node_Id), "'", "''") & "' and ViewName='" & Replace(MnuCashBook.Tag, "'", "''") & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(MnuCashBook.Tag, "'", "''") & "'," & Val(FormCode) & ",'" & Replace(Trim(Node_Id), "'", "''") & "','" & Replace(MnuCashBook.Text, "'", "''") & "')", MainCon)
         End If
@@ -52,7 +52,7 @@ Partial Public Class MainForm
     Private Sub MnuDepartment_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuDepartment.Click
         If VFrmDepartMent = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(Node_Id), "'", "''") & "' and ViewName='" & Replace(MnuDepartment.Tag, "'", "''") & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(MnuDepartment.Tag, "'", "''") & "'," & Val(FormCode) & ",'" & Replace(Trim(Node_Id), "'", "''") & "','" & Replace(MnuDepartment.Text, "'", "''") & "')", MainCon)
         End If
@@ -66,7 +66,7 @@ Partial Public Class MainForm
     Private Sub MnuOperDepartment_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuOperDepartment.Click
         If VFrmOperDepartMent = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(Node_Id), "'", "''") & "' and ViewName='" & Replace(MnuOperDepartment.Tag, "'", "''") & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(MnuOperDepartment.Tag, "'", "''") & "'," & Val(FormCode) & ",'" & Replace(Trim(Node_Id), "'", "''") & "','" & Replace(MnuOperDepartment.Text, "'", "''") & "')", MainCon)
         End If
@@ -88,7 +88,7 @@ Partial Public Class MainForm
     Private Sub MnuWedBirthReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuWedBirthReport.Click
         ' This handler has no already-open check, so every click rewrites its ViewMaster row.
         FormCode = FormCode + 1
-        ViewCode = ViewCode + 1
+        ViewCode = FormCode
         SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(Node_Id), "'", "''") & "' and ViewName='" & Replace(MnuWedBirthReport.Tag, "'", "''") & "'", MainCon)
         SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(MnuWedBirthReport.Tag, "'", "''") & "'," & Val(FormCode) & ",'" & Replace(Trim(Node_Id), "'", "''") & "','" & Replace(MnuWedBirthReport.Text, "'", "''") & "')", MainCon)
 
@@ -107,7 +107,7 @@ Partial Public Class MainForm
     Private Sub MnuDueDateReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuDueDateReport.Click
         If VFrmDueDateReport = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(Node_Id), "'", "''") & "' and ViewName='" & Replace(MnuDueDateReport.Tag, "'", "''") & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(MnuDueDateReport.Tag, "'", "''") & "'," & Val(FormCode) & ",'" & Replace(Trim(Node_Id), "'", "''") & "','" & Replace(MnuDueDateReport.Text, "'", "''") & "')", MainCon)
         End If
@@ -121,7 +121,7 @@ Partial Public Class MainForm
     Private Sub MnuCollectionMaster_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuCollectionMaster.Click
         If VFrmCollectionMaster = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(Node_Id), "'", "''") & "' and ViewName='" & Replace(MnuCollectionMaster.Tag, "'", "''") & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(MnuCollectionMaster.Tag, "'", "''") & "'," & Val(FormCode) & ",'" & Replace(Trim(Node_Id), "'", "''") & "','" & Replace(MnuCollectionMaster.Text, "'", "''") & "')", MainCon)
         End If
@@ -136,7 +136,7 @@ Partial Public Class MainForm
     Private Sub MnuBankMaster_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuBankMaster.Click
         If VFrmBankMaster = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(Node_Id), "'", "''") & "' and ViewName='" & Replace(MnuBankMaster.Tag, "'", "''") & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(MnuBankMaster.Tag, "'", "''") & "'," & Val(FormCode) & ",'" & Replace(Trim(Node_Id), "'", "''") & "','" & Replace(MnuBankMaster.Text, "'", "''") & "')", MainCon)
         End If

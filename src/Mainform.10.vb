@@ -21,7 +21,7 @@ Partial Public Class MainForm
         vform = VFrmBadDebtsReport
         If vform = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             ' The delete must run before the insert. This keeps one ViewMaster row per node and
             ' view name. In the reverse order the new row would be removed at once.
             SKCREATE("Delete from ViewMaster where node_Id='" & Trim(Node_Id) & "' and ViewName='" & MnuBadDebtsReport.Tag & "'", MainCon)
@@ -59,7 +59,7 @@ Partial Public Class MainForm
     ''' </summary>
     Private Sub MnuOperatorLogRelease_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuOperatorLogRelease.Click
         FormCode = FormCode + 1
-        ViewCode = ViewCode + 1
+        ViewCode = FormCode
         SKCREATE("Delete from ViewMaster where node_Id='" & Trim(Node_Id) & "' and ViewName='" & MnuOperatorLogRelease.Tag & "'", MainCon)
         SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuOperatorLogRelease.Tag & "'," & Val(FormCode) & ",'" & Trim(Node_Id) & "','" & MnuOperatorLogRelease.Text & "')", MainCon)
         Picture1.Visible = False
@@ -78,7 +78,7 @@ Partial Public Class MainForm
         vform = VCheckList
         If vform = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Trim(Node_Id) & "' and ViewName='" & MnuCheckList.Tag & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuCheckList.Tag & "'," & Val(FormCode) & ",'" & Trim(Node_Id) & "','" & MnuCheckList.Text & "')", MainCon)
         End If
@@ -118,7 +118,7 @@ Partial Public Class MainForm
         vform = VFrmLedger
         If vform = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Trim(Node_Id) & "' and ViewName='" & MnuAccountsReport.Tag & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuAccountsReport.Tag & "'," & Val(FormCode) & ",'" & Trim(Node_Id) & "','" & MnuAccountsReport.Text & "')", MainCon)
         End If
@@ -140,7 +140,7 @@ Partial Public Class MainForm
         vform = VAreaMaster
         If vform = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Trim(Node_Id) & "' and ViewName='" & MnuAreaMaster.Tag & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuAreaMaster.Tag & "'," & Val(FormCode) & ",'" & Trim(Node_Id) & "','" & MnuAreaMaster.Text & "')", MainCon)
         End If
@@ -161,7 +161,7 @@ Partial Public Class MainForm
         vform = VFrmSize
         If vform = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Trim(Node_Id) & "' and ViewName='" & MnuSizeMaster.Tag & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuSizeMaster.Tag & "'," & Val(FormCode) & ",'" & Trim(Node_Id) & "','" & MnuSizeMaster.Text & "')", MainCon)
         End If
@@ -178,7 +178,7 @@ Partial Public Class MainForm
         vform = VFrmColour
         If vform = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Trim(Node_Id) & "' and ViewName='" & MnuColourMaster.Tag & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuColourMaster.Tag & "'," & Val(FormCode) & ",'" & Trim(Node_Id) & "','" & MnuColourMaster.Text & "')", MainCon)
         End If
@@ -200,7 +200,7 @@ Partial Public Class MainForm
 
         If vform = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Trim(Node_Id) & "' and ViewName='" & MnuFinalAccount.Tag & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuFinalAccount.Tag & "'," & Val(FormCode) & ",'" & Trim(Node_Id) & "','" & MnuFinalAccount.Text & "')", MainCon)
         End If
@@ -221,7 +221,7 @@ Partial Public Class MainForm
         vform = VFrmAuthentication
         If vform = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Trim(Node_Id) & "' and ViewName='" & MnuAuthentication.Tag & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuAuthentication.Tag & "'," & Val(FormCode) & ",'" & Trim(Node_Id) & "','" & MnuAuthentication.Text & "')", MainCon)
         End If
@@ -257,7 +257,7 @@ Partial Public Class MainForm
         vform = VFrmDesignation
         If vform = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Trim(Node_Id) & "' and ViewName='" & MnuDesignation.Tag & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuDesignation.Tag & "'," & Val(FormCode) & ",'" & Trim(Node_Id) & "','" & MnuDesignation.Text & "')", MainCon)
         End If
