@@ -321,7 +321,11 @@ Namespace Tests
             Main.MnuPrevious.PerformClick()
             Assert.IsTrue(IsOpen("frmCashBook"))
             Assert.AreEqual(4, Val(TestProgram.Scalar("select ViewCode from ViewMaster where ViewName1='CASH BOOK'", MainCon)))
+            Assert.AreEqual(4, ViewCode, "the reopened screen is the current one")
             ' > steps forward to the latest and no further.
+            Main.MnuPrevious.PerformClick()
+            Main.MnuPrevious.PerformClick()
+            Assert.AreEqual(2, ViewCode)
             For Each expected In {3, 4, 4}
                 Main.MnuNext.PerformClick()
                 Assert.AreEqual(expected, ViewCode)

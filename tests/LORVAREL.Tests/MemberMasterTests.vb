@@ -80,6 +80,7 @@ Namespace Tests
             Assert.AreEqual("SALEM", r("District"))
             Assert.AreEqual("ஜான்", TestProgram.Scalar("select CusNameT from CustomerT where CusCode=1", MainCon))
             Assert.AreEqual("PAUL", TestProgram.Scalar("select PersonName from CustomerDetails where CusCode=1 and Person='SON'", MainCon))
+            Assert.AreEqual(1, Val(TestProgram.Scalar("select Branch from CustomerDetails where CusCode=1", MainCon) & ""), "the family row's branch")
             Assert.AreEqual(1, Val(TestProgram.Scalar("select cuscode from Code", MainCon)))
         End Sub
 
@@ -110,6 +111,7 @@ Namespace Tests
             Assert.AreEqual("NEW STREET", Member("101")("Add1"))
             Assert.AreEqual(1, Val(TestProgram.Scalar("select count(*) from CustomerDetails where CusCode=1 and isnull(de,'')<>'Y'", MainCon)), "the removed family row is left out")
             Assert.AreEqual("PAUL", TestProgram.Scalar("select PersonName from CustomerDetails where CusCode=1 and isnull(de,'')<>'Y'", MainCon))
+            Assert.AreEqual(1, Val(TestProgram.Scalar("select Branch from CustomerDetails where CusCode=1 and isnull(de,'')<>'Y'", MainCon) & ""), "the family row's branch")
         End Sub
 
         <Test> Public Sub J81_EntryChecksOfTheMemberFields()

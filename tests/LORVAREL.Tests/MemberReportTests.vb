@@ -277,6 +277,18 @@ Namespace Tests
             f.cmdAgeReport.PerformClick()
             Assert.AreEqual({"JOHN PETER"}, SubItems(f.LstAll, 1))
             Assert.AreEqual({CStr(age)}, SubItems(f.LstAll, 15))
+            ' No upper age: from the lower one up.
+            f.TxtFrAge.Text = CStr(age - 1)
+            f.TxtToAge.Text = ""
+            Dialogs.Answer("No")
+            f.cmdAgeReport.PerformClick()
+            Assert.AreEqual({"JOHN PETER"}, SubItems(f.LstAll, 1), "no upper age")
+            ' A range over the new year: December to March.
+            f = OpenReport(My.MyProject.Forms.MainForm.MnuBirthDateWise)
+            f.DtpFrDate.Value = New Date(Today.Year, 12, 1)
+            f.DtpToDate.Value = New Date(Today.Year + 1, 3, 31)
+            Press(f, "DtpToDate_KeyDown", f.DtpToDate, Keys.Enter)
+            Assert.AreEqual({"Mr.JOHN PETER"}, SubItems(f.LstAll, 1), "over the new year")
         End Sub
 
         <Test> Public Sub AddressListPrintsAsDosTextThroughThePrinterOrOnTheLaser()
@@ -326,6 +338,7 @@ Namespace Tests
             Press(f, "LstAll_KeyDown", f.LstAll, Keys.C)
             Dim cover = Printed(since, "Cell : 9123456780")
             StringAssert.Contains("Mrs.MARY JOSEPH", cover)
+            StringAssert.Contains("7, LAKE ROAD", cover)
             StringAssert.Contains("Wedding Date : 22/Mar/2005", cover)
             StringAssert.Contains("image", cover, "the barcode")
         End Sub

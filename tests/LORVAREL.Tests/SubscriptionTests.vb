@@ -267,6 +267,18 @@ Namespace Tests
             Assert.AreEqual(due - 1, Val(s.Msf(Find(s.Msf, "MemberNo", "2"), "Pending") & ""))
             Assert.AreEqual(-1, Find(s.Msf, "MemberNo", "3"), "removed members are left out")
             Assert.AreEqual(12, TestProgram.Scalar("select count(*) from CofRegister where CusCode=503", TranCon), "the year's dues of every member")
+            ' With bad debts: the chosen reason's members only; no reason chosen is no filter.
+            s.chkBadDebts.Checked = True
+            Key(s.LstBadDebtsRemarks, Keys.F1)
+            s.LstBadDebtsRemarks.Items(0).Checked = False
+            s.LstBadDebtsRemarks.Items.Cast(Of ListViewItem).First(Function(i) i.Text.StartsWith("SHIFTED")).Checked = True
+            s.CmdView.PerformClick()
+            Assert.AreNotEqual(-1, Find(s.Msf, "MemberNo", "3"))
+            Assert.AreEqual(-1, Find(s.Msf, "MemberNo", "1"), "only the chosen reason")
+            s.LstBadDebtsRemarks.Items.Cast(Of ListViewItem).First(Function(i) i.Text.StartsWith("SHIFTED")).Checked = False
+            s.CmdView.PerformClick()
+            Assert.AreNotEqual(-1, Find(s.Msf, "MemberNo", "1"))
+            s.chkBadDebts.Checked = False
             ' Who gave at least 300 in the year, and who did not.
             s.TxtAmtPerYear.Text = "300"
             s.RadioReceived.Checked = True
