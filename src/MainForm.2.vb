@@ -28,8 +28,6 @@ Partial Class MainForm
     ''' step below repeats then.
     ''' </summary>
     Private Sub mainform_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
-        Dim MonthCaption = New Font("Arial", 14)
-        MonthCaption.Dispose()
         MnuWindows.Visible = True
         If SRRMessages.Visible = True Then
             ' The timeout is in milliseconds; only a visible tray icon can show a balloon.

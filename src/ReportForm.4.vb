@@ -260,7 +260,7 @@ Partial Friend Class reportform
                         End If
                     End If
                     ' The relation subitem is filled only when sof1 is not blank.
-                    LstAll.Items(R).SubItems.Add(1).Text = IIf(Trim(IIf(DRR("sof1") & "" = "", "", DRR("sof1") & "")) <> "", Person & IIf(DRR("sof1") & "" = "", "", DRR("sof1") & ""), "")
+                    LstAll.Items(R).SubItems.Add(1).Text = If(Trim(DRR("sof1") & "") <> "", Person & DRR("sof1"), "")
                 End If
                 ' An empty cof gives an empty cell, not a bare "C/o.".
                 LstAll.Items(R).SubItems.Add(2).Text = IIf(DRR("cof") & "" = "", "", "C/o." & DRR("cof"))
