@@ -1,4 +1,4 @@
-' Gift vouchers (issue 8): the master that numbers them, their issue to staff and to members,
+' Gift vouchers: the master that numbers them, their issue to staff and to members,
 ' receipt, return and audit, and the report that follows them, each through its screen as MainForm
 ' opens it.
 Imports System.Reflection
@@ -113,7 +113,7 @@ Namespace Tests
             Return File.ReadAllText(Dialogs.LastFile)
         End Function
 
-        <Test> Public Sub J28_GenerateNumbersVouchersOnFromTheLastOfTheirType()
+        <Test> Public Sub GenerateNumbersVouchersOnFromTheLastOfTheirType()
             Generate(10)
             StringAssert.Contains("Start No : 1" & vbCrLf & "End No : 10", Dialogs.Said())
             StringAssert.Contains("Voucher Generate Success", Dialogs.Said())
@@ -133,7 +133,7 @@ Namespace Tests
             Assert.AreEqual(3, Count("select count(*) from GiftVoucher where VoucherID like 'EV%' and StaffCode=12", MainCon))
         End Sub
 
-        <Test> Public Sub J28_GenerateRefusesUnknownTypesEmptyQuantitiesAndTakenNumbers()
+        <Test> Public Sub GenerateRefusesUnknownTypesEmptyQuantitiesAndTakenNumbers()
             Generate(5)
             Dialogs.Seen.Clear()
             Dim f = My.MyProject.Forms.FrmGiftVoucherMaster
@@ -159,7 +159,7 @@ Namespace Tests
             Assert.AreEqual(5, Count("select count(*) from GiftVoucher", MainCon))
         End Sub
 
-        <Test> Public Sub J29_VoucherListShowsPrintsAndExports()
+        <Test> Public Sub VoucherListShowsPrintsAndExports()
             Generate(3)
             Dim f = My.MyProject.Forms.FrmGiftVoucherMaster
             f.CmdView.PerformClick()
@@ -174,7 +174,7 @@ Namespace Tests
             StringAssert.Contains("CHRISTMAS", Export(f.Msf))
         End Sub
 
-        <Test> Public Sub J30_IssueHandsARangeToAStaffMember()
+        <Test> Public Sub IssueHandsARangeToAStaffMember()
             Generate(10)
             Dim f = Issue()
             Entry(f, "JOHN PETER`11", 1, 5)
@@ -201,7 +201,7 @@ Namespace Tests
             Assert.AreEqual(2, Count("select count(*) from GiftVoucher where StaffCode=12 and IRecIssNo=2", MainCon))
         End Sub
 
-        <Test> Public Sub J30_IssueRefusesIssuedOrMissingVouchersAFutureDateAndMissingAccounts()
+        <Test> Public Sub IssueRefusesIssuedOrMissingVouchersAFutureDateAndMissingAccounts()
             Generate(5)
             Dim f = Issue()
             Entry(f, "JOHN PETER`11", 1, 3)
@@ -220,7 +220,7 @@ Namespace Tests
             Assert.AreEqual(2, Count("select count(*) from GiftVoucher where IDate is null", MainCon))
         End Sub
 
-        <Test> Public Sub J31_IssueScreenFindsThePartyAndListsPrintsAndExportsIssues()
+        <Test> Public Sub IssueScreenFindsThePartyAndListsPrintsAndExportsIssues()
             Generate(6)
             Dim f = Issue()
             ' Typing in the search box lists the matching people; Enter takes the first.
@@ -247,7 +247,7 @@ Namespace Tests
             StringAssert.Contains("GV5-GV6", Export(f.MsfView))
         End Sub
 
-        <Test> Public Sub J32_CustomerIssueHandsAStaffMembersVouchersToAMember()
+        <Test> Public Sub CustomerIssueHandsAStaffMembersVouchersToAMember()
             Generate(10)
             Entry(Issue(), "JOHN PETER`11", 1, 5)
             Dim f = CustomerIssue()
@@ -260,7 +260,7 @@ Namespace Tests
             Assert.AreEqual(2, Count("select count(*) from VoucherTrans where CusCode=21 and StaffCode=11 and EntryPoint='VOUCHER ISSUECUSS'", TranCon))
         End Sub
 
-        <Test> Public Sub J33_CustomerIssueDeleteNeedsTheRightAndAReasonAndGivesTheVouchersBack()
+        <Test> Public Sub CustomerIssueDeleteNeedsTheRightAndAReasonAndGivesTheVouchersBack()
             Generate(4)
             Entry(Issue(), "JOHN PETER`11", 1, 4)
             Dim f = CustomerIssue()
@@ -286,7 +286,7 @@ Namespace Tests
             Assert.AreEqual(-1, FindRow(f.MsfView, "VoucherNos", "GV1"), "the view is refreshed")
         End Sub
 
-        <Test> Public Sub J34_ReceiptTakesVouchersBackFromTheirHolderForCash()
+        <Test> Public Sub ReceiptTakesVouchersBackFromTheirHolderForCash()
             Generate(8)
             Dim i = Issue()
             Entry(i, "JOHN PETER`11", 1, 5)
@@ -307,7 +307,7 @@ Namespace Tests
             StringAssert.EndsWith("Voucher No [GV3] Not Found", Dialogs.Said(), "received once only")
         End Sub
 
-        <Test> Public Sub J35_ReceiptDeleteGivesVouchersBackUnlessAudited()
+        <Test> Public Sub ReceiptDeleteGivesVouchersBackUnlessAudited()
             Generate(4)
             Entry(Issue(), "JOHN PETER`11", 1, 4)
             Dim f = Receipt()
@@ -330,7 +330,7 @@ Namespace Tests
             StringAssert.Contains("GV1", Export(f.MsfView))
         End Sub
 
-        <Test> Public Sub J36_ReturnPutsUnsoldVouchersBackInStock()
+        <Test> Public Sub ReturnPutsUnsoldVouchersBackInStock()
             Generate(5)
             Entry(Issue(), "JOHN PETER`11", 1, 5)
             Dim f = Ret()
@@ -348,7 +348,7 @@ Namespace Tests
             StringAssert.Contains("GV4-GV5", Export(f.MsfView))
         End Sub
 
-        <Test> Public Sub J38_AuditVerifiesReceivedVouchersOnly()
+        <Test> Public Sub AuditVerifiesReceivedVouchersOnly()
             Generate(5)
             Entry(Issue(), "JOHN PETER`11", 1, 5)
             Entry(Receipt(), "", 1, 3)
@@ -374,7 +374,7 @@ Namespace Tests
             StringAssert.Contains("JOHN PETER", Export(f.MsfView))
         End Sub
 
-        <Test> Public Sub J39_AuditSaveButtonAuditsEveryWaitingVoucherAndPrints()
+        <Test> Public Sub AuditSaveButtonAuditsEveryWaitingVoucherAndPrints()
             Generate(6)
             Entry(Issue(), "JOHN PETER`11", 1, 6)
             Entry(Receipt(), "", 1, 4)
@@ -404,7 +404,7 @@ Namespace Tests
             Assert.AreEqual(4, Count("select count(*) from VoucherTransAudit", TranCon))
         End Sub
 
-        <Test> Public Sub J41_ReportFollowsVouchersFromGenerationToAudit()
+        <Test> Public Sub ReportFollowsVouchersFromGenerationToAudit()
             Generate(10)
             Entry(Issue(), "JOHN PETER`11", 1, 6)
             Entry(CustomerIssue(), "MARY JOSEPH`21", 1, 2)

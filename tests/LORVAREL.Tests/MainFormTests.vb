@@ -1,4 +1,4 @@
-' MainForm's own jobs (issue 11, jobs.md §1 J1-J14): the start-up and its licence answer, the status
+' MainForm's own jobs: the start-up and its licence answer, the status
 ' timer, the hourly backup, the refresh on every menu open, the recent-screens list, exit and
 ' re-login, CLEAR, the external programs, the release notes, the shortcut buttons, the branch
 ' menu and the outstanding grid. What ends the program (End) runs in a child process
@@ -95,7 +95,7 @@ Namespace Tests
         End Function
 #End Region
 
-#Region " J1 start-up and the licence rules"
+#Region " Start-up and the licence rules"
         <Test> Public Sub StartUpWithoutCompanyCodeIsRefused()
             Dim d = RunFolder("")
             Dim report = Child(d, "")
@@ -143,7 +143,7 @@ Namespace Tests
         End Sub
 #End Region
 
-#Region " J6 exit, J7 re-login"
+#Region " Exit, re-login"
         <Test> Public Sub ExitLogsOutAndEnds()
             ' EXIT: the logout row and the operator's lock cleared.
             Dim report = Child(RunFolder(TestProgram.Company), "exit")
@@ -205,7 +205,7 @@ Namespace Tests
         End Function
 #End Region
 
-#Region " J2 status timer, J4 refresh on a menu open"
+#Region " Status timer, refresh on a menu open"
         <Test> Public Sub StatusTimerShowsUserDateBranchAndDaysLeft()
             Dim serverDay = CDate(TestProgram.Scalar("select getdate()", MainCon)).Date
             Main.DtpToDate.Value = serverDay.AddDays(5)
@@ -252,7 +252,7 @@ Namespace Tests
         End Sub
 #End Region
 
-#Region " J3 backup, J9 CLEAR"
+#Region " Backup, CLEAR"
         <Test> Public Sub HourlyBackupLeavesAFilePerDatabase()
             Dim dir = Path.Combine(Path.GetTempPath(), "lorvarel-backup-" & Guid.NewGuid().ToString("N"))
             Directory.CreateDirectory(dir)
@@ -296,7 +296,7 @@ Namespace Tests
         End Sub
 #End Region
 
-#Region " J5 recent screens"
+#Region " Recent screens"
         Private Shared Function ViewRow(name As String) As Integer
             For Each r As DataGridViewRow In Main.DataProduct.Rows
                 If r.Cells("Name").Value & "" = name Then Return r.Index
@@ -351,7 +351,7 @@ Namespace Tests
         End Sub
 #End Region
 
-#Region " J10 external programs, J11 release notes, J13 branch"
+#Region " External programs, release notes, branch"
         <Test> Public Sub ExternalProgramsThatAreNotThereAreReported()
             Main.MnuYearEnd.PerformClick()
             Main.MnuSetup.PerformClick()
@@ -383,7 +383,7 @@ Namespace Tests
         End Sub
 #End Region
 
-#Region " J12 shortcut buttons"
+#Region " Shortcut buttons"
         <Test> Public Sub ShortcutButtonsOpenTheirScreens()
             Dim buttons = {"TblLcmd1 FrmSubsriptionMaster", "TblLcmd2 FrmSubscriptionEntry", "TblLcmd3 FrmMemberCollectionReport",
                 "TblLcmd4 FrmSubscriptionStatusReport", "TblLcmd5 FrmSubCriptionRecIss", "TblLcmd6 FrmMemberList", "TblLcmd7 reportform",
@@ -409,7 +409,7 @@ Namespace Tests
         End Sub
 #End Region
 
-#Region " J14 outstanding grid"
+#Region " Outstanding grid"
         <Test> Public Sub OutstandingGridListsUnsettledBills()
             TestProgram.Exec("insert into Customer(CusCode,CusName,Cell) values (101,'JOHN PETER','9876543210')", MainCon)
             TestProgram.Exec("insert into Customer(CusCode,CusName,Cell) values (102,'MARY ROSE','9123456780')", MainCon)

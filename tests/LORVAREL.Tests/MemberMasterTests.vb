@@ -1,5 +1,5 @@
-' Issue 6, first half: the member master (FrmSubsriptionMaster, J81-J86), the area master
-' (AreaMaster, J15-J18) and the Tamil name dialog (FrmTamil1, J87), opened from MainForm's menus.
+' The member master (FrmSubsriptionMaster), the area master
+' (AreaMaster) and the Tamil name dialog (FrmTamil1), opened from MainForm's menus.
 Imports System.Reflection
 
 Namespace Tests
@@ -67,7 +67,7 @@ Namespace Tests
 #End Region
 
 #Region " FrmSubsriptionMaster"
-        <Test> Public Sub J81_AddsAMemberWithTamilNameAndFamily()
+        <Test> Public Sub AddsAMemberWithTamilNameAndFamily()
             Dim f = OpenMembers()
             TypeMember(f, "101", "JOHN PETER")
             AddFamily(f, "SON", "PAUL", "05-03-2010")
@@ -84,7 +84,7 @@ Namespace Tests
             Assert.AreEqual(1, Val(TestProgram.Scalar("select cuscode from Code", MainCon)))
         End Sub
 
-        <Test> Public Sub J81_EditsAMemberOnlyWithTheEditRight()
+        <Test> Public Sub EditsAMemberOnlyWithTheEditRight()
             Dim f = OpenMembers()
             TypeMember(f, "101", "JOHN PETER")
             AddFamily(f, "SON", "PAUL", "05-03-2010")
@@ -114,7 +114,7 @@ Namespace Tests
             Assert.AreEqual(1, Val(TestProgram.Scalar("select Branch from CustomerDetails where CusCode=1 and isnull(de,'')<>'Y'", MainCon) & ""), "the family row's branch")
         End Sub
 
-        <Test> Public Sub J81_EntryChecksOfTheMemberFields()
+        <Test> Public Sub EntryChecksOfTheMemberFields()
             Dim f = OpenMembers()
             TypeMember(f, "101", "JOHN PETER")
             SaveMember(f, "Yes")
@@ -137,7 +137,7 @@ Namespace Tests
             Assert.AreEqual("101", f.TxtFamilyNo.Text, "an empty family number takes the member number")
         End Sub
 
-        <Test> Public Sub J81_SaveChecksAreaMasterStateAndPicturePath()
+        <Test> Public Sub SaveChecksAreaMasterStateAndPicturePath()
             Dim f = OpenMembers()
             TypeMember(f, "101", "JOHN PETER")
             f.CboAreaMaster.Text = "SOUTH STREET`S9"
@@ -154,7 +154,7 @@ Namespace Tests
             Assert.IsNull(Member("101"))
         End Sub
 
-        <Test> Public Sub J81_ACityNewToTheCityMasterIsAddedThereAndThenAccepted()
+        <Test> Public Sub ACityNewToTheCityMasterIsAddedThereAndThenAccepted()
             Dim f = OpenMembers()
             Assert.Contains("FAIRLANDS", f.CboArea.Items, "areas come from the places")
             f.CboCity.Text = "ATTUR"
@@ -173,7 +173,7 @@ Namespace Tests
             Assert.AreEqual("", Dialogs.Said())
         End Sub
 
-        <Test> Public Sub J82_FindsMembersByNameAndByMemberNo()
+        <Test> Public Sub FindsMembersByNameAndByMemberNo()
             Dim f = OpenMembers()
             TypeMember(f, "101", "JOHN PETER")
             SaveMember(f, "Yes")
@@ -194,7 +194,7 @@ Namespace Tests
             Assert.AreEqual("Invalid Member No", Dialogs.Said())
         End Sub
 
-        <Test> Public Sub J83_DeletesAMemberWithTamilAndFamilyRows()
+        <Test> Public Sub DeletesAMemberWithTamilAndFamilyRows()
             Dim f = OpenMembers()
             TypeMember(f, "101", "JOHN PETER")
             AddFamily(f, "SON", "PAUL", "")
@@ -214,7 +214,7 @@ Namespace Tests
             Assert.AreEqual("Y", TestProgram.Scalar("select de from CustomerDetails where CusCode=1", MainCon))
         End Sub
 
-        <Test> Public Sub J84_PhotoFromTheCameraOrAFileIsStoredUnderThePicturePath()
+        <Test> Public Sub PhotoFromTheCameraOrAFileIsStoredUnderThePicturePath()
             Dim f = OpenMembers()
             TypeMember(f, "101", "JOHN PETER")
             f.cmdCamara.PerformClick()
@@ -248,7 +248,7 @@ Namespace Tests
             StringAssert.EndsWith("2.jpg", f.PhotoPicture.ImageLocation)
         End Sub
 
-        <Test> Public Sub J85_PrintsTheIdCardWithBarcodeInTamilOrEnglish()
+        <Test> Public Sub PrintsTheIdCardWithBarcodeInTamilOrEnglish()
             Dim f = OpenMembers()
             TypeMember(f, "7301", "ZACHARIAS BENEDICT")
             SaveMember(f, "Yes")
@@ -271,7 +271,7 @@ Namespace Tests
             Assert.AreEqual("No Record Found", Dialogs.Said())
         End Sub
 
-        <Test> Public Sub J86_F3InTheNameMarksChildRowsOfDeletedMembers()
+        <Test> Public Sub F3InTheNameMarksChildRowsOfDeletedMembers()
             TestProgram.Exec("insert into Customer(CusCode,CusName,de) values (7,'GONE','Y')", MainCon)
             TestProgram.Exec("insert into Customer(CusCode,CusName,de) values (8,'HERE','N')", MainCon)
             TestProgram.Exec("insert into CustomerT(CusCode,CusNameT,de) values (7,N'x','N')", MainCon)
@@ -287,7 +287,7 @@ Namespace Tests
 #End Region
 
 #Region " FrmTamil1"
-        <Test> Public Sub J87_F2OpensTheTamilDialogAndReturnsTheText()
+        <Test> Public Sub F2OpensTheTamilDialogAndReturnsTheText()
             Dim f = OpenMembers()
             f.TxtNameT.Text = "ஜா"
             Dim shown As String = Nothing
@@ -334,7 +334,7 @@ Namespace Tests
             Return Enumerable.Range(1, a.MsfReport.Rows.Count - 1).Select(Function(r) CStr(a.MsfReport.Item(r, col) & "")).ToArray()
         End Function
 
-        <Test> Public Sub J15_AddsAndEditsAnAreaWithItsTamilName()
+        <Test> Public Sub AddsAndEditsAnAreaWithItsTamilName()
             Dim a = OpenAreas()
             Dialogs.Handler = Function(d)
                                   If Not TypeOf d Is FrmTamil1 Then Return False
@@ -370,7 +370,7 @@ Namespace Tests
             Assert.AreEqual("N", r("Active"))
         End Sub
 
-        <Test> Public Sub J15_RefusesEmptyAndDuplicateAreas()
+        <Test> Public Sub RefusesEmptyAndDuplicateAreas()
             Dim a = OpenAreas()
             a.TxtPCounterName.Text = ""
             Press(a.TxtPCounterName, Keys.Enter)
@@ -382,14 +382,14 @@ Namespace Tests
             Assert.AreEqual(1, Val(TestProgram.Scalar("select count(*) from AreaMaster", MainCon)))
         End Sub
 
-        <Test> Public Sub J16_ListsTheAreasInAreaOrder()
+        <Test> Public Sub ListsTheAreasInAreaOrder()
             TestProgram.Exec("insert into AreaMaster(AreaCode,AreaName,AreaOrder,Active) values ('E1','EAST STREET',0,'Y')", MainCon)
             Dim a = OpenAreas()
             Assert.AreEqual({"EAST STREET", "NORTH STREET"}, Grid(a, 2))
             Assert.AreEqual({"1", "2"}, Grid(a, 1))
         End Sub
 
-        <Test> Public Sub J17_RenumbersTheAreaOrderBehindAPassword()
+        <Test> Public Sub RenumbersTheAreaOrderBehindAPassword()
             TestProgram.Exec("insert into AreaMaster(AreaCode,AreaName,AreaOrder,Active) values ('E1','EAST STREET',5,'Y')", MainCon)
             TestProgram.Exec("insert into AreaMaster(AreaCode,AreaName,AreaOrder,Active) values ('W1','WEST STREET',9,'Y')", MainCon)
             Dim a = OpenAreas()
@@ -403,7 +403,7 @@ Namespace Tests
             Assert.AreEqual(3, Val(TestProgram.Scalar("select AreaOrder from AreaMaster where AreaCode='W1'", MainCon)))
         End Sub
 
-        <Test> Public Sub J18_PrintsAndExportsTheList()
+        <Test> Public Sub PrintsAndExportsTheList()
             TestProgram.Exec("insert into AreaMaster(AreaCode,AreaName,AreaOrder,Active) values ('E1','EAST STREET',2,'Y')", MainCon)
             Dim a = OpenAreas()
             ' Once the preview is drawn, its print button sends the pages to the printer.

@@ -1,4 +1,4 @@
-' Member list, member list edit and the address reports (issue 6: FrmMemberList, FrmMemberListEdit,
+' Member list, member list edit and the address reports (FrmMemberList, FrmMemberListEdit,
 ' reportform), through the forms as MainForm's menus open them, with members of the tests' own.
 Imports System.Net
 Imports System.Net.Sockets

@@ -1,4 +1,4 @@
-' Receipts, festivals, burials and tombs (issue 10): FrmReceiptsS, FrmCoverReceipts,
+' Receipts, festivals, burials and tombs: FrmReceiptsS, FrmCoverReceipts,
 ' FrmRecTypeMaster, FrmFestivalMasterChurch, FrmBurialEntry, FrmTombMaster, FrmScheduleReport,
 ' each opened as MainForm's menu opens it and worked through the keys and clicks a user gives.
 Imports System.Reflection
@@ -49,7 +49,7 @@ Namespace Tests
 
 #End Region
 
-#Region " FrmReceiptsS (J69-J71) "
+#Region " FrmReceiptsS "
         ''' <summary>A receipt entered as the user enters it: type, member no, amount, mode, remarks
         ''' and Enter, which saves; the answers go to the save's prompts.</summary>
         Private Shared Sub Receipt(f As FrmReceiptsS, type As String, member As String, amount As String, ParamArray answers As String())
@@ -62,7 +62,7 @@ Namespace Tests
             Enter(f.TxtRemarks, "OFFERING " & member)
         End Sub
 
-        <Test> Public Sub J69_AReceiptIsSavedNumberedQueuedAndPrintedWithTheAmountInWords()
+        <Test> Public Sub AReceiptIsSavedNumberedQueuedAndPrintedWithTheAmountInWords()
             Main.MnuReceipts.PerformClick()
             Dim f = My.MyProject.Forms.FrmReceiptsS
             Dim since = Now
@@ -103,7 +103,7 @@ Namespace Tests
             Assert.AreEqual(0, Count("select count(*) from SMSTable where CUSCODE=102", MainCon))
         End Sub
 
-        <Test> Public Sub J69_ChecksBeforeSavingAndTheSaveLock()
+        <Test> Public Sub ChecksBeforeSavingAndTheSaveLock()
             Main.MnuReceipts.PerformClick()
             Dim f = My.MyProject.Forms.FrmReceiptsS
             f.CmdAdd.PerformClick()
@@ -150,12 +150,12 @@ Namespace Tests
             Assert.AreEqual(0, Count("select count(*) from MemberTrans where CusCode=101", TranCon))
         End Sub
 
-        <Test> Public Sub J70_J71_ReceiptsAreListedEditedDeletedReprintedAndExported()
+        <Test> Public Sub ReceiptsAreListedEditedDeletedReprintedAndExported()
             Main.MnuReceipts.PerformClick()
             Dim f = My.MyProject.Forms.FrmReceiptsS
             Receipt(f, "CHURCH FUND", "M101", "500", "Yes", "OK", "No")
             Receipt(f, "CHURCH FUND", "M102", "300", "Yes", "OK", "No")
-            ' J70: the list of the day, then one member's receipts.
+            ' The list of the day, then one member's receipts.
             f.DtpView.Value = Today : f.DtpViewTo.Value = Today
             f.CmdView.PerformClick()
             Dim g = f.MsfView
@@ -169,7 +169,7 @@ Namespace Tests
             Enter(f.CmbParty1, "JOHN PETER`101")
             Assert.AreEqual(-1, RowOf(g, "Name", "MARY JOSEPH"))
             Assert.AreEqual(500, Val(g.Item(RowOf(g, "Name", "JOHN PETER"), "Amount")))
-            ' J71 E: the receipt comes back for edit and is saved under its own number.
+            ' E: the receipt comes back for edit and is saved under its own number.
             g.Row = RowOf(g, "Name", "JOHN PETER")
             Press(g, Keys.E)
             Assert.AreEqual("500.00", f.TxtAmount.Text)
@@ -213,7 +213,7 @@ Namespace Tests
         End Sub
 #End Region
 
-#Region " FrmCoverReceipts (J23-J25) "
+#Region " FrmCoverReceipts "
         Private Shared Sub Cover(f As FrmCoverReceipts, member As String, amount As String, ParamArray answers As String())
             f.CmdAdd.PerformClick()
             Enter(f.CboFestival, "CHRISTMAS COVER")
@@ -224,7 +224,7 @@ Namespace Tests
             Enter(f.TxtRemarks, "COVER " & member)
         End Sub
 
-        <Test> Public Sub J23_ACoverReceiptIsSavedAndNumberedPerFestival()
+        <Test> Public Sub ACoverReceiptIsSavedAndNumberedPerFestival()
             Main.MnuFestivalReceipt.PerformClick()
             Dim f = My.MyProject.Forms.FrmCoverReceipts
             Assert.IsTrue(f.CboFestival.Items.Contains("CHRISTMAS COVER"), "the cover types of COVERRECEIPTCODES")
@@ -255,7 +255,7 @@ Namespace Tests
             Assert.AreEqual(0, Count("select count(*) from BillControl where BillType='GENERAL RECEIPTS' and BillNo is not null", TranCon))
         End Sub
 
-        <Test> Public Sub J24_J25_CoverReceiptsAreListedReprintedEditedDeletedAndExported()
+        <Test> Public Sub CoverReceiptsAreListedReprintedEditedDeletedAndExported()
             Main.MnuFestivalReceipt.PerformClick()
             Dim f = My.MyProject.Forms.FrmCoverReceipts
             Cover(f, "M101", "200", "Yes", "OK")
@@ -297,8 +297,8 @@ Namespace Tests
         End Sub
 #End Region
 
-#Region " FrmRecTypeMaster (J67-J68), FrmFestivalMasterChurch (J26-J27) "
-        <Test> Public Sub J67_J68_ReceiptTypesAreAddedCheckedListedAndEdited()
+#Region " FrmRecTypeMaster, FrmFestivalMasterChurch "
+        <Test> Public Sub ReceiptTypesAreAddedCheckedListedAndEdited()
             Main.MnuReceiptMasters.PerformClick()
             Dim f = My.MyProject.Forms.FrmRecTypeMaster
             Assert.AreEqual("MAIN BRANCH`1", f.CboBranch.Text)
@@ -318,7 +318,7 @@ Namespace Tests
             StringAssert.EndsWith("Saved" & vbLf & "Do You Want Save Record" & vbLf & "Saved", Dialogs.Said())
             Assert.AreEqual("BUILDING FUND", TestProgram.Scalar("select RecTypeName from RecTypeMaster where RecTypeCode=2 and AccountCode=2 and Branch=1 and Active='Y'", MainCon))
             Assert.AreEqual("MISSION FUND", TestProgram.Scalar("select RecTypeName from RecTypeMaster where RecTypeCode=3", MainCon))
-            ' J68: listed after the save; E loads a row, which is saved as an edit.
+            ' Listed after the save; E loads a row, which is saved as an edit.
             Dim g = f.Msf
             Dim r = RowOf(g, "TypeName", "MISSION FUND")
             Assert.AreNotEqual(-1, r)
@@ -338,7 +338,7 @@ Namespace Tests
             Assert.IsTrue(File.Exists(Dialogs.LastFile))
         End Sub
 
-        <Test> Public Sub J26_J27_FestivalsAreAddedCheckedListedAndEdited()
+        <Test> Public Sub FestivalsAreAddedCheckedListedAndEdited()
             Main.MnuFestivalMasters.PerformClick()
             Dim f = My.MyProject.Forms.FrmFestivalMasterChurch
             For Each t In {"Easter", "Harvest"}
@@ -358,7 +358,7 @@ Namespace Tests
             f.CmbParty.Text = "CASH"
             f.CmdSave.PerformClick()
             Assert.AreEqual("This Festival Name Already Exist" & vbLf & "Account Name Invalid", Dialogs.Said())
-            ' J27: the list of the festivals of a period, then E and an edit.
+            ' The list of the festivals of a period, then E and an edit.
             f.CmdView.PerformClick()
             f.DtpFrDateV.Value = Today.AddDays(-1) : f.DtpToDateV.Value = Today
             f.RadioAll.Checked = True
@@ -378,7 +378,7 @@ Namespace Tests
         End Sub
 #End Region
 
-#Region " FrmTombMaster (J88-J89) "
+#Region " FrmTombMaster "
         ''' <summary>A tomb entered as the user enters it: cemetery, tomb no, active, then Enter in
         ''' the empty code box, which saves under code 1 or, when 1 is taken, offers the next free
         ''' code (Yes) for a second Enter to save.</summary>
@@ -395,7 +395,7 @@ Namespace Tests
             End If
         End Sub
 
-        <Test> Public Sub J88_J89_TombsAreAddedNumberedCheckedListedAndEdited()
+        <Test> Public Sub TombsAreAddedNumberedCheckedListedAndEdited()
             Main.MnuTombMaster_Click(Nothing, EventArgs.Empty)
             Dim f = My.MyProject.Forms.FrmTombMaster
             Tomb(f, "ANGLICAN CEMETERY", "A1")
@@ -412,7 +412,7 @@ Namespace Tests
             f.CboCemetery.Text = ""
             Press(f.CboCemetery, Keys.Enter)
             Assert.AreEqual("This Tomb No Already Exist in ANGLICAN CEMETERY" & vbLf & "Invalid Cemetery Name", Dialogs.Said())
-            ' J89: the list; Enter on a row loads it for edit.
+            ' The list; Enter on a row loads it for edit.
             f.CmdView.PerformClick()
             Dim g = f.MsfReport
             Assert.AreEqual(4, g.Rows.Count)
@@ -434,7 +434,7 @@ Namespace Tests
         End Sub
 #End Region
 
-#Region " FrmBurialEntry (J19-J22) "
+#Region " FrmBurialEntry "
         Private Shared Function Burials() As FrmBurialEntry
             TestProgram.Exec("insert into TombMaster(TombCode,TombNo,CemeteryName,Active) values (1,'A1','ANGLICAN CEMETERY','Y'),(2,'A2','ANGLICAN CEMETERY','Y')", MainCon)
             Dim photos = Path.Combine(Path.GetTempPath(), "rcpt-photos-" & Guid.NewGuid().ToString("N"))
@@ -465,9 +465,9 @@ Namespace Tests
             Enter(f.TxtRemarks, "BURIED " & tomb)
         End Sub
 
-        <Test> Public Sub J19_J20_ABurialWithItsCameraPhotoTakesTheTomb()
+        <Test> Public Sub ABurialWithItsCameraPhotoTakesTheTomb()
             Dim f = Burials()
-            ' J20: the camera's shot becomes the photo.
+            ' The camera's shot becomes the photo.
             f.CmdAdd.PerformClick()
             f.cmdCamara.PerformClick()
             f.cmdSnap.PerformClick()
@@ -512,7 +512,7 @@ Namespace Tests
             Assert.IsTrue(File.Exists(Path.Combine(f.TxtPictPath.Text, "101.jpg")))
         End Sub
 
-        <Test> Public Sub J19_TheTombMustExistAndBeFree()
+        <Test> Public Sub TheTombMustExistAndBeFree()
             Dim f = Burials()
             Burial(f, "M101", "1", "A1", "Yes", "OK")
             Dialogs.Seen.Clear()
@@ -536,11 +536,11 @@ Namespace Tests
             Assert.AreEqual("SAMUEL DAVID", TestProgram.Scalar("select AdjtCusName from TombMaster where TombNo='A2' and Adjt='Y' and AdjtCusCode=201", MainCon))
         End Sub
 
-        <Test> Public Sub J21_J22_TheRegisterIsListedFilteredEditedDeletedAndExported()
+        <Test> Public Sub TheRegisterIsListedFilteredEditedDeletedAndExported()
             Dim f = Burials()
             Burial(f, "M101", "1", "A1", "Yes", "OK")
             Burial(f, "M102", "2", "A2", "Yes", "OK")
-            ' J21: the died dates of the period, then one tomb.
+            ' The died dates of the period, then one tomb.
             f.DtpView.Value = Today.AddDays(-7) : f.DtpViewTo.Value = Today
             Press(f.DtpViewTo, Keys.Enter)
             Dim g = f.MsfView
@@ -556,7 +556,7 @@ Namespace Tests
             f.CboFilter.Text = ""
             f.DtpView.Value = Today.AddDays(-7)
             Press(f.DtpViewTo, Keys.Enter)
-            ' J22 E: the entry comes back and is saved again under its number.
+            ' E: the entry comes back and is saved again under its number.
             g.Row = RowOf(g, "Name", "JOHN PETER")
             Press(g, Keys.E)
             Assert.AreEqual("A1", f.TxtTombNo.Text)
@@ -590,8 +590,8 @@ Namespace Tests
         End Sub
 #End Region
 
-#Region " FrmScheduleReport (J72) "
-        <Test> Public Sub J72_TheScheduleRegisterListsTheScheduledSalesOfThePeriod()
+#Region " FrmScheduleReport "
+        <Test> Public Sub TheScheduleRegisterListsTheScheduledSalesOfThePeriod()
             TestProgram.Exec("insert into TagType(TagTypeCode,Type) values (1,'ACME PHARMA')", MainCon)
             TestProgram.Exec("insert into SubProduct(SubCode,SubProName,Schedule,Pieces,TagType,Active) values (1,'AMOXYCILLIN 250',  'H',10,1,'Y'),(2,'PARACETAMOL 500','',10,1,'Y'),(3,'CODEINE 30','X',10,1,'Y')", MainCon)
             TestProgram.Exec("insert into Customer(CusCode,CusName,de) values (301,'DR. GRACE','N')", MainCon)

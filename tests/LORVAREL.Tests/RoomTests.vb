@@ -1,4 +1,4 @@
-' Rooms and rent (issue 9): the street/area/city lists, the room master, tenants, rent and advance
+' Rooms and rent: the street/area/city lists, the room master, tenants, rent and advance
 ' receipts, the room transfer and the advance refund, each opened from its MainForm menu.
 Imports System.Reflection
 
@@ -199,7 +199,7 @@ Namespace Tests
             AddLookup("BANKNAME", "Cash Box")
             Assert.AreEqual("Do You Want Save|Saved|This STREET Name Aleady Exist|Do You Want Save|Saved", Said().Replace(vbLf, "|"))
             Assert.AreEqual("CHURCH STREET", TestProgram.Scalar("select Street from Maste where Street is not null", MainCon))
-            ' J45: the list of one kind.
+            ' The list of one kind.
             f.CboSelect.Text = "BANKNAME"
             f.CmdView.PerformClick()
             Assert.AreEqual(2, f.Msf.Rows.Count)
@@ -219,7 +219,7 @@ Namespace Tests
             Assert.AreEqual("Do You Want Save|Saved|Do You Want Save|This Address Already Exist|Do You Want Save|Saved", Said().Replace(vbLf, "|"))
             Assert.AreEqual("1 12|2 14", String.Join("|", TestProgram.Rows("select RefNo,DoorNo from Addre order by RefNo", MainCon).Rows.Cast(Of DataRow).Select(Function(r) Val(r(0)) & " " & r(1))))
 
-            ' J43: room 12 let, so only 14 is free.
+            ' Room 12 let, so only 14 is free.
             TestProgram.Exec("insert into Party(BRefNo,CusCode,DoorNo,PartyName,Phone,JDate,Deli) values (1,101,'12','JOHN PAUL','9876543210',@d,'N')", MainCon, Today)
             f.RadioVacant.Checked = True
             f.CmdView.PerformClick()
@@ -229,7 +229,7 @@ Namespace Tests
             f.CmdView.PerformClick()
             Assert.AreEqual("12 JOHN PAUL", Trim(f.Msf.Item(1, "DoorNo") & "") & " " & f.Msf.Item(1, "PartyName"))
 
-            ' J42 edit: Enter on the grid row loads it; Enter on ACTIVE saves the change.
+            ' Edit: Enter on the grid row loads it; Enter on ACTIVE saves the change.
             f.RadioAll.Checked = True
             f.CmdView.PerformClick()
             f.Msf.Row = RowOf(f.Msf, "DoorNo", "14")
@@ -274,7 +274,7 @@ Namespace Tests
             p.CmdAdd.PerformClick()
             Assert.AreEqual(0, p.DataSearch.Rows.Count - 1, "no vacant room is offered")
 
-            ' J48 and the edit: E on the tenancy, a new ID proof, Enter saves it.
+            ' The edit: E on the tenancy, a new ID proof, Enter saves it.
             p.RadioVacant.Checked = True
             p.CmdView.PerformClick()
             Assert.AreEqual("JOHN PAUL", p.Msf.Item(1, "PartyName"))
@@ -338,7 +338,7 @@ Namespace Tests
             Dim dues = TestProgram.Rows("select Due from Trans where AcName='RENT' order by RecIssNo", MainCon)
             Assert.AreEqual(CDate(dues.Rows(0)(0)).AddMonths(1), CDate(dues.Rows(1)(0)))
 
-            ' J50: listed and printed again (D), refused to an operator without SK20 or a short
+            ' Listed and printed again (D), refused to an operator without SK20 or a short
             ' reason, then deleted.
             f.CmdView.PerformClick()
             Assert.AreEqual(3, f.Msf.Rows.Count)
@@ -417,7 +417,7 @@ Namespace Tests
             Press(t.TxtRemarks, Keys.Enter)
             StringAssert.Contains("Refund No : 1", Said())
             Assert.AreEqual("3 101 N", String.Join(" ", TestProgram.Rows("select BRefNo,CusCode,Deli from Party where isnull(Deli,'')<>'Y'", MainCon).Rows(0).ItemArray.Select(Function(v) If(TypeOf v Is Decimal, CStr(Val(v)), v))))
-            ' J55: the transfer listed and printed again.
+            ' The transfer listed and printed again.
             t.CmdView.PerformClick()
             Assert.AreEqual("12", Trim(t.Msf.Item(1, "DoorNo") & ""))
             t.Msf.Row = 1
@@ -426,7 +426,7 @@ Namespace Tests
             StringAssert.Contains("Rs. 5,000/-", Printed(since, "ADVANCE REFUND to Room No : 12"))
             Assert.AreEqual("(Print)", Said(), "the printer is chosen first")
 
-            ' J53: the refund of room 16 takes the next refund number of the branch.
+            ' The refund of room 16 takes the next refund number of the branch.
             Refund("16")
             Assert.AreEqual("Do You Want Save Final Amount = 5000|Refund No : 1|Do You Want Print", Said().Replace(vbLf, "|"))
             Assert.AreEqual(0, Count("select count(*) from Party where isnull(Deli,'')<>'Y'", MainCon), "room 16 is vacant again")

@@ -1,7 +1,6 @@
-' Subscriptions and collections (issue 7): the monthly subscription entry (J76-J78), its audit
-' (J75), the status report (J79-J80), the fund receipt/issue ledger (J73-J74) and the member
-' collection report (J56-J57), each opened as MainForm's menu opens it and worked through the keys
-' and clicks a user gives.
+' Subscriptions and collections: the monthly subscription entry, its audit, the status report,
+' the fund receipt/issue ledger and the member collection report, each opened as MainForm's menu
+' opens it and worked through the keys and clicks a user gives.
 Imports System.Reflection
 
 Namespace Tests
@@ -103,7 +102,7 @@ Namespace Tests
             StringAssert.Contains(name, File.ReadAllText(Dialogs.LastFile))
         End Sub
 
-        ' ---- J76-J78 subscription entry ----
+        ' ---- Subscription entry ----
 
         <Test> Public Sub EntryCollectsMonthsOfAMemberIntoOneReceipt()
             Dim f = Open("1")
@@ -212,7 +211,7 @@ Namespace Tests
             Assert.AreEqual(5, f.Msf.Row, "the cursor waits on June")
         End Sub
 
-        ' ---- J75 subscription audit ----
+        ' ---- Subscription audit ----
 
         <Test> Public Sub AuditMarksTheSelectedReceiptsAudited()
             Pay("1", {3})
@@ -244,7 +243,7 @@ Namespace Tests
             Assert.IsTrue(My.MyProject.Forms.FrmSubscriptionAudit.Visible, "the menu opens it again")
         End Sub
 
-        ' ---- J79-J80 subscription status report ----
+        ' ---- Subscription status report ----
 
         Private Shared Function Status() As FrmSubscriptionStatusReport
             Main.MnuSubscriptionStatusReport_Click(Nothing, EventArgs.Empty)
@@ -307,7 +306,7 @@ Namespace Tests
             PrintsAndExports(s.Msf, "SUBSCRIPTION PENDING REPORT AS ON", "MARY GRACE")
         End Sub
 
-        ' ---- J73-J74 subscription receipt/issue ledger ----
+        ' ---- Subscription receipt/issue ledger ----
 
         Private Shared Function Ledger() As FrmSubCriptionRecIss
             Main.MnuSubScriptionReceiptIssueReport_Click(Nothing, EventArgs.Empty)
@@ -350,7 +349,7 @@ Namespace Tests
             PrintsAndExports(l.Msf, "SAMPLE PARISH", "JOHN DAVID")
         End Sub
 
-        ' ---- J56-J57 member collection report ----
+        ' ---- Member collection report ----
 
         Private Shared Function Collections() As FrmMemberCollectionReport
             Main.MnuMemberCollectionReport_Click(Nothing, EventArgs.Empty)
