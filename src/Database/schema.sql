@@ -334,7 +334,7 @@ GO
 
 -- One row per gift voucher: its issue to staff (I...), to a member (CI...), receipt back
 -- (Adjt...) and audit (Audit...). Adjtdate is a second receipt-date column that two WHERE
--- clauses name (FrmGiftVoucherAudit.4.vb, FrmGiftVoucherReceiptS.4.vb).
+-- clauses name (FrmGiftVoucherAudit.AuditSave.vb, FrmGiftVoucherReceiptS.ReceiptSave.vb).
 CREATE TABLE GiftVoucher (
     Rno int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     CouponCode numeric(20,5),
@@ -611,7 +611,7 @@ CREATE TABLE Maste (
 )
 GO
 
--- Retail tables of the maintenance menus (MainForm.5.vb) and the schedule report.
+-- Retail tables of the maintenance menus (MainForm.ClearMenu.vb) and the schedule report.
 CREATE TABLE OfferRateMaster (
     SubCode numeric(20,5),
     Branch int,
@@ -1054,7 +1054,7 @@ CREATE TABLE OpeningBal (
 GO
 
 -- Retail tables: Sales for the schedule report (FrmScheduleReport.vb), InventoryTrans, Taged and
--- NonTaged for the maintenance menus (MainForm.5.vb).
+-- NonTaged for the maintenance menus (MainForm.ClearMenu.vb).
 CREATE TABLE Sales (
     RDate datetime,
     RecIssNo numeric(20,5),
@@ -1099,8 +1099,8 @@ CREATE TABLE NonTaged (
 )
 GO
 
--- Outstanding: the member ledger the outstanding report (MainForm.13.vb FillOutStandings) and
--- the settlement receipt prints (FrmCoverReceipts.6/7/8.vb and their copies) read. It is built
+-- Outstanding: the member ledger the outstanding report (MainForm.OutstandingReport.vb FillOutStandings) and
+-- the settlement receipt prints (FrmCoverReceipts.Print2/Print3/SalesPrint13.vb and their copies) read. It is built
 -- from MemberTrans, the table in which the program writes each receipt against a member
 -- (CusCode = the member, RecIss, BillNo, BillDate, InvoiceNo, Amount, Flag, Remarks). Bills
 -- (RecIss 'I' rows) would come from the same table; no code of this program writes one.
@@ -1116,10 +1116,10 @@ GO
 USE $(TRANDB)
 GO
 
--- Audit save of the gift voucher audit form (FrmGiftVoucherAudit.5.vb, through
+-- Audit save of the gift voucher audit form (FrmGiftVoucherAudit.SaveButton.vb, through
 -- BaseProduct.QueryBasedFill with one empty parameter). It audits every voucher received back
 -- and not yet audited (the form's "without audit" list: not deleted, AdjtDated set, AuditDate
--- empty) as one audit, as SAVE in FrmGiftVoucherAudit.4.vb does for a range: the next RefNo of
+-- empty) as one audit, as SAVE in FrmGiftVoucherAudit.AuditSave.vb does for a range: the next RefNo of
 -- BControl and the next 'VOUCHER AUDIT' number of BillControl, one VoucherTransAudit row (VAUD)
 -- per voucher, and the audit columns of the voucher stamped with the same numbers. With no
 -- voucher waiting it takes no number.

@@ -1,5 +1,5 @@
 ' Test helper: puts the program where its start-up leaves it once the licence check has passed
-' (MainForm.3.vb): a company code, this workstation's node id, the financial year, the company's
+' (MainForm.LoadAndDatabaseList.vb): a company code, this workstation's node id, the financial year, the company's
 ' databases made fresh from src/Database/schema.sql through the SQL Server stand-in, the set-up a
 ' church enters itself (a branch, a cash counter, an operator with every right), consett's
 ' connections and a logged-in operator. MainForm is created but never shown (its Load is the
