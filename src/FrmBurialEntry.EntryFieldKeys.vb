@@ -142,7 +142,7 @@ Partial Public Class FrmBurialEntry
     End Sub
 
     Private Sub TxtCellNo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtCellNo.KeyDown
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             TxtSurName.Focus()
         End If
     End Sub
@@ -160,7 +160,7 @@ Partial Public Class FrmBurialEntry
             ' The caret is moved to the end so typing in the search text carries on after the
             ' existing text.
             TxtSearch.SelectionStart = Len(TxtSearch.Text)
-        ElseIf e.KeyCode = 13 Then
+        ElseIf e.KeyCode = Keys.Enter Then
             ' Enter on a grid with no current row does nothing.
             If DataSearch.CurrentRow Is Nothing OrElse Val(DataSearch.CurrentRow.Index) < 0 Then Exit Sub
             CmbParty.Text = Trim(DataSearch("Name", DataSearch.CurrentRow.Index).Value & "") & "`" & Val(Trim(DataSearch("Code", DataSearch.CurrentRow.Index).Value & ""))

@@ -8,11 +8,11 @@ Partial Public Class FrmBurialEntry
         Dim myCapture As New SKWEBCAMARA.SKWEBCAM 'Reference
         If hCap = 0 Then Exit Sub
         ''take picture
-        SendMessage(hCap, 1074, 0, 0)
+        SendMessage(hCap, WM_CAP_SET_PREVIEW, 0, 0)
         ' The capture is saved under this node's id, and that same file is then shown in the
         ' picture box.
         myCapture.SKWeb(hCap, WM_CAP_FILE_SAVEDIBA, 0, SKCurDir + "\" + Node_Id + ".jpg")
-        SendMessage(hCap, 1074, -1, 0)
+        SendMessage(hCap, WM_CAP_SET_PREVIEW, -1, 0)
         PhotoPicture.Load(SKCurDir + "/" + Node_Id + ".jpg")
         cmdCloseCamara_Click(cmdCloseCamara, e)
         CboBuriedBy.Focus()

@@ -236,7 +236,7 @@ Partial Public Class FrmCoverReceipts
     End Sub
 
     Private Sub TxtAmount_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtAmount.KeyDown
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             ' Val turns blank or non-numeric text into 0, so empty, zero and negative amounts are
             ' all rejected here.
             If Val(TxtAmount.Text) <= 0 Then

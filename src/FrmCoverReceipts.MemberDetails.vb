@@ -157,7 +157,7 @@ Partial Public Class FrmCoverReceipts
     Private Sub CmbParty_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CmbParty.KeyDown
         Dim sqlNew As SqlDataReader = Nothing
         Dim strData As String = ""
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             If Trim(CmbParty.Text) = "" Then Exit Sub
             ' Val returning 0 covers text with no number, a non-numeric code and a code of 0
             ' alike.
@@ -203,7 +203,7 @@ Partial Public Class FrmCoverReceipts
     End Sub
     Private Sub CboCashCounter_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboCashCounter.KeyDown
         Dim StrData = ""
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             If CboBranch.Text <> "" Then
                 ' For these company codes, focus always stops on the branch field for manual
                 ' entry. For any other code, a filled branch forwards this Enter to the branch
@@ -304,7 +304,7 @@ Partial Public Class FrmCoverReceipts
         BackColorSk(sender, 1)
     End Sub
     Private Sub TxtTDS_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtTDS.KeyDown
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             TxtDiscount.Focus()
         End If
     End Sub

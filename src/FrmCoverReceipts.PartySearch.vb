@@ -8,12 +8,12 @@ Partial Public Class FrmCoverReceipts
     Inherits System.Windows.Forms.Form
 
     Private Sub CboOthers_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboOthers.KeyDown
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             ' Items hold "name`code". A nonzero other amount needs a nonzero code after the
             ' backtick. With no backtick, the whole text is read, which a name makes zero.
             If Val(Me.TxtOthers.Text) <> 0 And Val(Microsoft.VisualBasic.Trim(Microsoft.VisualBasic.Mid(CboOthers.Text, InStr(CboOthers.Text, "`") + 1))) = 0 Then MsgBox("Invlid Other A/C Name") : Exit Sub
             TxtTDS.Focus()
-        ElseIf e.KeyCode = 112 Then
+        ElseIf e.KeyCode = Keys.F1 Then
             With CboOthers
                 .Items.Clear()
                 ' F1 reloads account heads joined to customers in MAINDB, skipping rows deleted in
@@ -72,7 +72,7 @@ Partial Public Class FrmCoverReceipts
         With MsfSpecial
             If e.KeyCode = Keys.Escape Then
                 .Visible = False
-            ElseIf e.KeyCode = 80 And e.Modifiers = Keys.Control Then
+            ElseIf e.KeyCode = Keys.P And e.Modifiers = Keys.Control Then
                 Dim Addhead As String = ""
                 Dim Popps As Printing.PrintDocument = .PrintParameters.PrintDocument
                 With Popps.DefaultPageSettings
@@ -85,7 +85,7 @@ Partial Public Class FrmCoverReceipts
                 ' The heading carries the viewed date range.
                 Addhead = "COLLETORS ABSTRUCT REPORT " & Format(DtpView.Value, "dd/MMM/yyyy") & " - " & Format(DtpViewTo.Value, "dd/MMM/yyyy")
                 .PrintGrid("COLLETORS ABSTRUCT REPORT", PrintGridFlags.FitToPageWidth Or PrintGridFlags.ShowPreviewDialog Or PrintGridFlags.ShowPageSetupDialog Or PrintGridFlags.ShowPrintDialog, Addhead, " " & vbTab & "Page {0} of {1}")
-            ElseIf e.KeyCode = 115 Then
+            ElseIf e.KeyCode = Keys.F4 Then
                 Dim SaveFileDialog As New SaveFileDialog()
                 Dim SheetName As String = ""
                 SaveFileDialog.Filter = "(*.xls)|*.xls"
@@ -204,7 +204,7 @@ Partial Public Class FrmCoverReceipts
             CmbParty_Leave(CmbParty, e)
             Me.TxtCellNo.Text = ""
             Me.TxtCellNo.Focus()
-        ElseIf e.KeyCode = 13 Then
+        ElseIf e.KeyCode = Keys.Enter Then
             If Trim(TxtSearch.Text) = "" Then Exit Sub
             If Me.DataSearch.RowCount > 1 Then
                 ' Appending and trimming a space leaves the text as typed but raises TextChanged,

@@ -165,7 +165,7 @@ Partial Public Class FrmGiftVoucherIssueToCustomer
     End Sub
     Private Sub TxtAmount_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtAmount.KeyDown
         ' Enter moves on to the prefix box.
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
                TxtPrefix.Focus()
         End If
     End Sub
@@ -180,7 +180,7 @@ Partial Public Class FrmGiftVoucherIssueToCustomer
 
 
     Private Sub DtpTranDate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DtpTranDate.KeyDown
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             ' The entry date is checked against the main form's server date, not the local clock;
             ' an equal value passes. A refused date stops the Enter chain, so focus stays here.
             If DtpTranDate.Value > MainForm.DtpServerDate.Value Then MsgBox("Not Accept Future Date ") : Exit Sub

@@ -5,7 +5,7 @@ Partial Public Class FrmGiftVoucherIssueToCustomer
     Private Sub CmbParty1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CmbParty1.KeyDown
         Dim Rs As SqlDataReader, Temp As String
         Temp = "" : Rs = Nothing
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             With LstName
                 .Items.Clear()
                 .Clear()
@@ -87,34 +87,34 @@ Partial Public Class FrmGiftVoucherIssueToCustomer
     End Sub
 
     Private Sub DtpView_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DtpView.KeyDown
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             DtpViewTo.Focus()
         End If
     End Sub
     Private Sub DtpViewTo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DtpViewTo.KeyDown
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             CmdView_Click(CmdView, SKClick)
             CboNode.Focus()
         End If
     End Sub
     Private Sub CboNode_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboNode.KeyDown
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             CmdView_Click(CmdView, SKClick)
             cbouser.Focus()
         End If
     End Sub
     Private Sub cbouser_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cbouser.KeyDown
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             CmdView_Click(CmdView, SKClick)
             TxtSearchBillNo.Focus()
-        ElseIf e.KeyCode = 112 Then
+        ElseIf e.KeyCode = Keys.F1 Then
             cbouser = FillComboBox1(cbouser, "select OperName Name,Oper_Code code from Operator where isnull(active,'')<>'N' order by OperName", MainCon, "ALL", 1)
         End If
     End Sub
     Private Sub CboNode_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CboNode.SelectedIndexChanged
     End Sub
     Private Sub TxtSearchBillNo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtSearchBillNo.KeyDown
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             ' Copying the start number into the end field makes a single Enter search one bill
             ' number. The end field then gets focus so it can be widened.
             TxtSearchBillNoTo.Text = TxtSearchBillNo.Text
@@ -123,13 +123,13 @@ Partial Public Class FrmGiftVoucherIssueToCustomer
         End If
     End Sub
     Private Sub TxtSearchBillNoTo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtSearchBillNoTo.KeyDown
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             CmdView_Click(CmdView, SKClick)
             TxtFrAmt.Focus()
         End If
     End Sub
     Private Sub TxtFrAmt_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtFrAmt.KeyDown
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             ' The lower amount is copied into the upper bound in the same way, so one Enter
             ' matches an exact amount.
             TxtToAmt.Text = TxtFrAmt.Text
@@ -138,7 +138,7 @@ Partial Public Class FrmGiftVoucherIssueToCustomer
         End If
     End Sub
     Private Sub TxtToAmt_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtToAmt.KeyDown
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             CmdView_Click(CmdView, SKClick)
         End If
     End Sub

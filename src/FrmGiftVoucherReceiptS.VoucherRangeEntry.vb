@@ -4,7 +4,7 @@ Partial Public Class FrmGiftVoucherReceiptS
     Inherits System.Windows.Forms.Form
 
     Private Sub TxtPrefix_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtPrefix.KeyDown
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
 
             Dim GRe As SqlDataReader
             Dim CouponCode As Integer = 0
@@ -40,11 +40,11 @@ Partial Public Class FrmGiftVoucherReceiptS
     End Sub
 
     Private Sub TxtStartNo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtStartNo.KeyDown
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             ' Copying the start number lets a single voucher be entered by pressing Enter twice.
             TxtEndNo.Text = TxtStartNo.Text
             TxtEndNo.Focus()
-        ElseIf e.KeyCode = 27 Then
+        ElseIf e.KeyCode = Keys.Escape Then
             CmbParty.Focus()
         End If
     End Sub
@@ -58,7 +58,7 @@ Partial Public Class FrmGiftVoucherReceiptS
     End Sub
 
     Private Sub TxtEndNo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtEndNo.KeyDown
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             Dim GRe As SqlDataReader
             Dim CouponCode As Integer = 0
             GRe = SKDATA("Select * from giftcouponmaster where CouponName='" & Replace(Trim(CboVoucher.Text), "'", "''") & "' and isnull(de,'')<>'Y' ", conset.MainCon)
@@ -133,7 +133,7 @@ Partial Public Class FrmGiftVoucherReceiptS
     End Sub
 
     Private Sub TxtVoucherTotal_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtVoucherTotal.KeyDown
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             CboColl.Focus()
         End If
     End Sub

@@ -106,14 +106,14 @@ Partial Public Class FrmGiftVoucherReturnS
 
     Private Sub DtpViewTo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DtpViewTo.KeyDown
         ' Key code 13 is Enter.
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             Call CmdView_Click(CmdView, SKClick)
             CboNode.Focus()
         End If
     End Sub
 
     Private Sub CboNode_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboNode.KeyDown
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             Call CmdView_Click(CmdView, SKClick)
             cbouser.Focus()
         End If

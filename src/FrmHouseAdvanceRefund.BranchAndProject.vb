@@ -8,7 +8,7 @@ Partial Public Class FrmHouseAdvanceRefund
     ''' </summary>
     Private Sub CboCashCounter_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
         Dim Str As String
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             If CboBranch.Text <> "" Then
                 Dim BlFlag As Boolean
                 ' For these company codes, Enter stops at the branch so the user confirms it
@@ -48,7 +48,7 @@ Partial Public Class FrmHouseAdvanceRefund
             Else
                 MsgBox("Project Name Empty")
             End If
-        ElseIf e.KeyCode = 13 Then
+        ElseIf e.KeyCode = Keys.Enter Then
             CmbParty.Focus()
         End If
     End Sub
@@ -78,13 +78,13 @@ Partial Public Class FrmHouseAdvanceRefund
 
     Private Sub CboBranch_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
 
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             If cboProject.Text <> "" Then
                 cboProject_KeyDown(cboProject, e)
             Else
                 cboProject.Focus()
             End If
-        ElseIf e.KeyCode = 112 Then
+        ElseIf e.KeyCode = Keys.F1 Then
 
             ' F1 (key 112). For these codes the branch list comes from the MULTYBRANCHCODE
             ' parameter, or only the default branch when that parameter is blank.

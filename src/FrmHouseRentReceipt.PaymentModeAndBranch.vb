@@ -6,7 +6,7 @@ Partial Public Class FrmHouseRentReceipt
     End Sub
 
     Private Sub CboColl_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboColl.KeyDown
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             ' An empty mode shows the message and keeps focus here, so Enter never moves on
             ' without a mode.
             If Trim(CboColl.Text) = "" Then
@@ -29,7 +29,7 @@ Partial Public Class FrmHouseRentReceipt
         Else
             ' Escape clears only the three deduction boxes. Amount and cheque fields are left as
             ' they are.
-            If e.KeyCode = 27 Then
+            If e.KeyCode = Keys.Escape Then
                 TxtDiscount.Text = ""
                 TxtTDS.Text = ""
                 TxtOthers.Text = ""
@@ -42,7 +42,7 @@ Partial Public Class FrmHouseRentReceipt
     End Sub
 
     Private Sub TxtChqNo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtChqNo.KeyDown
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
 
             DtpChqdate.Focus()
         End If
@@ -72,7 +72,7 @@ Partial Public Class FrmHouseRentReceipt
             ' result back to the WithEvents field moves its Handles bindings to the returned
             ' combo.
             CboBank = conset.FillComboBox1(CboBank, "Select BankName Name,BankAcCode code from BankMaster where isnull(Active,'')<>'N' and isnull(BankAcCode,0)<>0 order by BankName", conset.MainCon, "", 1)
-        ElseIf e.KeyCode = 13 Then
+        ElseIf e.KeyCode = Keys.Enter Then
             TxtChqNo.Focus()
         End If
     End Sub
@@ -94,7 +94,7 @@ Partial Public Class FrmHouseRentReceipt
     End Sub
 
     Private Sub CboCashCounter_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             If CboBranch.Text <> "" Then
                 ' For these company codes Enter always stops on the branch field, even when it is
                 ' filled. Other companies pass the same Enter on, so a filled branch chains on to
@@ -139,7 +139,7 @@ Partial Public Class FrmHouseRentReceipt
     End Sub
 
     Private Sub CboBranch_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             If cboProject.Text <> "" Then
                 Call cboProject_KeyDown(cboProject, e)
             Else

@@ -10,13 +10,13 @@ Partial Public Class FrmHouseRoomTransfer
     ''' Enter moves from the from-date to the to-date, and then on to CmdView.
     ''' </summary>
     Private Sub DtpFrDate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DtpFrDate.KeyDown
-        If e.KeyCode = 13 Then DtpToDate.Focus()
+        If e.KeyCode = Keys.Enter Then DtpToDate.Focus()
     End Sub
 
     Private Sub DtpFrDate_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DtpFrDate.ValueChanged
     End Sub
     Private Sub DtpToDate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DtpToDate.KeyDown
-        If e.KeyCode = 13 Then CmdView.Focus()
+        If e.KeyCode = Keys.Enter Then CmdView.Focus()
     End Sub
     ''' <summary>
     ''' Prints one advance-refund receipt for the voucher named in SupSalPrint.txt. It shows the
@@ -329,7 +329,7 @@ SK:
     Private Sub CboColl_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboColl.KeyDown
         ' An empty mode shows a message and keeps focus here. Non-cash modes go on to bank
         ' selection.
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             If Trim(CboColl.Text) = "" Then
                 MsgBox("Invalid Selection")
                 Exit Sub
@@ -359,13 +359,13 @@ SK:
     End Sub
 
     Private Sub TxtChqNo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtChqNo.KeyDown
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             DtpChqdate.Focus()
         End If
     End Sub
 
     Private Sub DtpChqdate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DtpChqdate.KeyDown
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             TxtRemarks.Focus()
         End If
     End Sub
@@ -387,7 +387,7 @@ SK:
             ' F1 reloads the bank list. It shows only banks not marked inactive and with a
             ' non-zero BankAcCode, sorted by name.
             CboBank = FillComboBox1(CboBank, "Select BankName Name,BankAcCode code from BankMaster where isnull(Active,'')<>'N' and isnull(BankAcCode,0)<>0 order by BankName", MainCon, "", 1)
-        ElseIf e.KeyCode = 13 Then
+        ElseIf e.KeyCode = Keys.Enter Then
             TxtChqNo.Focus()
             Exit Sub
         End If

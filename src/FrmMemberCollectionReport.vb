@@ -795,11 +795,11 @@ ErrVendorAmount:
                 .PrintParameters.FooterFont = FontFrnt
                 .PrintParameters.HeaderFont = FontHd
 
-                Dim head As String = " " & Chr(9) & "HOLY TRINITY PARISH" & vbCrLf &
+                Dim head As String = " " & vbTab & "HOLY TRINITY PARISH" & vbCrLf &
                                 "Subcription Ledger - " & MonthName(Val(Format(DtpJoinFrom.Value, "MM"))) & " " & Format(DtpJoinFrom.Value, "yyyy")
                 Dim Foot As String = ""
                 ' PrintGrid fills {0} and {1} with the page number and the page count.
-                Foot = " " & Chr(9) & Foot & vbCrLf & "  Page {0} of {1}"
+                Foot = " " & vbTab & Foot & vbCrLf & "  Page {0} of {1}"
 
                 Msf.PrintGrid("MEMBERCOLLECTIONREPORT", PrintGridFlags.FitToPageWidth Or PrintGridFlags.ShowPageSetupDialog Or PrintGridFlags.ShowPrintDialog Or PrintGridFlags.ShowPreviewDialog, head, Foot)
 

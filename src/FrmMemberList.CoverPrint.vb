@@ -145,7 +145,7 @@ Partial Public Class FrmMemberList
 
                             E1 = Trim(MA!area & "")
                             If Not Trim(E1) = "" Then
-                                PrnCode = PrnCode + Chr(13) & Chr(10) & Trim(E1)
+                                PrnCode = PrnCode + vbCrLf & Trim(E1)
                             End If
 
                             E1 = Trim(MA!city & "")
@@ -153,7 +153,7 @@ Partial Public Class FrmMemberList
                                 If Not Trim(MA!PinCode & "") = "" Then
                                     E1 = E1 & "-" & Trim(MA!PinCode & "")
                                 End If
-                                PrnCode = PrnCode + Chr(13) & Chr(10) & Trim(E1)
+                                PrnCode = PrnCode + vbCrLf & Trim(E1)
 
                             End If
                             ' The barcode control is shown and refreshed before its Image is read,

@@ -7,11 +7,11 @@ Partial Public Class FrmReceiptsS
 
     Private Sub TxtChqNo_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles TxtChqNo.KeyDown
         ' Key code 13 is Enter, which moves focus from cheque number to date and then to remarks.
-        If e.KeyCode = 13 Then DtpChqdate.Focus()
+        If e.KeyCode = Keys.Enter Then DtpChqdate.Focus()
     End Sub
 
     Private Sub DtpChqdate_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles DtpChqdate.KeyDown
-        If e.KeyCode = 13 Then TxtRemarks.Focus()
+        If e.KeyCode = Keys.Enter Then TxtRemarks.Focus()
     End Sub
 
     Private Sub TxtRemarks_Enter(sender As Object, e As System.EventArgs) Handles TxtRemarks.Enter

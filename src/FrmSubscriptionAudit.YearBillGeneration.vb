@@ -195,7 +195,7 @@ Next10:
 ' so the transaction is committed.
 Errs:
             If Trim(Err.Description) <> "" Then
-                If MsgBox(Err.Description & "Are You Continue", MsgBoxStyle.YesNo) = 6 Then
+                If MsgBox(Err.Description & "Are You Continue", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                     Err.Description = ""
                     If I = 1 Then
                         TRANS.Rollback()

@@ -212,7 +212,7 @@ Partial Public Class FrmSubscriptionEntry
     End Sub
     Private Sub CboBranch_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboBranch.KeyDown
         ' 13 is the Enter key code.
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             If Not Trim(CboBranch.Text) = "" Then
                 Me.DtpTranDate.Focus()
             Else

@@ -144,7 +144,7 @@ Partial Public Class FrmSubscriptionStatusReport
     End Sub
 
     Private Sub CboCashCounter_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboCashCounter.KeyDown
-        If e.KeyCode <> 13 Then Exit Sub
+        If e.KeyCode <> Keys.Enter Then Exit Sub
         If Trim(CboCashCounter.Text) <> "" Then
 
             ' With several branches the user must choose. With exactly one it is selected and its
@@ -165,7 +165,7 @@ Partial Public Class FrmSubscriptionStatusReport
     End Sub
 
     Private Sub CboBranch_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboBranch.KeyDown
-        If e.KeyCode <> 13 Then Exit Sub
+        If e.KeyCode <> Keys.Enter Then Exit Sub
         If Trim(CboBranch.Text) = "" Then
             MsgBox("Please Fill BranchName")
             Me.CboBranch.Focus()
@@ -189,7 +189,7 @@ Partial Public Class FrmSubscriptionStatusReport
     End Sub
 
     Private Sub DtpTranDate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DtpTranDate.KeyDown
-        If e.KeyCode <> 13 Then Exit Sub
+        If e.KeyCode <> Keys.Enter Then Exit Sub
         Me.DtpToDate.Focus()
     End Sub
 

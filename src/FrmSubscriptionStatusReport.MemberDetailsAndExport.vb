@@ -5,7 +5,7 @@ Partial Public Class FrmSubscriptionStatusReport
     Private Sub TxtNo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtNo.KeyDown
         ' Only Enter (key code 13) runs the lookup. Every other key passes through to the text
         ' box.
-        If e.KeyCode <> 13 Then Exit Sub
+        If e.KeyCode <> Keys.Enter Then Exit Sub
         Dim RdPhoto As SqlDataReader
         Dim PictPath As String
         Dim Str As String
@@ -110,7 +110,7 @@ Partial Public Class FrmSubscriptionStatusReport
     Private Sub Msf_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Msf.KeyDown
         ' Ctrl+P prints the grid. The title carries the report date, and the grid fills in the
         ' page number and count in the footer.
-        If e.KeyCode = 80 AndAlso e.Modifiers = Keys.Control Then
+        If e.KeyCode = Keys.P AndAlso e.Modifiers = Keys.Control Then
             Dim TmpText As String
             TmpText = ""
             TmpText = "SUBSCRIPTION PENDING REPORT AS ON "
@@ -240,7 +240,7 @@ Partial Public Class FrmSubscriptionStatusReport
     Private Sub TxtPending_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtPending.KeyDown
         ' Enter moves on to the member number box, completing the chain from TxtPendingFrom to
         ' TxtPending to TxtNo.
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             TxtNo.Focus()
         End If
     End Sub
@@ -258,7 +258,7 @@ Partial Public Class FrmSubscriptionStatusReport
     End Sub
 
     Private Sub TxtPendingFrom_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtPendingFrom.KeyDown
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             TxtPending.Focus()
         End If
     End Sub

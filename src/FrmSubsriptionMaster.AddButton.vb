@@ -133,7 +133,7 @@ Partial Public Class FrmSubsriptionMaster
         ' &H10000 = 3.
         Dim Shift As Short = eventArgs.KeyData \ &H10000
         ' Key code 13 is Enter, which clears the occupation and moves focus to it.
-        If KeyCode = 13 Then
+        If KeyCode = Keys.Enter Then
             CboOccupation.Text = Nothing
             CboOccupation.Focus()
         End If

@@ -133,7 +133,7 @@ Partial Public Class FrmSubsriptionMaster
         End If
     End Sub
     Private Sub TxtChildName_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtChildName.KeyDown
-        If eventArgs.KeyCode = 13 Then
+        If eventArgs.KeyCode = Keys.Enter Then
             ' A child name is required before moving to the gender field.
             If Trim(TxtChildName.Text) <> "" Then
                 CboGenderD.Focus()
@@ -143,7 +143,7 @@ Partial Public Class FrmSubsriptionMaster
         End If
     End Sub
     Private Sub TxtEmail_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtEmail.KeyDown
-        If eventArgs.KeyCode = 13 Then
+        If eventArgs.KeyCode = Keys.Enter Then
             TxtAdharNo.Focus()
         End If
     End Sub

@@ -417,18 +417,18 @@ Partial Public Class FrmSubsriptionMaster
         ' Check if the webcam id connected or not
         If hCap <> 0 Then
             'Connect the camera window to the webcam
-            SendMessage(hCap, 1034, 0, 0)
+            SendMessage(hCap, WM_CAP_DRIVER_CONNECT, 0, 0)
             'Set the preview rate
-            SendMessage(hCap, 1076, 66, 0)
+            SendMessage(hCap, WM_CAP_SET_PREVIEWRATE, 66, 0)
             'Set preview to ON. This function is used to continually display whatever is seen by the attached video capture driver.
-            SendMessage(hCap, 1074, -1, 0)
+            SendMessage(hCap, WM_CAP_SET_PREVIEW, -1, 0)
         End If
 
     End Sub
     Private Sub cmdCloseCamara_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCloseCamara.Click
         Dim result As Integer
 
-        result = SendMessage(hCap, 1035, 0, 0)
+        result = SendMessage(hCap, WM_CAP_DRIVER_DISCONNECT, 0, 0)
         ' WM_CLOSE destroys the capture window, so the next open creates a fresh one.
         If hCap <> 0 Then
             SendMessage(hCap, 16, 0, 0)

@@ -525,7 +525,7 @@ ErrLab:
             ps = Nothing
             ' The footer's {0} and {1} are filled with the page number and page count.
             MsfReport.PrintGrid("TOMBMASTER", C1.Win.C1FlexGrid.PrintGridFlags.ExtendLastCol Or C1.Win.C1FlexGrid.PrintGridFlags.FitToPage Or C1.Win.C1FlexGrid.PrintGridFlags.ShowPageSetupDialog Or C1.Win.C1FlexGrid.PrintGridFlags.ShowPreviewDialog, JOBHDR, vbTab & vbTab & "Page {0} of {1}")
-        ElseIf e.KeyCode = 115 Then
+        ElseIf e.KeyCode = Keys.F4 Then
             Dim FILENAME As New SaveFileDialog
             Dim SkPath As String = ""
             FILENAME.Filter = "(*.xls)|*.xls"
