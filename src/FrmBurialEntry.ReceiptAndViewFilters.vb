@@ -1,4 +1,4 @@
-' Members that the pieces of FrmBurialEntry use and that no piece declared.
+' FrmBurialEntry's field colour patterns and the key handlers of its receipt fields and view filters.
 Partial Public Class FrmBurialEntry
     Inherits System.Windows.Forms.Form
 

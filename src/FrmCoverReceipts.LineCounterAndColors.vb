@@ -1,4 +1,4 @@
-' Members that the pieces of FrmCoverReceipts use and that no piece declared.
+' FrmCoverReceipts' bill line counter for SalesPrint13 and the colours passed to its BackColorSk.
 Partial Public Class FrmCoverReceipts
     Inherits System.Windows.Forms.Form
 

@@ -1,5 +1,5 @@
-' Members that the pieces of FrmGiftVoucherIssueS use and that no piece declared: the handlers of
-' the events its controls raise, written as the form's sister voucher screens have them.
+' Handlers of FrmGiftVoucherIssueS's controls, written as the form's sister voucher screens have
+' them: the bank, others and voucher boxes, the member search and the grids' print and export keys.
 Partial Public Class FrmGiftVoucherIssueS
     Inherits System.Windows.Forms.Form
 

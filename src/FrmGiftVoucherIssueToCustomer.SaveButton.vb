@@ -1,5 +1,5 @@
-' Members that the pieces of FrmGiftVoucherIssueToCustomer use and that no piece declared. The
-' SAVE button's handler of FrmGiftVoucherIssueToCustomer.MemberGridSave.vb belongs to another form of that name
+' The SAVE button of FrmGiftVoucherIssueToCustomer. The SAVE button's handler of
+' FrmGiftVoucherIssueToCustomer.MemberGridSave.vb belongs to another form of that name
 ' and stays out of the build (README.md); the button saves here as Enter in Remarks does.
 Partial Public Class FrmGiftVoucherIssueToCustomer
     Inherits System.Windows.Forms.Form

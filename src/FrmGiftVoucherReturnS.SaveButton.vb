@@ -1,5 +1,5 @@
-' Members that the pieces of FrmGiftVoucherReturnS use and that no piece declared. The SAVE
-' button's handler of FrmGiftVoucherReturnS.ReturnMasterSave.vb belongs to another form of that name and stays
+' FrmGiftVoucherReturnS' bill line counter for Print2 and its SAVE button. The SAVE button's
+' handler of FrmGiftVoucherReturnS.ReturnMasterSave.vb belongs to another form of that name and stays
 ' out of the build (README.md); the button saves here as Enter in Remarks does.
 Partial Public Class FrmGiftVoucherReturnS
     Inherits System.Windows.Forms.Form

@@ -1,4 +1,5 @@
-' Members that the pieces of FrmHouseAdvanceReceipt use and that no piece declared.
+' FrmHouseAdvanceReceipt's load, connection check, exit, licence timer and field colours, and the
+' key handlers of its address fields.
 Partial Public Class FrmHouseAdvanceReceipt
     Inherits System.Windows.Forms.Form
 

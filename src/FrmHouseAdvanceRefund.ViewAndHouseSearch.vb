@@ -1,4 +1,5 @@
-' Members that the pieces of FrmHouseAdvanceRefund use and that no piece declared.
+' FrmHouseAdvanceRefund's list of refunds with its print and export keys, the occupied-room grid
+' that loads a tenancy, and the key handlers of the party, phone, account and date fields.
 Partial Public Class FrmHouseAdvanceRefund
     Inherits System.Windows.Forms.Form
 
@@ -124,7 +125,7 @@ Partial Public Class FrmHouseAdvanceRefund
                     MsgBox("Invalid Selection")
                     Exit Sub
                 End If
-                StrRno = CLng(Val(.Item(.Row, "RefNo") & ""))
+                StrRno = Val(.Item(.Row, "RefNo") & "")
                 StrCusCode = Val(.Item(.Row, "CusCode") & "")
                 MobileNo = Trim(.Item(.Row, "Cell") & "")
                 TxtPhone.Text = MobileNo

@@ -1,4 +1,5 @@
-' Members that the pieces of FrmReceiptsS use and that no piece declared.
+' FrmReceiptsS' bill line counter and the key handlers of its branch, project and member boxes
+' and of its view filters.
 Partial Public Class FrmReceiptsS
     Inherits System.Windows.Forms.Form
 

@@ -1,4 +1,4 @@
-' Members that the pieces of FrmSubscriptionAudit use and that no piece declared.
+' FrmSubscriptionAudit's load, close and ADD button.
 Partial Public Class FrmSubscriptionAudit
     Inherits System.Windows.Forms.Form
 

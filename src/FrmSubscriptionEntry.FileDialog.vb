@@ -1,9 +1,9 @@
-' Members that the pieces of FrmSubscriptionEntry use and that no piece declared.
+' The open-file dialog field of FrmSubscriptionEntry.
 Partial Public Class FrmSubscriptionEntry
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Created and named by InitializeComponent; only its declaration was missing.
+    ''' Created and named by InitializeComponent.
     ''' </summary>
     Friend WithEvents PridaRex As System.Windows.Forms.OpenFileDialog
 End Class

@@ -1,4 +1,4 @@
-' Members that the pieces of FrmSubscriptionStatusReport use and that no piece declared.
+' The PRINT buttons of FrmSubscriptionStatusReport.
 Partial Public Class FrmSubscriptionStatusReport
     Inherits System.Windows.Forms.Form
 

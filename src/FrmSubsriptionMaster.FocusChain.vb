@@ -1,4 +1,5 @@
-' Members that the pieces of FrmSubsriptionMaster use and that no piece declared.
+' FrmSubsriptionMaster's Enter-key focus chain and field colours, the family-member list, the
+' licence timer, and the handlers that do nothing.
 Partial Public Class FrmSubsriptionMaster
     Inherits System.Windows.Forms.Form
 

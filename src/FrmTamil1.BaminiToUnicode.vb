@@ -1,4 +1,4 @@
-' Members that the pieces of FrmTamil1 use and that no piece declared.
+' FrmTamil1's conversion of Bamini-font typing to Unicode Tamil.
 Partial Public Class FrmTamil1
     Inherits System.Windows.Forms.Form
 

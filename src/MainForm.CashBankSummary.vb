@@ -1,4 +1,5 @@
-' Members that the pieces of MainForm use and that no piece declared.
+' MainForm's screen and resolution state, the licence days field, the server date read and the
+' day's cash and bank summary.
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
@@ -35,7 +36,7 @@ Partial Public Class MainForm
     ''' them.
     ''' </summary>
     Public Sub FillCashBankDetails(ByVal StrDate As String)
-        Dim RDate As Date = CDate(StrDate)
+        Dim RDate As Date = StrDate
         Dim Accounts As New DataTable
         Dim Opening, Receipt, Payment As Double
 

@@ -447,7 +447,6 @@ Module conset
     End Function
 #End Region
 
-    ''' <summary>True when Text, as the date masks give it (dd-MM-yyyy), is a real date.</summary>
     ' Excel is started by late binding; Nothing when it is not installed, so the exports can say so.
     Public Function CreateExcelApp() As Object
         Try
@@ -464,6 +463,7 @@ Module conset
         Next
     End Sub
 
+    ''' <summary>True when Text, as the date masks give it (dd-MM-yyyy), is a real date.</summary>
     Public Function SKDate(ByVal Text As String) As Boolean
         Dim D As Date
         Return Date.TryParseExact(Trim(Text), "dd-MM-yyyy", Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, D)

@@ -1,4 +1,4 @@
-' Members that the pieces of reportform use and that no piece declared.
+' The key handler of reportform's sticker list.
 Partial Friend Class reportform
     Inherits System.Windows.Forms.Form
 

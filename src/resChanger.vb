@@ -52,7 +52,7 @@ Module resChanger
     Public Sub changeRes(ByVal Width As Integer, ByVal Height As Integer)
         If Trim(DispSet) = "" Then DispSet = Screen.PrimaryScreen.Bounds.Width & "*" & Screen.PrimaryScreen.Bounds.Height
         Dim Dm As New DEVMODE
-        Dm.dmSize = CShort(Marshal.SizeOf(GetType(DEVMODE)))
+        Dm.dmSize = Marshal.SizeOf(GetType(DEVMODE))
         Try
             If EnumDisplaySettings(Nothing, ENUM_CURRENT_SETTINGS, Dm) = 0 Then Exit Sub
             If Dm.dmPelsWidth = Width And Dm.dmPelsHeight = Height Then Exit Sub
