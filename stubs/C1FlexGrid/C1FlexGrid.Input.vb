@@ -146,7 +146,7 @@ Namespace C1.Win.C1FlexGrid
             RaiseEvent KeyPressEdit(Me, ke)
             e.Handled = True
             If ke.Handled Then Return
-            StartEdit(CStr(e.KeyChar), True)
+            StartEdit(e.KeyChar, True)
         End Sub
 #End Region
 

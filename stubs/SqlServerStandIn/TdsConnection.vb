@@ -174,9 +174,9 @@ Public Class TdsConnection
                 params.Add(p)
             Loop
             resp.BeginRpc(name)
-            Dim one = Session.ExecuteRpc(name, params, descriptor, resp)
-            resp.EndRpc(one)
-            ok = ok AndAlso one
+            Dim rpcOk = Session.ExecuteRpc(name, params, descriptor, resp)
+            resp.EndRpc(rpcOk)
+            ok = ok AndAlso rpcOk
         Loop
         Return ok
     End Function

@@ -212,8 +212,7 @@ Public Class TdsReader
             Case TyNull
                 p.TypeName = "null"
             Case TyInt1, TyBit, TyInt2, TyInt4, TyInt8, TyFlt4, TyFlt8, TyMoney, TyMoney4, TyDateTime, TyDateTim4
-                Dim size = FixedSize(ty)
-                v = ReadFixed(ty, size, p)
+                v = ReadFixed(ty, FixedSize(ty), p)
             Case TyIntN, TyBitN, TyFltN, TyMoneyN, TyDateTimN, TyGuid
                 ReadByte() ' max length
                 Dim size = ReadByte()
@@ -389,8 +388,7 @@ Public Class TdsReader
 
     Public Shared Function ToDecimal(big As BigInteger, scale As Integer) As Decimal
         Dim neg = big.Sign < 0
-        Dim a = BigInteger.Abs(big)
-        Dim bytes = a.ToByteArray(isUnsigned:=True, isBigEndian:=False)
+        Dim bytes = BigInteger.Abs(big).ToByteArray(isUnsigned:=True, isBigEndian:=False)
         If bytes.Length > 12 Then Throw New OverflowException("numeric value out of the range of decimal")
         Dim b(11) As Byte
         Buffer.BlockCopy(bytes, 0, b, 0, bytes.Length)

@@ -1,6 +1,6 @@
 ' Stand-in for the SKWEBCAMARA webcam COM library (SKWEBCAM.SKWeb saves the current frame of a
-' capture window to a JPEG file) together with the two Windows calls the photo jobs make on the
-' capture window: avicap32's capCreateCaptureWindow and user32's SendMessage. The Declares stay
+' capture window to a JPEG file) together with the two Windows calls the photo capture code makes on
+' the capture window: avicap32's capCreateCaptureWindow and user32's SendMessage. The Declares stay
 ' in conset; where those Windows DLLs cannot be loaded (here, on Linux), conset calls the Shared
 ' functions of this class instead.
 ' There is no camera on this machine, so this is a capture "device" without a picture: the

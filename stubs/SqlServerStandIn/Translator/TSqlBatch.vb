@@ -185,49 +185,49 @@ Partial Friend Class TSqlBatch
         End If
         Dim seenSet = False
         Dim seenSelect = (key = "SELECT")
-        Dim cd = 0
-        Dim j2 = i + 1
-        While j2 < nodes.Count
-            Dim m = nodes(j2)
+        Dim caseNesting = 0
+        Dim stmtEnd = i + 1
+        While stmtEnd < nodes.Count
+            Dim m = nodes(stmtEnd)
             If m.IsOp(";") Then Exit While
             If m.IsWord("CASE") Then
-                cd += 1
-            ElseIf m.IsWord("END") AndAlso cd > 0 Then
-                cd -= 1
-            ElseIf cd = 0 AndAlso m.Kind = TokKind.Word AndAlso m.Tok IsNot Nothing AndAlso Starters.Contains(m.Text) Then
-                Dim prev = nodes(j2 - 1)
-                Dim k2 = m.Tok.Key
+                caseNesting += 1
+            ElseIf m.IsWord("END") AndAlso caseNesting > 0 Then
+                caseNesting -= 1
+            ElseIf caseNesting = 0 AndAlso m.Kind = TokKind.Word AndAlso m.Tok IsNot Nothing AndAlso Starters.Contains(m.Text) Then
+                Dim prev = nodes(stmtEnd - 1)
+                Dim starterKey = m.Tok.Key
                 Dim cont = False
-                If k2 = "SELECT" Then
+                If starterKey = "SELECT" Then
                     If prev.IsWord("UNION", "ALL", "EXCEPT", "INTERSECT") Then cont = True
                     If key = "INSERT" AndAlso Not seenSelect Then cont = True
                     If key = "DECLARE" AndAlso prev.IsWord("FOR") Then cont = True
                     If (key = "CREATE" OrElse key = "ALTER") AndAlso prev.IsWord("AS") Then cont = True
                     If key = "WITH" Then cont = True
                     If cont Then seenSelect = True
-                ElseIf k2 = "SET" Then
+                ElseIf starterKey = "SET" Then
                     If key = "UPDATE" AndAlso Not seenSet Then cont = True : seenSet = True
                     If key = "ALTER" Then cont = True
-                ElseIf k2 = "INSERT" OrElse k2 = "UPDATE" OrElse k2 = "DELETE" Then
+                ElseIf starterKey = "INSERT" OrElse starterKey = "UPDATE" OrElse starterKey = "DELETE" Then
                     If prev.IsWord("ON", "FOR", "AFTER", "OF", ",") OrElse prev.IsOp(",") Then cont = True
                     If key = "GRANT" OrElse key = "REVOKE" OrElse key = "DENY" Then cont = True
                     If key = "WITH" AndAlso Not seenSelect Then cont = True : seenSelect = True
-                ElseIf k2 = "EXEC" OrElse k2 = "EXECUTE" Then
+                ElseIf starterKey = "EXEC" OrElse starterKey = "EXECUTE" Then
                     If key = "INSERT" OrElse key = "GRANT" OrElse key = "REVOKE" OrElse key = "DENY" Then cont = True
-                ElseIf k2 = "CREATE" OrElse k2 = "ALTER" OrElse k2 = "DROP" Then
+                ElseIf starterKey = "CREATE" OrElse starterKey = "ALTER" OrElse starterKey = "DROP" Then
                     If key = "GRANT" OrElse key = "REVOKE" OrElse key = "DENY" Then cont = True
                     ' ALTER TABLE t ALTER COLUMN / DROP COLUMN
-                    If key = "ALTER" AndAlso k2 <> "CREATE" AndAlso start + 1 < nodes.Count AndAlso nodes(start + 1).IsWord("TABLE") Then cont = True
-                ElseIf k2 = "CLOSE" OrElse k2 = "OPEN" Then
+                    If key = "ALTER" AndAlso starterKey <> "CREATE" AndAlso start + 1 < nodes.Count AndAlso nodes(start + 1).IsWord("TABLE") Then cont = True
+                ElseIf starterKey = "CLOSE" OrElse starterKey = "OPEN" Then
                     If key = "ALTER" Then cont = True
                 End If
                 If Not cont Then Exit While
             End If
-            j2 += 1
+            stmtEnd += 1
         End While
-        i = j2
+        i = stmtEnd
         If i < nodes.Count AndAlso nodes(i).IsOp(";") Then i += 1
-        Return New SqlStmt With {.Kind = "SIMPLE", .Nodes = Slice(nodes, start, j2)}
+        Return New SqlStmt With {.Kind = "SIMPLE", .Nodes = Slice(nodes, start, stmtEnd)}
     End Function
 
     ' ---------------------------------------------------------------------------------------------

@@ -12,7 +12,7 @@ Partial Friend Class TSqlBatch
 
     Private Shared ReadOnly NoRows As Dictionary(Of String, String) = Nothing
 
-    Private Shared Function T3(text As String, Optional refresh As Boolean = False) As Tuple(Of String, Dictionary(Of String, String), Boolean)
+    Private Shared Function ClientStatement(text As String, Optional refresh As Boolean = False) As Tuple(Of String, Dictionary(Of String, String), Boolean)
         Return Tuple.Create(text, NoRows, refresh)
     End Function
 
@@ -107,10 +107,10 @@ Partial Friend Class TSqlBatch
                 Dim parts = ReadName(nodes, j)
                 If parts Is Nothing Then Throw Syntax(nodes, j)
                 Dim db = parts(parts.Count - 1)
-                res.Add(T3("create schema " & Ident(db)))
+                res.Add(ClientStatement("create schema " & Ident(db)))
                 res.Add(Internal("select sqlsrv.note_database(" & Lit(db) & ")"))
             Case "CREATE INDEX", "CREATE UNIQUE", "CREATE CLUSTERED", "CREATE NONCLUSTERED"
-                res.Add(T3(CreateIndex(nodes, i)))
+                res.Add(ClientStatement(CreateIndex(nodes, i)))
             Case "CREATE SCHEMA", "CREATE LOGIN", "CREATE USER", "CREATE ROLE", "ALTER LOGIN", "ALTER USER", "ALTER ROLE",
                  "DROP LOGIN", "DROP USER", "DROP ROLE", "DROP SCHEMA", "ALTER AUTHORIZATION"
                 ' security objects: nothing to do
@@ -125,7 +125,7 @@ Partial Friend Class TSqlBatch
                 Dim parts = ReadName(nodes, j)
                 If parts Is Nothing Then Throw Syntax(nodes, j)
                 Dim db = parts(parts.Count - 1)
-                res.Add(T3("drop schema " & If(ifExists, "if exists ", "") & Ident(db) & " cascade"))
+                res.Add(ClientStatement("drop schema " & If(ifExists, "if exists ", "") & Ident(db) & " cascade"))
                 res.Add(Internal("delete from sqlsrv.databases where name = " & Lit(db.ToLowerInvariant())))
                 res.Add(Internal("delete from sqlsrv.colnames where schemaname = " & Lit(db.ToLowerInvariant())))
             Case "DROP INDEX"
@@ -142,7 +142,7 @@ Partial Friend Class TSqlBatch
                     ix = parts(parts.Count - 1)
                     schema = If(parts.Count >= 4, parts(parts.Count - 4).ToLowerInvariant(), CurSchema)
                 End If
-                res.Add(T3("drop index " & Ident(schema) & "." & Ident(ix)))
+                res.Add(ClientStatement("drop index " & Ident(schema) & "." & Ident(ix)))
             Case "ALTER TABLE"
                 res.AddRange(AlterTable(nodes, i + 1))
             Case Else
@@ -179,10 +179,10 @@ Partial Friend Class TSqlBatch
         Next
         Dim res As New List(Of Tuple(Of String, Dictionary(Of String, String), Boolean))
         If table.StartsWith("#") Then
-            res.Add(T3("create temp table " & Ident(table) & " (" & String.Join(", ", defs) & ")"))
+            res.Add(ClientStatement("create temp table " & Ident(table) & " (" & String.Join(", ", defs) & ")"))
             Return res
         End If
-        res.Add(T3("create table " & Ident(schema) & "." & Ident(table) & " (" & String.Join(", ", defs) & ")"))
+        res.Add(ClientStatement("create table " & Ident(schema) & "." & Ident(table) & " (" & String.Join(", ", defs) & ")"))
         res.Add(Internal(CatalogueInsert(schema, table, spellings)))
         Return res
     End Function
@@ -341,10 +341,10 @@ Partial Friend Class TSqlBatch
             Dim schema = SchemaOfParts(parts)
             Dim name = parts(parts.Count - 1)
             If name.StartsWith("#") Then
-                res.Add(T3("drop " & kind & " " & If(ifExists, "if exists ", "") & Ident(name)))
+                res.Add(ClientStatement("drop " & kind & " " & If(ifExists, "if exists ", "") & Ident(name)))
                 Continue For
             End If
-            res.Add(T3("drop " & kind & " " & If(ifExists, "if exists ", "") & Ident(schema) & "." & Ident(name)))
+            res.Add(ClientStatement("drop " & kind & " " & If(ifExists, "if exists ", "") & Ident(schema) & "." & Ident(name)))
             res.Add(Internal("delete from sqlsrv.colnames where schemaname = " & Lit(schema) & " and tablename = " & Lit(name.ToLowerInvariant())))
         Next
         Return res
@@ -379,7 +379,7 @@ Partial Friend Class TSqlBatch
                     adds.Add("add column " & ColumnDef(d, schema))
                 End If
             Next
-            If adds.Count > 0 Then res.Add(T3("alter table " & tref & " " & String.Join(", ", adds)))
+            If adds.Count > 0 Then res.Add(ClientStatement("alter table " & tref & " " & String.Join(", ", adds)))
             res.Add(Internal(CatalogueInsert(schema, table, spell)))
         ElseIf act.IsWord("ALTER") AndAlso i + 2 < nodes.Count AndAlso nodes(i + 1).IsWord("COLUMN") Then
             Dim col = nodes(i + 2).Text
@@ -391,7 +391,7 @@ Partial Friend Class TSqlBatch
             ElseIf te < nodes.Count AndAlso nodes(te).IsWord("NULL") Then
                 sb.Append(", alter column " & Ident(col) & " drop not null")
             End If
-            res.Add(T3(sb.ToString(), True))
+            res.Add(ClientStatement(sb.ToString(), True))
         ElseIf act.IsWord("DROP") Then
             Dim j = i + 1
             Dim kind = "column"
@@ -402,7 +402,7 @@ Partial Friend Class TSqlBatch
                 j += 1
             End If
             Dim drops = SplitCommas(Slice(nodes, j)).Select(Function(d) "drop " & kind & " " & Ident(d(d.Count - 1).Text))
-            res.Add(T3("alter table " & tref & " " & String.Join(", ", drops), True))
+            res.Add(ClientStatement("alter table " & tref & " " & String.Join(", ", drops), True))
         ElseIf act.IsWord("NOCHECK", "CHECK", "ENABLE", "DISABLE") Then
             ' constraint / trigger switches: nothing to do
         Else
@@ -429,8 +429,8 @@ Partial Friend Class TSqlBatch
         Dim names As New Dictionary(Of String, String)(StringComparer.Ordinal)
         Dim q = QueryText(Slice(nodes, asIdx + 1), names)
         If spell.Count = 0 Then spell.AddRange(names.Values.Where(Function(v) v <> ""))
-        If replace Then res.Add(T3("drop view if exists " & Ident(schema) & "." & Ident(view)))
-        res.Add(T3("create view " & Ident(schema) & "." & Ident(view) & colList & " as " & q))
+        If replace Then res.Add(ClientStatement("drop view if exists " & Ident(schema) & "." & Ident(view)))
+        res.Add(ClientStatement("create view " & Ident(schema) & "." & Ident(view) & colList & " as " & q))
         res.Add(Internal(CatalogueInsert(schema, view, spell)))
         Return res
     End Function
@@ -507,9 +507,9 @@ Partial Friend Class TSqlBatch
             body = body.Insert(at, "    drop table if exists " & drops & ";" & vbLf)
         End If
         Dim res As New List(Of Tuple(Of String, Dictionary(Of String, String), Boolean))
-        If replace Then res.Add(T3("drop function if exists " & Ident(schema) & "." & Ident(name)))
+        If replace Then res.Add(ClientStatement("drop function if exists " & Ident(schema) & "." & Ident(name)))
         res.Add(Internal("delete from sqlsrv.colnames where schemaname = " & Lit(schema) & " and tablename = " & Lit(name.ToLowerInvariant()) & " and lname like '#%'", False))
-        res.Add(T3("create function " & Ident(schema) & "." & Ident(name) & "(" & String.Join(", ", sig) & ") returns integer language plpgsql" &
+        res.Add(ClientStatement("create function " & Ident(schema) & "." & Ident(name) & "(" & String.Join(", ", sig) & ") returns integer language plpgsql" &
                    " set search_path = " & Ident(schema) & ", sqlsrv, public as $sqlsrv$" & vbLf & body & vbLf & "$sqlsrv$"))
         res.Add(Internal(CatalogueInsert(schema, name, New String() {})))
         ' the number of result sets and their column spellings, for the calls
@@ -616,8 +616,8 @@ Partial Friend Class TSqlBatch
             Case "EXEC", "EXECUTE"
                 Dim target As String = Nothing
                 If nodes.Count > 3 AndAlso nodes(1).Kind = TokKind.Var AndAlso nodes(2).IsOp("=") Then target = VarRef(nodes(1).Text)
-                Dim call0 = ExecText(nodes, target)
-                Dim callText = If(target IsNot Nothing, ind & target & " := ", ind & "perform ") & call0.Substring(7) & ";" & vbLf
+                Dim selectCall = ExecText(nodes, target)
+                Dim callText = If(target IsNot Nothing, ind & target & " := ", ind & "perform ") & selectCall.Substring(7) & ";" & vbLf
                 If isFunction Then Return callText
                 ' in a batch, the procedure's result sets are the batch's next ones
                 Dim k = If(target IsNot Nothing, 3, 1)
@@ -729,8 +729,7 @@ Partial Friend Class TSqlBatch
 
     ' RPC by name: the parameters bound $1, $2, ... in order.
     Friend Sub RunProcedureCall(procName As String, parameterNames As IList(Of String))
-        Dim toks = TSqlLexer.Tokenize(procName)
-        Dim nodes = TSqlTree.Build(toks)
+        Dim nodes = TSqlTree.Build(TSqlLexer.Tokenize(procName))
         Dim i = 0
         Dim parts = ReadName(nodes, i)
         If parts Is Nothing Then Throw New TSqlTranslationException(2812, "Could not find stored procedure '" & procName & "'.")

@@ -109,12 +109,12 @@ Partial Friend Class TSqlBatch
         Dim ops As New List(Of String)
         Dim cur As New List(Of Node)
         Dim i = 0
-        Dim cd = 0
+        Dim caseDepth = 0
         While i < nodes.Count
             Dim n = nodes(i)
-            If n.IsWord("CASE") Then cd += 1
-            If n.IsWord("END") AndAlso cd > 0 Then cd -= 1
-            If cd = 0 AndAlso n.IsWord("UNION", "EXCEPT", "INTERSECT") Then
+            If n.IsWord("CASE") Then caseDepth += 1
+            If n.IsWord("END") AndAlso caseDepth > 0 Then caseDepth -= 1
+            If caseDepth = 0 AndAlso n.IsWord("UNION", "EXCEPT", "INTERSECT") Then
                 Dim op = n.Text.ToLowerInvariant()
                 If i + 1 < nodes.Count AndAlso nodes(i + 1).IsWord("ALL") Then
                     op &= " all"
@@ -227,12 +227,12 @@ Partial Friend Class TSqlBatch
         End If
         ' clause boundaries
         Dim clauseIdx As New List(Of Integer)
-        Dim cd = 0
+        Dim caseDepth = 0
         For j = i To nodes.Count - 1
             Dim n = nodes(j)
-            If n.IsWord("CASE") Then cd += 1
-            If n.IsWord("END") AndAlso cd > 0 Then cd -= 1
-            If cd = 0 AndAlso n.IsWord("INTO", "FROM", "WHERE", "GROUP", "HAVING", "ORDER", "OPTION", "FOR") Then
+            If n.IsWord("CASE") Then caseDepth += 1
+            If n.IsWord("END") AndAlso caseDepth > 0 Then caseDepth -= 1
+            If caseDepth = 0 AndAlso n.IsWord("INTO", "FROM", "WHERE", "GROUP", "HAVING", "ORDER", "OPTION", "FOR") Then
                 If n.IsWord("FOR") AndAlso Not (j + 1 < nodes.Count AndAlso nodes(j + 1).IsWord("XML", "BROWSE", "UPDATE", "READ")) Then Continue For
                 clauseIdx.Add(j)
             End If
@@ -491,12 +491,12 @@ Partial Friend Class TSqlBatch
             ' derived column list: (select ...) x (a, b)
             If i < nodes.Count AndAlso nodes(i).IsWord("ON") Then
                 Dim e = i + 1
-                Dim cd = 0
+                Dim caseDepth = 0
                 While e < nodes.Count
                     Dim m = nodes(e)
-                    If m.IsWord("CASE") Then cd += 1
-                    If m.IsWord("END") AndAlso cd > 0 Then cd -= 1
-                    If cd = 0 AndAlso (m.IsOp(",") OrElse m.IsWord("JOIN", "INNER", "LEFT", "RIGHT", "FULL", "CROSS", "OUTER")) Then Exit While
+                    If m.IsWord("CASE") Then caseDepth += 1
+                    If m.IsWord("END") AndAlso caseDepth > 0 Then caseDepth -= 1
+                    If caseDepth = 0 AndAlso (m.IsOp(",") OrElse m.IsWord("JOIN", "INNER", "LEFT", "RIGHT", "FULL", "CROSS", "OUTER")) Then Exit While
                     e += 1
                 End While
                 it.OnNodes = Slice(nodes, i + 1, e)

@@ -77,8 +77,7 @@ Friend Module TSqlTree
 
     Public Function Build(toks As List(Of Tok)) As List(Of Node)
         Dim pos = 0
-        Dim result = BuildLevel(toks, pos, False)
-        Return result
+        Return BuildLevel(toks, pos, False)
     End Function
 
     Private Function BuildLevel(toks As List(Of Tok), ByRef pos As Integer, inGroup As Boolean) As List(Of Node)
