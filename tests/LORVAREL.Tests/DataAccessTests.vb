@@ -1,4 +1,4 @@
-' The program's data code (conset) against the SQL Server stand-in: what every job rests on.
+' The program's data code (conset) against the SQL Server stand-in: what every screen rests on.
 Namespace Tests
     <TestFixture> Public Class DataAccessTests
         <OneTimeSetUp> Public Sub Start()

@@ -38,7 +38,7 @@ Namespace Tests
             f.CboGiftVoucher.Text = type
             Press(f.CboGiftVoucher, Keys.Enter)
             f.CboStaff.Text = staff
-            f.TxtNoOfCoupon.Text = CStr(quantity)
+            f.TxtNoOfCoupon.Text = quantity
             Dialogs.Answer("Yes", "Yes")
             Press(f.TxtNoOfCoupon, Keys.Enter)
         End Sub
@@ -60,10 +60,10 @@ Namespace Tests
             prefix.Text = "GV"
             Press(prefix, Keys.Enter)
             Dim firstNo = Ctl(Of TextBox)(f, "TxtStartNo")
-            firstNo.Text = CStr(first)
+            firstNo.Text = first
             Press(firstNo, Keys.Enter)
             Dim lastNo = Ctl(Of TextBox)(f, "TxtEndNo")
-            lastNo.Text = CStr(last)
+            lastNo.Text = last
             Press(lastNo, Keys.Enter)
             Dim remarks = Ctl(Of TextBox)(f, "TxtRemarks")
             remarks.Text = "BY TEST"

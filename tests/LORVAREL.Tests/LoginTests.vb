@@ -1,4 +1,4 @@
-' The start-up form and the dialogs of the job screens: logging in and a wrong
+' The start-up form and the dialogs the other screens open: logging in and a wrong
 ' password refused (frmSKSUNMAIN), the year selection (FILE > YEAR SELECTION, cmdyear), a master-list
 ' value added through frmarea and offered in the combo that lists it, and a prompt answered through
 ' FrmMsgBox.

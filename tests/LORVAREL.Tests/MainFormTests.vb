@@ -1,4 +1,4 @@
-' MainForm's own jobs: the start-up and its licence answer, the status
+' MainForm's own duties: the start-up and its licence answer, the status
 ' timer, the hourly backup, the refresh on every menu open, the recent-screens list, exit and
 ' re-login, CLEAR, the external programs, the release notes, the shortcut buttons, the branch
 ' menu and the outstanding grid. What ends the program (End) runs in a child process

@@ -271,14 +271,14 @@ Namespace Tests
             Assert.AreEqual({"W", "W"}, SubItems(f.LstAll, 14))
             Dim age = DateDiff(DateInterval.Month, New Date(1980, 3, 10), Today) \ 12
             f.CboAgeWed.Text = "BIRTHDATE"
-            f.TxtFrAge.Text = CStr(age)
-            f.TxtToAge.Text = CStr(age)
+            f.TxtFrAge.Text = age
+            f.TxtToAge.Text = age
             Dialogs.Answer("No")
             f.cmdAgeReport.PerformClick()
             Assert.AreEqual({"JOHN PETER"}, SubItems(f.LstAll, 1))
             Assert.AreEqual({CStr(age)}, SubItems(f.LstAll, 15))
             ' No upper age: from the lower one up.
-            f.TxtFrAge.Text = CStr(age - 1)
+            f.TxtFrAge.Text = age - 1
             f.TxtToAge.Text = ""
             Dialogs.Answer("No")
             f.cmdAgeReport.PerformClick()
@@ -384,7 +384,7 @@ Namespace Tests
             TestProgram.Param("EMAIL_ID", "Office@Church.test", 0)
             TestProgram.Param("EMAIL_PASSWORD", "s3cret", 0)
             TestProgram.Param("EMAILSERVERNAME", "127.0.0.1", 0)
-            TestProgram.Param("EMAILSERVERPORTNO", CStr(port), 0)
+            TestProgram.Param("EMAILSERVERPORTNO", port, 0)
             ' This machine trusts the stand-in's own certificate, and that one only.
             Dim cert = New X509Certificate2(Path.Combine(folder, "server.cer")).GetCertHashString()
             ServicePointManager.ServerCertificateValidationCallback = Function(s, c, chain, errors) c.GetCertHashString() = cert

@@ -70,8 +70,8 @@ Namespace Tests
             f.CboStreet.Text = "CHURCH STREET"
             f.CboArea.Text = "NORTH"
             f.CboCity.Text = "RIVERTON"
-            f.TxtAdvance.Text = CStr(advance)
-            f.TxtRent.Text = CStr(rent)
+            f.TxtAdvance.Text = advance
+            f.TxtRent.Text = rent
             Dialogs.Answer("Yes")
             Press(f.TxtRent, Keys.Enter)
         End Sub

@@ -93,11 +93,10 @@ Namespace Tests
 
         ''' <summary>Ctrl+P and F4 on a report grid: the printed page and the exported file.</summary>
         Private Shared Sub PrintsAndExports(g As C1.Win.C1FlexGrid.C1FlexGrid, heading As String, name As String)
-            Dim t0 = Now
+            Dim since = Now
             Dialogs.Handler = AddressOf PrintFromPreview
             Key(g, Keys.Control Or Keys.P)
-            Dim page = Printed(t0, heading)
-            StringAssert.Contains(name, page)
+            StringAssert.Contains(name, Printed(since, heading))
             Key(g, Keys.F4)
             StringAssert.Contains(name, File.ReadAllText(Dialogs.LastFile))
         End Sub
@@ -249,7 +248,7 @@ Namespace Tests
             Main.MnuSubscriptionStatusReport_Click(Nothing, EventArgs.Empty)
             Dim s = My.MyProject.Forms.FrmSubscriptionStatusReport
             s.ChkTamil.Checked = False
-            s.CboYear.Text = CStr(Yr)
+            s.CboYear.Text = Yr
             s.LstType.Items(0).Checked = True
             Return s
         End Function
@@ -299,10 +298,10 @@ Namespace Tests
             Dim s = Status()
             s.CmdView.PerformClick()
             ' The form's PRINT button (hidden on the screen) prints as Ctrl+P does.
-            Dim t0 = Now
+            Dim since = Now
             Dialogs.Handler = AddressOf PrintFromPreview
             GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(s.cmdPrint, {EventArgs.Empty})
-            StringAssert.Contains("JOHN DAVID", Printed(t0, "SUBSCRIPTION PENDING REPORT AS ON"))
+            StringAssert.Contains("JOHN DAVID", Printed(since, "SUBSCRIPTION PENDING REPORT AS ON"))
             PrintsAndExports(s.Msf, "SUBSCRIPTION PENDING REPORT AS ON", "MARY GRACE")
         End Sub
 

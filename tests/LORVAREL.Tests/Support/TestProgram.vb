@@ -46,12 +46,12 @@ Namespace Tests
             consett(True)
             UserCode = OperatorCode
             UserName = OperatorName
-            My.MyProject.Forms.frmSKSUNMAIN.lblusercode.Text = CStr(OperatorCode)
+            My.MyProject.Forms.frmSKSUNMAIN.lblusercode.Text = OperatorCode
             My.MyProject.Forms.frmSKSUNMAIN.LBLUSERNAME.Text = OperatorName
             Dim main = My.MyProject.Forms.MainForm
             main.DtpToDate.Value = Today.AddYears(1)
             ' What the login leaves on MainForm: its labels and the operator's menus.
-            main.lblUserCode.Text = CStr(OperatorCode)
+            main.lblUserCode.Text = OperatorCode
             main.lblUserName.Text = OperatorName
             MenuVisible(OperatorCode)
             ' Screens show MainForm themselves; its Load is the licence check and the start-up,
