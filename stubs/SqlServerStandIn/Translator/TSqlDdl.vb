@@ -34,7 +34,6 @@ Partial Friend Class TSqlBatch
     ' A T-SQL column / variable type as a PostgreSQL type.
     Friend Shared Function PgType(typeNodes As List(Of Node)) As String
         If typeNodes.Count = 0 Then Throw New TSqlTranslationException(102, "Incorrect syntax: a type is missing.")
-        Dim t = typeNodes(typeNodes.Count - 1)
         Dim nameNode = typeNodes(0)
         ' dbo.type / sys.type
         Dim k = 0
@@ -784,7 +783,6 @@ Partial Friend Class TSqlBatch
         PlDeclares = New List(Of String)
         PlResults = New List(Of Dictionary(Of String, String))
         PlResultTable = "sqlsrv_batch_rs_"
-        Dim refresh = False
         Dim body = PlBody(stmts, False)
         Dim results = PlResults
         PlVars = Nothing
