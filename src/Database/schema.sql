@@ -1099,11 +1099,12 @@ CREATE TABLE NonTaged (
 )
 GO
 
--- Outstanding: the member ledger the outstanding report (MainForm.OutstandingReport.vb FillOutStandings) and
--- the settlement receipt prints (FrmCoverReceipts.Print2/Print3/SalesPrint13.vb and their copies) read. It is built
--- from MemberTrans, the table in which the program writes each receipt against a member
--- (CusCode = the member, RecIss, BillNo, BillDate, InvoiceNo, Amount, Flag, Remarks). Bills
--- (RecIss 'I' rows) would come from the same table; no code of this program writes one.
+-- Outstanding: the member ledger the outstanding report (MainForm.OutstandingReport.vb
+-- FillOutStandings) and the settlement receipt prints
+-- (FrmCoverReceipts.Print2/Print3/SalesPrint13.vb and their copies) read. It is built from
+-- MemberTrans, the table in which the program writes each receipt against a member (CusCode = the
+-- member, RecIss, BillNo, BillDate, InvoiceNo, Amount, Flag, Remarks). Bills (RecIss 'I' rows)
+-- would come from the same table; no code of this program writes one.
 CREATE VIEW Outstanding AS
 SELECT CusCode, RDate, BillNo, BillDate, InvoiceNo, RefNo, RecIssNo, YearControl, RecIss, Flag,
        Amount, Remarks, Branch, ProjectCode, de
@@ -1119,10 +1120,10 @@ GO
 -- Audit save of the gift voucher audit form (FrmGiftVoucherAudit.SaveButton.vb, through
 -- BaseProduct.QueryBasedFill with one empty parameter). It audits every voucher received back
 -- and not yet audited (the form's "without audit" list: not deleted, AdjtDated set, AuditDate
--- empty) as one audit, as SAVE in FrmGiftVoucherAudit.AuditSave.vb does for a range: the next RefNo of
--- BControl and the next 'VOUCHER AUDIT' number of BillControl, one VoucherTransAudit row (VAUD)
--- per voucher, and the audit columns of the voucher stamped with the same numbers. With no
--- voucher waiting it takes no number.
+-- empty) as one audit, as SAVE in FrmGiftVoucherAudit.AuditSave.vb does for a range: the next RefNo
+-- of BControl and the next 'VOUCHER AUDIT' number of BillControl, one VoucherTransAudit row (VAUD)
+-- per voucher, and the audit columns of the voucher stamped with the same numbers. With no voucher
+-- waiting it takes no number.
 CREATE PROCEDURE Sp_GiftVoucherAudit_Save
     @Remarks varchar(100) = ''
 AS
