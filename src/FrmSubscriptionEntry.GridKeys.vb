@@ -94,7 +94,7 @@ Partial Public Class FrmSubscriptionEntry
                             ' The mask is removed after the dialog so later prompts through
                             ' FrmMsgBox show plain text.
                             FrmMsgBox.TxtInput.PasswordChar = ""
-                            If UCase(Trim(MsgReturn)) = "YOUR_PASSWORD" Then
+                            If UCase(Trim(MsgReturn)) = My.Settings.BadDebtDeletePassword Then
                             Else
                                 MsgBox("Invalid Password")
                                 Exit Sub
@@ -138,7 +138,7 @@ Partial Public Class FrmSubscriptionEntry
                             MsgShow = "3"
                             FrmMsgBox.ShowDialog()
                             FrmMsgBox.TxtInput.PasswordChar = ""
-                            If UCase(Trim(MsgReturn)) = "YOUR_PASSWORD" Then
+                            If UCase(Trim(MsgReturn)) = My.Settings.BadDebtDeletePassword Then
                             Else
                                 MsgBox("Invalid Password")
                                 Exit Sub

@@ -83,7 +83,7 @@ Partial Public Class FrmSubscriptionEntry
                 Conset.MsgShow = "3"
                 FrmMsgBox.ShowDialog()
                 FrmMsgBox.TxtInput.PasswordChar = ""
-                If UCase(Trim(Conset.MsgReturn)) = "MRP*" Then
+                If UCase(Trim(Conset.MsgReturn)) = My.Settings.BadDebtPassword Then
                 Else
                     MsgBox("Invalid Password")
                     Exit Sub

@@ -78,6 +78,24 @@ Namespace My
                 Return CType(Me("SqlPassword"), String)
             End Get
         End Property
+
+        ' The two bad-debt passwords have no default here: they are read from the config file
+        ' only, so the program file holds neither.
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
+        Public ReadOnly Property BadDebtPassword() As String
+            Get
+                Return CType(Me("BadDebtPassword"), String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
+        Public ReadOnly Property BadDebtDeletePassword() As String
+            Get
+                Return CType(Me("BadDebtDeletePassword"), String)
+            End Get
+        End Property
     End Class
 End Namespace
 
