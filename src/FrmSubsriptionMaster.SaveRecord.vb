@@ -4,7 +4,7 @@ Partial Public Class FrmSubsriptionMaster
 
     Private Sub Save()
         Dim MRS1 As SqlClient.SqlDataReader
-        Dim CMD1 As SqlClient.SqlCommand
+        Dim CMD1 As New SqlClient.SqlCommand
         Dim I, J, K, L As Integer
         If Trim(TxtPictPath.Text) = "" Then
             MsgBox("Picture Path Set in Controls")
@@ -64,34 +64,34 @@ Partial Public Class FrmSubsriptionMaster
         End If
         If SkCon = 6 Then
             If ad = 1 Then
-                StrColumn = "cusname," : StrInsert = "'" & UCase(Trim(TxtName.Text)) & "',"
-                StrColumn = StrColumn & "Initial," : StrInsert = StrInsert & "'" & Trim(Txtinitial.Text) & "',"
-                StrColumn = StrColumn & "Salutation," : StrInsert = StrInsert & "'" & Trim(CboSalutation.Text) & "',"
-                StrColumn = StrColumn & "sof," : StrInsert = StrInsert & "'" & UCase(Trim(TxtSo.Text)) & "',"
-                StrColumn = StrColumn & "cof," : StrInsert = StrInsert & "'" & UCase(Trim(TxtCo.Text)) & "',"
-                StrColumn = StrColumn & "doorno," : StrInsert = StrInsert & "'" & UCase(Trim(TxtDoorNo.Text)) & "',"
-                StrColumn = StrColumn & "add1," : StrInsert = StrInsert & "'" & UCase(Trim(TxtAddress1.Text)) & "',"
-                StrColumn = StrColumn & "add2," : StrInsert = StrInsert & "'" & UCase(Trim(TxtAddress2.Text)) & "',"
-                StrColumn = StrColumn & "add3," : StrInsert = StrInsert & "'" & UCase(Trim(TxtAddress3.Text)) & "',"
-                StrColumn = StrColumn & "area," : StrInsert = StrInsert & "'" & UCase(Trim(CboArea.Text)) & "',"
-                StrColumn = StrColumn & "city," : StrInsert = StrInsert & "'" & UCase(Trim(CboCity.Text)) & "',"
-                StrColumn = StrColumn & "State," : StrInsert = StrInsert & "'" & UCase(Trim(CboState.Text)) & "',"
-                StrColumn = StrColumn & "District," : StrInsert = StrInsert & "'" & UCase(Trim(CboDistrict.Text)) & "',"
-                StrColumn = StrColumn & "Taluca," : StrInsert = StrInsert & "'" & UCase(Trim(CboTaluca.Text)) & "',"
-                StrColumn = StrColumn & "Country," : StrInsert = StrInsert & "'" & UCase(Trim(CboCountry.Text)) & "',"
-                StrColumn = StrColumn & "pincode," : StrInsert = StrInsert & "'" & UCase(Trim(TxtPincode.Text)) & "',"
-                StrColumn = StrColumn & "phone," : StrInsert = StrInsert & "'" & UCase(Trim(TxtPhone.Text)) & "',"
-                StrColumn = StrColumn & "cell," : StrInsert = StrInsert & "'" & UCase(Trim(TxtCellNo.Text)) & "',"
-                StrColumn = StrColumn & "email," : StrInsert = StrInsert & "'" & Trim(TxtEmail.Text) & "',"
-                StrColumn = StrColumn & "AadharNo," : StrInsert = StrInsert & "'" & Trim(TxtAdharNo.Text) & "',"
-                StrColumn = StrColumn & "GSTNos," : StrInsert = StrInsert & "'" & Trim(TxtGSTNo.Text) & "',"
-                StrColumn = StrColumn & "category," : StrInsert = StrInsert & "'" & UCase(Trim(CboCategory.Text)) & "',"
-                StrColumn = StrColumn & "Religion," : StrInsert = StrInsert & "'" & UCase(Trim(CboReligion.Text)) & "',"
-                StrColumn = StrColumn & "Gender," : StrInsert = StrInsert & "'" & UCase(Trim(CboGender.Text)) & "',"
+                StrColumn = "cusname," : StrInsert = "@cusname," : CMD1.Parameters.AddWithValue("@cusname", UCase(Trim(TxtName.Text)))
+                StrColumn = StrColumn & "Initial," : StrInsert = StrInsert & "@Initial," : CMD1.Parameters.AddWithValue("@Initial", Trim(Txtinitial.Text))
+                StrColumn = StrColumn & "Salutation," : StrInsert = StrInsert & "@Salutation," : CMD1.Parameters.AddWithValue("@Salutation", Trim(CboSalutation.Text))
+                StrColumn = StrColumn & "sof," : StrInsert = StrInsert & "@sof," : CMD1.Parameters.AddWithValue("@sof", UCase(Trim(TxtSo.Text)))
+                StrColumn = StrColumn & "cof," : StrInsert = StrInsert & "@cof," : CMD1.Parameters.AddWithValue("@cof", UCase(Trim(TxtCo.Text)))
+                StrColumn = StrColumn & "doorno," : StrInsert = StrInsert & "@doorno," : CMD1.Parameters.AddWithValue("@doorno", UCase(Trim(TxtDoorNo.Text)))
+                StrColumn = StrColumn & "add1," : StrInsert = StrInsert & "@add1," : CMD1.Parameters.AddWithValue("@add1", UCase(Trim(TxtAddress1.Text)))
+                StrColumn = StrColumn & "add2," : StrInsert = StrInsert & "@add2," : CMD1.Parameters.AddWithValue("@add2", UCase(Trim(TxtAddress2.Text)))
+                StrColumn = StrColumn & "add3," : StrInsert = StrInsert & "@add3," : CMD1.Parameters.AddWithValue("@add3", UCase(Trim(TxtAddress3.Text)))
+                StrColumn = StrColumn & "area," : StrInsert = StrInsert & "@area," : CMD1.Parameters.AddWithValue("@area", UCase(Trim(CboArea.Text)))
+                StrColumn = StrColumn & "city," : StrInsert = StrInsert & "@city," : CMD1.Parameters.AddWithValue("@city", UCase(Trim(CboCity.Text)))
+                StrColumn = StrColumn & "State," : StrInsert = StrInsert & "@State," : CMD1.Parameters.AddWithValue("@State", UCase(Trim(CboState.Text)))
+                StrColumn = StrColumn & "District," : StrInsert = StrInsert & "@District," : CMD1.Parameters.AddWithValue("@District", UCase(Trim(CboDistrict.Text)))
+                StrColumn = StrColumn & "Taluca," : StrInsert = StrInsert & "@Taluca," : CMD1.Parameters.AddWithValue("@Taluca", UCase(Trim(CboTaluca.Text)))
+                StrColumn = StrColumn & "Country," : StrInsert = StrInsert & "@Country," : CMD1.Parameters.AddWithValue("@Country", UCase(Trim(CboCountry.Text)))
+                StrColumn = StrColumn & "pincode," : StrInsert = StrInsert & "@pincode," : CMD1.Parameters.AddWithValue("@pincode", UCase(Trim(TxtPincode.Text)))
+                StrColumn = StrColumn & "phone," : StrInsert = StrInsert & "@phone," : CMD1.Parameters.AddWithValue("@phone", UCase(Trim(TxtPhone.Text)))
+                StrColumn = StrColumn & "cell," : StrInsert = StrInsert & "@cell," : CMD1.Parameters.AddWithValue("@cell", UCase(Trim(TxtCellNo.Text)))
+                StrColumn = StrColumn & "email," : StrInsert = StrInsert & "@email," : CMD1.Parameters.AddWithValue("@email", Trim(TxtEmail.Text))
+                StrColumn = StrColumn & "AadharNo," : StrInsert = StrInsert & "@AadharNo," : CMD1.Parameters.AddWithValue("@AadharNo", Trim(TxtAdharNo.Text))
+                StrColumn = StrColumn & "GSTNos," : StrInsert = StrInsert & "@GSTNos," : CMD1.Parameters.AddWithValue("@GSTNos", Trim(TxtGSTNo.Text))
+                StrColumn = StrColumn & "category," : StrInsert = StrInsert & "@category," : CMD1.Parameters.AddWithValue("@category", UCase(Trim(CboCategory.Text)))
+                StrColumn = StrColumn & "Religion," : StrInsert = StrInsert & "@Religion," : CMD1.Parameters.AddWithValue("@Religion", UCase(Trim(CboReligion.Text)))
+                StrColumn = StrColumn & "Gender," : StrInsert = StrInsert & "@Gender," : CMD1.Parameters.AddWithValue("@Gender", UCase(Trim(CboGender.Text)))
                 StrColumn = StrColumn & "AgentCode," : StrInsert = StrInsert & Val(Mid(cboAgent.Text, InStr(Trim(cboAgent.Text), "`") + 1)) & ","
-                StrColumn = StrColumn & "AreaCode," : StrInsert = StrInsert & "'" & Trim(Mid(CboAreaMaster.Text, InStr(Trim(CboAreaMaster.Text), "`") + 1)) & "',"
+                StrColumn = StrColumn & "AreaCode," : StrInsert = StrInsert & "@AreaCode," : CMD1.Parameters.AddWithValue("@AreaCode", Trim(Mid(CboAreaMaster.Text, InStr(Trim(CboAreaMaster.Text), "`") + 1)))
                 StrColumn = StrColumn & "baddebts," : StrInsert = StrInsert & "'" & IIf(chkBadDebts.Checked = True, "Y", "N") & "',"
-                StrColumn = StrColumn & "baddebtsReason," : StrInsert = StrInsert & "'" & Trim(TxtBadDebtsRemarks.Text) & "',"
+                StrColumn = StrColumn & "baddebtsReason," : StrInsert = StrInsert & "@baddebtsReason," : CMD1.Parameters.AddWithValue("@baddebtsReason", Trim(TxtBadDebtsRemarks.Text))
                 If chkBadDebts.Checked Then
                     StrColumn = StrColumn & "RefundDateTime," : StrInsert = StrInsert & "'" & Format(DtpBadDebtsDate.Value, "dd/MMM/yyyy") & "',"
                 Else
@@ -101,7 +101,7 @@ Partial Public Class FrmSubsriptionMaster
                 StrColumn = StrColumn & "upstaff," : StrInsert = StrInsert & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ","
                 StrColumn = StrColumn & "uptime," : StrInsert = StrInsert & "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',"
                 StrColumn = StrColumn & "edi," : StrInsert = StrInsert & "'N',"
-                StrColumn = StrColumn & "PanNo," : StrInsert = StrInsert & "'" & UCase(Trim(TxtPanNo.Text)) & "',"
+                StrColumn = StrColumn & "PanNo," : StrInsert = StrInsert & "@PanNo," : CMD1.Parameters.AddWithValue("@PanNo", UCase(Trim(TxtPanNo.Text)))
                 StrColumn = StrColumn & "de," : StrInsert = StrInsert & "'N',"
                 StrColumn = StrColumn & "sms," : If chkSms.Checked Then StrInsert = StrInsert & "'Y'," Else StrInsert = StrInsert & "'N',"
 
@@ -116,16 +116,16 @@ Partial Public Class FrmSubsriptionMaster
                 End If
                 StrColumn = StrColumn & "Branch," : StrInsert = StrInsert & Val(DefaultBranch) & ","
                 If UCase(Trim(compcode)) = "SRR59" Then
-                    StrColumn = StrColumn & "MemberNo," : StrInsert = StrInsert & "'" & UCase(Trim(TxtMemberNo.Text)) & "',"
-                    StrColumn = StrColumn & "MemberEmployeeNo," : StrInsert = StrInsert & "'" & UCase(Trim(TxtEmployeeNo.Text)) & "',"
-                    StrColumn = StrColumn & "MemberClass," : StrInsert = StrInsert & "'" & UCase(Trim(CboClass.Text)) & "',"
-                    StrColumn = StrColumn & "MemberOrganisation," : StrInsert = StrInsert & "'" & UCase(Trim(CboOrganisation.Text)) & "',"
+                    StrColumn = StrColumn & "MemberNo," : StrInsert = StrInsert & "@MemberNo," : CMD1.Parameters.AddWithValue("@MemberNo", UCase(Trim(TxtMemberNo.Text)))
+                    StrColumn = StrColumn & "MemberEmployeeNo," : StrInsert = StrInsert & "@MemberEmployeeNo," : CMD1.Parameters.AddWithValue("@MemberEmployeeNo", UCase(Trim(TxtEmployeeNo.Text)))
+                    StrColumn = StrColumn & "MemberClass," : StrInsert = StrInsert & "@MemberClass," : CMD1.Parameters.AddWithValue("@MemberClass", UCase(Trim(CboClass.Text)))
+                    StrColumn = StrColumn & "MemberOrganisation," : StrInsert = StrInsert & "@MemberOrganisation," : CMD1.Parameters.AddWithValue("@MemberOrganisation", UCase(Trim(CboOrganisation.Text)))
                     StrColumn = StrColumn & "MemberDepositAmt," : StrInsert = StrInsert & Format(Val(TxtDepositAmt.Text), "0.00") & ","
                     StrColumn = StrColumn & "MemberJDate," : StrInsert = StrInsert & "'" & Format(DtpJDate.Value, "dd/MMM/yyyy") & "',"
                 Else
-                    StrColumn = StrColumn & "EmployeeNo," : StrInsert = StrInsert & "'" & UCase(Trim(TxtMemNo.Text)) & "',"
-                    StrColumn = StrColumn & "MemberEmployeeNo," : StrInsert = StrInsert & "'" & UCase(Trim(TxtFamilyNo.Text)) & "',"
-                    StrColumn = StrColumn & "MemberNo," : StrInsert = StrInsert & "'" & UCase(Trim(TxtCoverNo.Text)) & "',"
+                    StrColumn = StrColumn & "EmployeeNo," : StrInsert = StrInsert & "@EmployeeNo," : CMD1.Parameters.AddWithValue("@EmployeeNo", UCase(Trim(TxtMemNo.Text)))
+                    StrColumn = StrColumn & "MemberEmployeeNo," : StrInsert = StrInsert & "@MemberEmployeeNo," : CMD1.Parameters.AddWithValue("@MemberEmployeeNo", UCase(Trim(TxtFamilyNo.Text)))
+                    StrColumn = StrColumn & "MemberNo," : StrInsert = StrInsert & "@MemberNo," : CMD1.Parameters.AddWithValue("@MemberNo", UCase(Trim(TxtCoverNo.Text)))
                     StrColumn = StrColumn & "MemberJDate," : StrInsert = StrInsert & "'" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "',"
                 End If
                 StrColumn = StrColumn & "CusOrder," : StrInsert = StrInsert & Val(TxtRollNo.Text) & ","
@@ -133,7 +133,7 @@ Partial Public Class FrmSubsriptionMaster
                 StrColumn = StrColumn & "Cuscode"
 
                 On Error GoTo L1
-                CMD1 = New SqlClient.SqlCommand("Select * from code", MainCon)
+                CMD1.Connection = MainCon : CMD1.CommandText = "Select * from code"
                 MRS1 = SKDATA("select * from code", MainCon)
                 cuscode = 1
                 If MRS1.Read Then
@@ -187,21 +187,21 @@ L0:
                 StrInsert = StrInsert & "," & "'" & Val(cuscode) & ".jpg'"
                 StrColumn = StrColumn & ",Oper_ShName" : StrInsert = StrInsert & "," & cuscode
                 CMD1.CommandText = "insert into Customer(" & StrColumn & ") values (" & StrInsert & ")" : CMD1.ExecuteNonQuery()
-                StrColumn = "cusnameT," : StrInsert = "N'" & Trim(TxtNameT.Text) & "',"
-                StrColumn = StrColumn & "InitialT," : StrInsert = StrInsert & "N'" & Trim(TxtinitialT.Text) & "',"
-                StrColumn = StrColumn & "SalutationT," : StrInsert = StrInsert & "N'" & Trim(CboSalutationT.Text) & "',"
-                StrColumn = StrColumn & "sofT," : StrInsert = StrInsert & "N'" & Trim(TxtSoT.Text) & "',"
-                StrColumn = StrColumn & "doornoT," : StrInsert = StrInsert & "N'" & Trim(TxtDoorNoT.Text) & "',"
-                StrColumn = StrColumn & "add1T," : StrInsert = StrInsert & "N'" & Trim(TxtAddress1T.Text) & "',"
-                StrColumn = StrColumn & "add2T," : StrInsert = StrInsert & "N'" & Trim(TxtAddress2T.Text) & "',"
-                StrColumn = StrColumn & "add3T," : StrInsert = StrInsert & "N'" & Trim(TxtAddress3T.Text) & "',"
-                StrColumn = StrColumn & "areaT," : StrInsert = StrInsert & "N'" & Trim(CboAreaT.Text) & "',"
-                StrColumn = StrColumn & "cityT," : StrInsert = StrInsert & "N'" & Trim(CboCityT.Text) & "',"
-                StrColumn = StrColumn & "StateT," : StrInsert = StrInsert & "N'" & Trim(CboStateT.Text) & "',"
-                StrColumn = StrColumn & "DistrictT," : StrInsert = StrInsert & "N'" & Trim(CboDistrictT.Text) & "',"
-                StrColumn = StrColumn & "TalucaT," : StrInsert = StrInsert & "N'" & Trim(CboTalucaT.Text) & "',"
-                StrColumn = StrColumn & "CountryT," : StrInsert = StrInsert & "N'" & Trim(CboCountryT.Text) & "',"
-                StrColumn = StrColumn & "pincodeT," : StrInsert = StrInsert & "N'" & Trim(TxtPincodeT.Text) & "',"
+                StrColumn = "cusnameT," : StrInsert = "@cusnameT," : CMD1.Parameters.AddWithValue("@cusnameT", Trim(TxtNameT.Text))
+                StrColumn = StrColumn & "InitialT," : StrInsert = StrInsert & "@InitialT," : CMD1.Parameters.AddWithValue("@InitialT", Trim(TxtinitialT.Text))
+                StrColumn = StrColumn & "SalutationT," : StrInsert = StrInsert & "@SalutationT," : CMD1.Parameters.AddWithValue("@SalutationT", Trim(CboSalutationT.Text))
+                StrColumn = StrColumn & "sofT," : StrInsert = StrInsert & "@sofT," : CMD1.Parameters.AddWithValue("@sofT", Trim(TxtSoT.Text))
+                StrColumn = StrColumn & "doornoT," : StrInsert = StrInsert & "@doornoT," : CMD1.Parameters.AddWithValue("@doornoT", Trim(TxtDoorNoT.Text))
+                StrColumn = StrColumn & "add1T," : StrInsert = StrInsert & "@add1T," : CMD1.Parameters.AddWithValue("@add1T", Trim(TxtAddress1T.Text))
+                StrColumn = StrColumn & "add2T," : StrInsert = StrInsert & "@add2T," : CMD1.Parameters.AddWithValue("@add2T", Trim(TxtAddress2T.Text))
+                StrColumn = StrColumn & "add3T," : StrInsert = StrInsert & "@add3T," : CMD1.Parameters.AddWithValue("@add3T", Trim(TxtAddress3T.Text))
+                StrColumn = StrColumn & "areaT," : StrInsert = StrInsert & "@areaT," : CMD1.Parameters.AddWithValue("@areaT", Trim(CboAreaT.Text))
+                StrColumn = StrColumn & "cityT," : StrInsert = StrInsert & "@cityT," : CMD1.Parameters.AddWithValue("@cityT", Trim(CboCityT.Text))
+                StrColumn = StrColumn & "StateT," : StrInsert = StrInsert & "@StateT," : CMD1.Parameters.AddWithValue("@StateT", Trim(CboStateT.Text))
+                StrColumn = StrColumn & "DistrictT," : StrInsert = StrInsert & "@DistrictT," : CMD1.Parameters.AddWithValue("@DistrictT", Trim(CboDistrictT.Text))
+                StrColumn = StrColumn & "TalucaT," : StrInsert = StrInsert & "@TalucaT," : CMD1.Parameters.AddWithValue("@TalucaT", Trim(CboTalucaT.Text))
+                StrColumn = StrColumn & "CountryT," : StrInsert = StrInsert & "@CountryT," : CMD1.Parameters.AddWithValue("@CountryT", Trim(CboCountryT.Text))
+                StrColumn = StrColumn & "pincodeT," : StrInsert = StrInsert & "@pincodeT," : CMD1.Parameters.AddWithValue("@pincodeT", Trim(TxtPincodeT.Text))
                 StrColumn = StrColumn & "updated," : StrInsert = StrInsert & "'" & Now.ToString("dd/MMM/yyyy") & "',"
                 StrColumn = StrColumn & "upstaff," : StrInsert = StrInsert & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ","
                 StrColumn = StrColumn & "uptime," : StrInsert = StrInsert & "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',"
@@ -216,16 +216,16 @@ L0:
                             If Trim(.Items(J).SubItems(1).Text) = "" And Trim(.Items(J).SubItems(2).Text) = "" And Trim(.Items(J).SubItems(3).Text) = "" And Trim(.Items(J).SubItems(4).Text) = "" And Trim(.Items(J).SubItems(5).Text) = "" And Trim(.Items(J).SubItems(6).Text) = "" Then
                             Else
                                 PStrColumn = "Cuscode," : PStrInsert = cuscode & ","
-                                PStrColumn = PStrColumn & "Person," : PStrInsert = PStrInsert & "'" & UCase(Trim(.Items(J).SubItems(3).Text)) & "',"
-                                PStrColumn = PStrColumn & "Personname," : PStrInsert = PStrInsert & "'" & UCase(Trim(.Items(J).SubItems(1).Text)) & "',"
-                                PStrColumn = PStrColumn & "BloodGroup," : PStrInsert = PStrInsert & "'" & UCase(Trim(.Items(J).SubItems(4).Text)) & "',"
-                                If Trim(.Items(J).SubItems(6).Text) <> "" And IsDate(Trim(.Items(J).SubItems(6).Text)) = True Then PStrColumn = PStrColumn & "WeddingDate," : PStrInsert = PStrInsert & "'" & Trim(.Items(J).SubItems(6).Text) & "',"
-                                If Trim(.Items(J).SubItems(2).Text) <> "" And IsDate(Trim(.Items(J).SubItems(2).Text)) = True Then PStrColumn = PStrColumn & "DateOfBirth," : PStrInsert = PStrInsert & "'" & Trim(.Items(J).SubItems(2).Text) & "',"
-                                PStrColumn = PStrColumn & "Occupation," : PStrInsert = PStrInsert & "'" & UCase(Trim(.Items(J).SubItems(5).Text)) & "',"
-                                PStrColumn = PStrColumn & "SalutationD," : PStrInsert = PStrInsert & "'" & UCase(Trim(.Items(J).SubItems(7).Text)) & "',"
-                                PStrColumn = PStrColumn & "GenderD," : PStrInsert = PStrInsert & "'" & UCase(Trim(.Items(J).SubItems(9).Text)) & "',"
-                                PStrColumn = PStrColumn & "InitialD," : PStrInsert = PStrInsert & "'" & Trim(.Items(J).SubItems(14).Text) & "',"
-                                PStrColumn = PStrColumn & "Relationof," : PStrInsert = PStrInsert & "'" & Trim(.Items(J).SubItems(15).Text) & "',"
+                                PStrColumn = PStrColumn & "Person," : PStrInsert = PStrInsert & "@Person" & J & "," : CMD1.Parameters.AddWithValue("@Person" & J, UCase(Trim(.Items(J).SubItems(3).Text)))
+                                PStrColumn = PStrColumn & "Personname," : PStrInsert = PStrInsert & "@Personname" & J & "," : CMD1.Parameters.AddWithValue("@Personname" & J, UCase(Trim(.Items(J).SubItems(1).Text)))
+                                PStrColumn = PStrColumn & "BloodGroup," : PStrInsert = PStrInsert & "@BloodGroup" & J & "," : CMD1.Parameters.AddWithValue("@BloodGroup" & J, UCase(Trim(.Items(J).SubItems(4).Text)))
+                                If Trim(.Items(J).SubItems(6).Text) <> "" And IsDate(Trim(.Items(J).SubItems(6).Text)) = True Then PStrColumn = PStrColumn & "WeddingDate," : PStrInsert = PStrInsert & "@WeddingDate" & J & "," : CMD1.Parameters.AddWithValue("@WeddingDate" & J, Trim(.Items(J).SubItems(6).Text))
+                                If Trim(.Items(J).SubItems(2).Text) <> "" And IsDate(Trim(.Items(J).SubItems(2).Text)) = True Then PStrColumn = PStrColumn & "DateOfBirth," : PStrInsert = PStrInsert & "@DateOfBirth" & J & "," : CMD1.Parameters.AddWithValue("@DateOfBirth" & J, Trim(.Items(J).SubItems(2).Text))
+                                PStrColumn = PStrColumn & "Occupation," : PStrInsert = PStrInsert & "@Occupation" & J & "," : CMD1.Parameters.AddWithValue("@Occupation" & J, UCase(Trim(.Items(J).SubItems(5).Text)))
+                                PStrColumn = PStrColumn & "SalutationD," : PStrInsert = PStrInsert & "@SalutationD" & J & "," : CMD1.Parameters.AddWithValue("@SalutationD" & J, UCase(Trim(.Items(J).SubItems(7).Text)))
+                                PStrColumn = PStrColumn & "GenderD," : PStrInsert = PStrInsert & "@GenderD" & J & "," : CMD1.Parameters.AddWithValue("@GenderD" & J, UCase(Trim(.Items(J).SubItems(9).Text)))
+                                PStrColumn = PStrColumn & "InitialD," : PStrInsert = PStrInsert & "@InitialD" & J & "," : CMD1.Parameters.AddWithValue("@InitialD" & J, Trim(.Items(J).SubItems(14).Text))
+                                PStrColumn = PStrColumn & "Relationof," : PStrInsert = PStrInsert & "@Relationof" & J & "," : CMD1.Parameters.AddWithValue("@Relationof" & J, Trim(.Items(J).SubItems(15).Text))
                                 PStrColumn = PStrColumn & "updated," : PStrInsert = PStrInsert & "'" & Now.ToString("dd/MMM/yyyy") & "',"
                                 PStrColumn = PStrColumn & "upstaff," : PStrInsert = PStrInsert & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ","
                                 PStrColumn = PStrColumn & "uptime," : PStrInsert = PStrInsert & "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',"
@@ -248,35 +248,35 @@ L1:
                 End If
                 CmdAdd.Focus()
             ElseIf ad = 2 Then
-                StrColumn = "cusname='" & UCase(Trim(TxtName.Text)) & "',"
-                StrColumn = StrColumn & "initial='" & Trim(Txtinitial.Text) & "',"
-                StrColumn = StrColumn & "Salutation='" & Trim(CboSalutation.Text) & "',"
-                StrColumn = StrColumn & "sof='" & UCase(Trim(TxtSo.Text)) & "',"
-                StrColumn = StrColumn & "cof='" & UCase(Trim(TxtCo.Text)) & "',"
-                StrColumn = StrColumn & "doorno='" & UCase(Trim(TxtDoorNo.Text)) & "',"
-                StrColumn = StrColumn & "add1='" & UCase(Trim(TxtAddress1.Text)) & "',"
-                StrColumn = StrColumn & "add2='" & UCase(Trim(TxtAddress2.Text)) & "',"
-                StrColumn = StrColumn & "add3='" & UCase(Trim(TxtAddress3.Text)) & "',"
-                StrColumn = StrColumn & "area='" & UCase(Trim(CboArea.Text)) & "',"
-                StrColumn = StrColumn & "city='" & UCase(Trim(CboCity.Text)) & "',"
-                StrColumn = StrColumn & "State='" & UCase(Trim(CboState.Text)) & "',"
-                StrColumn = StrColumn & "District='" & UCase(Trim(CboDistrict.Text)) & "',"
-                StrColumn = StrColumn & "Taluca='" & UCase(Trim(CboTaluca.Text)) & "',"
-                StrColumn = StrColumn & "Country='" & UCase(Trim(CboCountry.Text)) & "',"
-                StrColumn = StrColumn & "pincode='" & UCase(Trim(TxtPincode.Text)) & "',"
-                StrColumn = StrColumn & "phone='" & UCase(Trim(TxtPhone.Text)) & "',"
-                StrColumn = StrColumn & "cell='" & UCase(Trim(TxtCellNo.Text)) & "',"
-                StrColumn = StrColumn & "email='" & Trim(TxtEmail.Text) & "',"
-                StrColumn = StrColumn & "AadharNo='" & UCase(Trim(TxtAdharNo.Text)) & "',"
-                StrColumn = StrColumn & "GSTNos='" & UCase(Trim(TxtGSTNo.Text)) & "',"
-                StrColumn = StrColumn & "PanNo='" & UCase(Trim(TxtPanNo.Text)) & "',"
-                StrColumn = StrColumn & "category='" & UCase(Trim(CboCategory.Text)) & "',"
-                StrColumn = StrColumn & "religion='" & UCase(Trim(CboReligion.Text)) & "',"
-                StrColumn = StrColumn & "Gender='" & UCase(Trim(CboGender.Text)) & "',"
+                StrColumn = "cusname=@cusname," : CMD1.Parameters.AddWithValue("@cusname", UCase(Trim(TxtName.Text)))
+                StrColumn = StrColumn & "initial=@initial," : CMD1.Parameters.AddWithValue("@initial", Trim(Txtinitial.Text))
+                StrColumn = StrColumn & "Salutation=@Salutation," : CMD1.Parameters.AddWithValue("@Salutation", Trim(CboSalutation.Text))
+                StrColumn = StrColumn & "sof=@sof," : CMD1.Parameters.AddWithValue("@sof", UCase(Trim(TxtSo.Text)))
+                StrColumn = StrColumn & "cof=@cof," : CMD1.Parameters.AddWithValue("@cof", UCase(Trim(TxtCo.Text)))
+                StrColumn = StrColumn & "doorno=@doorno," : CMD1.Parameters.AddWithValue("@doorno", UCase(Trim(TxtDoorNo.Text)))
+                StrColumn = StrColumn & "add1=@add1," : CMD1.Parameters.AddWithValue("@add1", UCase(Trim(TxtAddress1.Text)))
+                StrColumn = StrColumn & "add2=@add2," : CMD1.Parameters.AddWithValue("@add2", UCase(Trim(TxtAddress2.Text)))
+                StrColumn = StrColumn & "add3=@add3," : CMD1.Parameters.AddWithValue("@add3", UCase(Trim(TxtAddress3.Text)))
+                StrColumn = StrColumn & "area=@area," : CMD1.Parameters.AddWithValue("@area", UCase(Trim(CboArea.Text)))
+                StrColumn = StrColumn & "city=@city," : CMD1.Parameters.AddWithValue("@city", UCase(Trim(CboCity.Text)))
+                StrColumn = StrColumn & "State=@State," : CMD1.Parameters.AddWithValue("@State", UCase(Trim(CboState.Text)))
+                StrColumn = StrColumn & "District=@District," : CMD1.Parameters.AddWithValue("@District", UCase(Trim(CboDistrict.Text)))
+                StrColumn = StrColumn & "Taluca=@Taluca," : CMD1.Parameters.AddWithValue("@Taluca", UCase(Trim(CboTaluca.Text)))
+                StrColumn = StrColumn & "Country=@Country," : CMD1.Parameters.AddWithValue("@Country", UCase(Trim(CboCountry.Text)))
+                StrColumn = StrColumn & "pincode=@pincode," : CMD1.Parameters.AddWithValue("@pincode", UCase(Trim(TxtPincode.Text)))
+                StrColumn = StrColumn & "phone=@phone," : CMD1.Parameters.AddWithValue("@phone", UCase(Trim(TxtPhone.Text)))
+                StrColumn = StrColumn & "cell=@cell," : CMD1.Parameters.AddWithValue("@cell", UCase(Trim(TxtCellNo.Text)))
+                StrColumn = StrColumn & "email=@email," : CMD1.Parameters.AddWithValue("@email", Trim(TxtEmail.Text))
+                StrColumn = StrColumn & "AadharNo=@AadharNo," : CMD1.Parameters.AddWithValue("@AadharNo", UCase(Trim(TxtAdharNo.Text)))
+                StrColumn = StrColumn & "GSTNos=@GSTNos," : CMD1.Parameters.AddWithValue("@GSTNos", UCase(Trim(TxtGSTNo.Text)))
+                StrColumn = StrColumn & "PanNo=@PanNo," : CMD1.Parameters.AddWithValue("@PanNo", UCase(Trim(TxtPanNo.Text)))
+                StrColumn = StrColumn & "category=@category," : CMD1.Parameters.AddWithValue("@category", UCase(Trim(CboCategory.Text)))
+                StrColumn = StrColumn & "religion=@religion," : CMD1.Parameters.AddWithValue("@religion", UCase(Trim(CboReligion.Text)))
+                StrColumn = StrColumn & "Gender=@Gender," : CMD1.Parameters.AddWithValue("@Gender", UCase(Trim(CboGender.Text)))
                 StrColumn = StrColumn & "baddebts='" & IIf(chkBadDebts.Checked = True, "Y", "N") & "',"
                 StrColumn = StrColumn & "AgentCode=" & Val(Mid(cboAgent.Text, InStr(Trim(cboAgent.Text), "`") + 1)) & ","
-                StrColumn = StrColumn & "AreaCode='" & Trim(Mid(CboAreaMaster.Text, InStr(Trim(CboAreaMaster.Text), "`") + 1)) & "',"
-                StrColumn = StrColumn & "baddebtsReason='" & Trim(TxtBadDebtsRemarks.Text) & "',"
+                StrColumn = StrColumn & "AreaCode=@AreaCode," : CMD1.Parameters.AddWithValue("@AreaCode", Trim(Mid(CboAreaMaster.Text, InStr(Trim(CboAreaMaster.Text), "`") + 1)))
+                StrColumn = StrColumn & "baddebtsReason=@baddebtsReason," : CMD1.Parameters.AddWithValue("@baddebtsReason", Trim(TxtBadDebtsRemarks.Text))
                 If chkBadDebts.Checked Then
                     StrColumn = StrColumn & "RefundDateTime='" & Format(DtpBadDebtsDate.Value, "dd/MMM/yyyy") & "',"
                 Else
@@ -290,17 +290,17 @@ L1:
                 StrColumn = StrColumn & "Edistaff="
                 StrColumn = StrColumn & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ","
                 If UCase(Trim(compcode)) = "SRR59" Then
-                    StrColumn = StrColumn & "MemberNo='" & UCase(Trim(TxtMemberNo.Text)) & "',"
-                    StrColumn = StrColumn & "MemberEmployeeNo='" & UCase(Trim(TxtEmployeeNo.Text)) & "',"
-                    StrColumn = StrColumn & "MemberClass='" & UCase(Trim(CboClass.Text)) & "',"
-                    StrColumn = StrColumn & "MemberOrganisation='" & UCase(Trim(CboOrganisation.Text)) & "',"
+                    StrColumn = StrColumn & "MemberNo=@MemberNo," : CMD1.Parameters.AddWithValue("@MemberNo", UCase(Trim(TxtMemberNo.Text)))
+                    StrColumn = StrColumn & "MemberEmployeeNo=@MemberEmployeeNo," : CMD1.Parameters.AddWithValue("@MemberEmployeeNo", UCase(Trim(TxtEmployeeNo.Text)))
+                    StrColumn = StrColumn & "MemberClass=@MemberClass," : CMD1.Parameters.AddWithValue("@MemberClass", UCase(Trim(CboClass.Text)))
+                    StrColumn = StrColumn & "MemberOrganisation=@MemberOrganisation," : CMD1.Parameters.AddWithValue("@MemberOrganisation", UCase(Trim(CboOrganisation.Text)))
                     StrColumn = StrColumn & "MemberDepositAmt=" & Format(Val(TxtDepositAmt.Text), "0.00") & ","
                     StrColumn = StrColumn & "MemberJDate='" & Format(DtpJDate.Value, "dd/MMM/yyyy") & "',"
                 Else
 
-                    StrColumn = StrColumn & "EmployeeNo='" & UCase(Trim(TxtMemNo.Text)) & "',"
-                    StrColumn = StrColumn & "MemberNo='" & UCase(Trim(TxtCoverNo.Text)) & "',"
-                    StrColumn = StrColumn & "MemberEmployeeNo='" & UCase(Trim(TxtFamilyNo.Text)) & "',"
+                    StrColumn = StrColumn & "EmployeeNo=@EmployeeNo," : CMD1.Parameters.AddWithValue("@EmployeeNo", UCase(Trim(TxtMemNo.Text)))
+                    StrColumn = StrColumn & "MemberNo=@MemberNo," : CMD1.Parameters.AddWithValue("@MemberNo", UCase(Trim(TxtCoverNo.Text)))
+                    StrColumn = StrColumn & "MemberEmployeeNo=@MemberEmployeeNo," : CMD1.Parameters.AddWithValue("@MemberEmployeeNo", UCase(Trim(TxtFamilyNo.Text)))
                     StrColumn = StrColumn & "MemberJDate='" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "',"
                 End If
 
@@ -346,27 +346,27 @@ L1:
                 End If
                 StrColumn = StrColumn & Val(Ecuscode) & ".jpg'," : StrColumn = StrColumn & "WholeSaleRate=" & Val(Trim(Mid(cbowholesalerate.Text, InStr(Trim(cbowholesalerate.Text), "`") + 1)))
                 On Error GoTo 1
-                CMD1 = New SqlClient.SqlCommand("Select * from code", MainCon)
+                CMD1.Connection = MainCon : CMD1.CommandText = "Select * from code"
                 MRS1 = SKDATA("select * from code", MainCon)
                 If Not MRS1.IsClosed Then MRS1.Close()
                 TRANS = MainCon.BeginTransaction
                 CMD1.Transaction = TRANS
                 CMD1.CommandText = "update Customer set " & StrColumn & " where cuscode=" & Ecuscode : CMD1.ExecuteNonQuery()
-                StrColumn = "cusnameT=N'" & Trim(TxtNameT.Text) & "',"
-                StrColumn = StrColumn & "InitialT=N'" & Trim(TxtinitialT.Text) & "',"
-                StrColumn = StrColumn & "SalutationT=N'" & Trim(CboSalutationT.Text) & "',"
-                StrColumn = StrColumn & "sofT=N'" & Trim(TxtSoT.Text) & "',"
-                StrColumn = StrColumn & "doornoT=N'" & Trim(TxtDoorNoT.Text) & "',"
-                StrColumn = StrColumn & "add1T=N'" & Trim(TxtAddress1T.Text) & "',"
-                StrColumn = StrColumn & "add2T=N'" & Trim(TxtAddress2T.Text) & "',"
-                StrColumn = StrColumn & "add3T=N'" & Trim(TxtAddress3T.Text) & "',"
-                StrColumn = StrColumn & "areaT=N'" & Trim(CboAreaT.Text) & "',"
-                StrColumn = StrColumn & "cityT=N'" & Trim(CboCityT.Text) & "',"
-                StrColumn = StrColumn & "StateT=N'" & Trim(CboStateT.Text) & "',"
-                StrColumn = StrColumn & "DistrictT=N'" & Trim(CboDistrictT.Text) & "',"
-                StrColumn = StrColumn & "TalucaT=N'" & Trim(CboTalucaT.Text) & "',"
-                StrColumn = StrColumn & "CountryT=N'" & Trim(CboCountryT.Text) & "',"
-                StrColumn = StrColumn & "pincodeT=N'" & Trim(TxtPincodeT.Text) & "',"
+                StrColumn = "cusnameT=@cusnameT," : CMD1.Parameters.AddWithValue("@cusnameT", Trim(TxtNameT.Text))
+                StrColumn = StrColumn & "InitialT=@InitialT," : CMD1.Parameters.AddWithValue("@InitialT", Trim(TxtinitialT.Text))
+                StrColumn = StrColumn & "SalutationT=@SalutationT," : CMD1.Parameters.AddWithValue("@SalutationT", Trim(CboSalutationT.Text))
+                StrColumn = StrColumn & "sofT=@sofT," : CMD1.Parameters.AddWithValue("@sofT", Trim(TxtSoT.Text))
+                StrColumn = StrColumn & "doornoT=@doornoT," : CMD1.Parameters.AddWithValue("@doornoT", Trim(TxtDoorNoT.Text))
+                StrColumn = StrColumn & "add1T=@add1T," : CMD1.Parameters.AddWithValue("@add1T", Trim(TxtAddress1T.Text))
+                StrColumn = StrColumn & "add2T=@add2T," : CMD1.Parameters.AddWithValue("@add2T", Trim(TxtAddress2T.Text))
+                StrColumn = StrColumn & "add3T=@add3T," : CMD1.Parameters.AddWithValue("@add3T", Trim(TxtAddress3T.Text))
+                StrColumn = StrColumn & "areaT=@areaT," : CMD1.Parameters.AddWithValue("@areaT", Trim(CboAreaT.Text))
+                StrColumn = StrColumn & "cityT=@cityT," : CMD1.Parameters.AddWithValue("@cityT", Trim(CboCityT.Text))
+                StrColumn = StrColumn & "StateT=@StateT," : CMD1.Parameters.AddWithValue("@StateT", Trim(CboStateT.Text))
+                StrColumn = StrColumn & "DistrictT=@DistrictT," : CMD1.Parameters.AddWithValue("@DistrictT", Trim(CboDistrictT.Text))
+                StrColumn = StrColumn & "TalucaT=@TalucaT," : CMD1.Parameters.AddWithValue("@TalucaT", Trim(CboTalucaT.Text))
+                StrColumn = StrColumn & "CountryT=@CountryT," : CMD1.Parameters.AddWithValue("@CountryT", Trim(CboCountryT.Text))
+                StrColumn = StrColumn & "pincodeT=@pincodeT," : CMD1.Parameters.AddWithValue("@pincodeT", Trim(TxtPincodeT.Text))
                 StrColumn = StrColumn & "Edidated='" & Now.ToString("dd/MMM/yyyy") & "',"
                 StrColumn = StrColumn & "editime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',"
                 StrColumn = StrColumn & "edi='Y',"
@@ -385,7 +385,7 @@ L1:
                     StrColumn = StrColumn & "updated," : StrInsert = StrInsert & "'" & Now.ToString("dd/MMM/yyyy") & "',"
                     StrColumn = StrColumn & "upstaff," : StrInsert = StrInsert & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ","
                     StrColumn = StrColumn & "Node_ID," : StrInsert = StrInsert & "'" & Trim(Node_Id) & "',"
-                    StrColumn = StrColumn & "Remarks," : StrInsert = StrInsert & "'" & Trim(TxtRemarks.Text) & "',"
+                    StrColumn = StrColumn & "Remarks," : StrInsert = StrInsert & "@Remarks," : CMD1.Parameters.AddWithValue("@Remarks", Trim(TxtRemarks.Text))
                     StrColumn = StrColumn & "uptime," : StrInsert = StrInsert & "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',"
                     StrColumn = StrColumn & "edi," : StrInsert = StrInsert & "'N',"
                     StrColumn = StrColumn & "de," : StrInsert = StrInsert & "'N',"
@@ -401,16 +401,16 @@ L1:
                             If Trim(.Items(K).SubItems(1).Text) = "" And Trim(.Items(K).SubItems(2).Text) = "" And Trim(.Items(K).SubItems(3).Text) = "" And Trim(.Items(K).SubItems(4).Text) = "" And Trim(.Items(K).SubItems(5).Text) = "" And Trim(.Items(K).SubItems(6).Text) = "" Then
                             Else
                                 PStrColumn = "Cuscode," : PStrInsert = Ecuscode & ","
-                                PStrColumn = PStrColumn & "Person," : PStrInsert = PStrInsert & "'" & UCase(Trim(.Items(K).SubItems(3).Text)) & "',"
-                                PStrColumn = PStrColumn & "Personname," : PStrInsert = PStrInsert & "'" & UCase(Trim(.Items(K).SubItems(1).Text)) & "',"
-                                PStrColumn = PStrColumn & "BloodGroup," : PStrInsert = PStrInsert & "'" & UCase(Trim(.Items(K).SubItems(4).Text)) & "',"
-                                If Trim(.Items(K).SubItems(6).Text) <> "" And IsDate(Trim(.Items(K).SubItems(6).Text)) = True Then PStrColumn = PStrColumn & "WeddingDate," : PStrInsert = PStrInsert & "'" & Trim(.Items(K).SubItems(6).Text) & "',"
-                                If Trim(.Items(K).SubItems(2).Text) <> "" And IsDate(Trim(.Items(K).SubItems(2).Text)) = True Then PStrColumn = PStrColumn & "DateOfBirth," : PStrInsert = PStrInsert & "'" & Trim(.Items(K).SubItems(2).Text) & "',"
-                                PStrColumn = PStrColumn & "Occupation," : PStrInsert = PStrInsert & "'" & UCase(Trim(.Items(K).SubItems(5).Text)) & "',"
-                                PStrColumn = PStrColumn & "SalutationD," : PStrInsert = PStrInsert & "'" & UCase(Trim(.Items(K).SubItems(7).Text)) & "',"
-                                PStrColumn = PStrColumn & "GenderD," : PStrInsert = PStrInsert & "'" & UCase(Trim(.Items(K).SubItems(9).Text)) & "',"
-                                PStrColumn = PStrColumn & "InitialD," : PStrInsert = PStrInsert & "'" & Trim(.Items(K).SubItems(14).Text) & "',"
-                                PStrColumn = PStrColumn & "Relationof," : PStrInsert = PStrInsert & "'" & Trim(.Items(K).SubItems(15).Text) & "',"
+                                PStrColumn = PStrColumn & "Person," : PStrInsert = PStrInsert & "@Person" & K & "," : CMD1.Parameters.AddWithValue("@Person" & K, UCase(Trim(.Items(K).SubItems(3).Text)))
+                                PStrColumn = PStrColumn & "Personname," : PStrInsert = PStrInsert & "@Personname" & K & "," : CMD1.Parameters.AddWithValue("@Personname" & K, UCase(Trim(.Items(K).SubItems(1).Text)))
+                                PStrColumn = PStrColumn & "BloodGroup," : PStrInsert = PStrInsert & "@BloodGroup" & K & "," : CMD1.Parameters.AddWithValue("@BloodGroup" & K, UCase(Trim(.Items(K).SubItems(4).Text)))
+                                If Trim(.Items(K).SubItems(6).Text) <> "" And IsDate(Trim(.Items(K).SubItems(6).Text)) = True Then PStrColumn = PStrColumn & "WeddingDate," : PStrInsert = PStrInsert & "@WeddingDate" & K & "," : CMD1.Parameters.AddWithValue("@WeddingDate" & K, Trim(.Items(K).SubItems(6).Text))
+                                If Trim(.Items(K).SubItems(2).Text) <> "" And IsDate(Trim(.Items(K).SubItems(2).Text)) = True Then PStrColumn = PStrColumn & "DateOfBirth," : PStrInsert = PStrInsert & "@DateOfBirth" & K & "," : CMD1.Parameters.AddWithValue("@DateOfBirth" & K, Trim(.Items(K).SubItems(2).Text))
+                                PStrColumn = PStrColumn & "Occupation," : PStrInsert = PStrInsert & "@Occupation" & K & "," : CMD1.Parameters.AddWithValue("@Occupation" & K, UCase(Trim(.Items(K).SubItems(5).Text)))
+                                PStrColumn = PStrColumn & "SalutationD," : PStrInsert = PStrInsert & "@SalutationD" & K & "," : CMD1.Parameters.AddWithValue("@SalutationD" & K, UCase(Trim(.Items(K).SubItems(7).Text)))
+                                PStrColumn = PStrColumn & "GenderD," : PStrInsert = PStrInsert & "@GenderD" & K & "," : CMD1.Parameters.AddWithValue("@GenderD" & K, UCase(Trim(.Items(K).SubItems(9).Text)))
+                                PStrColumn = PStrColumn & "InitialD," : PStrInsert = PStrInsert & "@InitialD" & K & "," : CMD1.Parameters.AddWithValue("@InitialD" & K, Trim(.Items(K).SubItems(14).Text))
+                                PStrColumn = PStrColumn & "Relationof," : PStrInsert = PStrInsert & "@Relationof" & K & "," : CMD1.Parameters.AddWithValue("@Relationof" & K, Trim(.Items(K).SubItems(15).Text))
                                 PStrColumn = PStrColumn & "updated," : PStrInsert = PStrInsert & "'" & Now.ToString("dd/MMM/yyyy") & "',"
                                 PStrColumn = PStrColumn & "upstaff," : PStrInsert = PStrInsert & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ","
                                 PStrColumn = PStrColumn & "uptime," : PStrInsert = PStrInsert & "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',"
