@@ -431,6 +431,14 @@ Namespace Tests
             Main.CmbParty.Text = "MARY ROSE`102"
             Main.FillOutStandings("")
             CollectionAssert.AreEqual({"MARY ROSE|B2|-300.00|3", "Total||-300.00|"}, rows())
+            ' Transaction mode: an entry a row from the From date (the server's day, which the
+            ' status timer sets), with the days since its bill date.
+            TestProgram.Exec("insert into MemberTrans(CusCode,BillNo,RecIss,Amount,RDate,BillDate) values (102,'B4','I',50,@d,@b)", TranCon, Today, Today.AddDays(-4))
+            Raise(Main.Timer1, "OnTick", EventArgs.Empty)
+            Main.ChkTransaction.Checked = True
+            Dialogs.Answer("No")
+            Main.FillOutStandings("")
+            Assert.AreEqual("B4|4", Main.Msf.Item(1, 7) & "|" & Main.Msf.Item(1, 14), "transaction mode")
         End Sub
 #End Region
     End Class
