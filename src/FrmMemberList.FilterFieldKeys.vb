@@ -41,8 +41,10 @@ Partial Public Class FrmMemberList
                         DtpJoinFrom.Value = Format(Rs10.Item("MemberJDate"), "dd/MMM/yyyy")
                         DtpJoinTo.Value = Format(Rs10.Item("MemberJDate"), "dd/MMM/yyyy")
                     End If
+                    Rs10.Close()
                     DtpJoinFrom.Focus()
                 Else
+                    Rs10.Close()
                     MsgBox("Invalid Member No")
                     ' Leaving here skips the focus move below, so focus stays on the member number
                     ' after the message.

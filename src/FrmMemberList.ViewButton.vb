@@ -678,6 +678,12 @@ Partial Public Class FrmMemberList
                     End If
                     Str = Str & "FamilyNos,CoverNos,CusOrder,Name"
 
+                ElseIf RadioCover.Checked = True Then
+                    Str = Str & "Order by "
+                    If ChkAreaWiseOrder.Checked = True Then
+                        Str = Str & "AreaOrder,"
+                    End If
+                    Str = Str & "CoverNos,FamilyNos,CusOrder,Name"
                 Else
                     Str = Str & "Order by "
                     If ChkAreaWiseOrder.Checked = True Then
@@ -857,8 +863,9 @@ DLL:
         End With
 ' Both the normal path and every runtime error end up here, so the form is always re-enabled and
 ' the wait window always closed. On an error, whatever rows were already added to the grid stay
-' visible, and no message is shown.
+' visible, and the error is shown.
 L1:
+        If Err.Number <> 0 Then MsgBox(Err.Description)
 
         ' Cleanup continues even if closing the connection or the wait window fails.
         On Error Resume Next

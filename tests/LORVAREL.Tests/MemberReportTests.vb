@@ -158,6 +158,9 @@ Namespace Tests
             f.RadioAll.Checked = True
             f.CmdView.PerformClick()
             Assert.AreEqual({"102", "103"}, Column(f.Msf, 1), "cover order 3, 4")
+            TestProgram.Exec("update Customer set CusOrder=9 where CusCode=2", MainCon)
+            f.CmdView.PerformClick()
+            Assert.AreEqual({"102", "103"}, Column(f.Msf, 1), "cover order, not roll order 9, 3")
             Dialogs.Answer("wrong")
             Press(f, "Msf_KeyDown", f.Msf, Keys.F3)
             StringAssert.EndsWith("Invalid Password", Dialogs.Said())
