@@ -276,9 +276,9 @@ Public Class FrmMemberListEdit
                 .Rows.Count += 1
                 .Row = .Rows.Count - 1
                 .Rows.Fixed = 2
-                .Item(.Row, 10) = "Sele" : .Cols(10).Visible = False
-                .Item(.Row, 11) = "Remarks" : If ChkRemarks.Checked = True Then .Cols(11).Visible = True Else .Cols(11).Visible = False
-                .Cols(12).Visible = False
+                .Item(.Row, 11) = "Sele" : .Cols(11).Visible = False
+                .Item(.Row, 12) = "Remarks" : If ChkRemarks.Checked = True Then .Cols(12).Visible = True Else .Cols(12).Visible = False
+                .Cols(10).Visible = False
             End If
             Colsk = .Styles.Add("test")
             Colsk = .Styles.Add("b")
