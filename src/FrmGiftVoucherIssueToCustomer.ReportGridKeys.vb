@@ -77,15 +77,23 @@ Partial Public Class FrmGiftVoucherIssueToCustomer
                 If Len(Trim(ReReason)) < 10 Then MsgBox("Reason Minimum 10 Letters") : Exit Sub
                 With MsfView
                     ' This releases the issued vouchers by clearing the issue fields and setting
-                    ' CusCode back to StaffCode. VoucherTrans is marked only if this update
-                    ' succeeds.
-                    If SKCREATE("Update GiftVoucher set Transfered='',CusCode=StaffCode,CIDate=Null,CIRefNo=Null,CIRecIssNo=Null where isnull(de,'')<>'Y' and isnull(Adjt,'')<>'Y' and CIrefno=" & Val(.Item(.Row, "RefNo") & "") & " and CIRecIssNo=" & Val(.Item(.Row, "RecIssNo") & "") & " and CIBranch=" & Val(.Item(.Row, "Branch") & "") & " and CIYearControl='" & Replace(Trim(.Item(.Row, "YearControl") & ""), "'", "''") & "' and CIDate='" & Format(.Item(.Row, "RDate"), "dd/MMM/yyyy") & "' and CIBillNo='" & Replace(Trim(.Item(.Row, "BillNo") & ""), "'", "''") & "'", MainCon) Then
+                    ' CusCode back to StaffCode. Both updates run in one transaction on TranCon:
+                    ' VoucherTrans is marked only if this update succeeds, and the release is
+                    ' committed only when a VoucherTrans row is marked.
+                    CloseReader(TranCon)
+                    TRANS = TranCon.BeginTransaction
+                    Dim DelCmd As New SqlCommand("Update " & MAINDB & ".Dbo.GiftVoucher set Transfered='',CusCode=StaffCode,CIDate=Null,CIRefNo=Null,CIRecIssNo=Null where isnull(de,'')<>'Y' and isnull(Adjt,'')<>'Y' and CIrefno=" & Val(.Item(.Row, "RefNo") & "") & " and CIRecIssNo=" & Val(.Item(.Row, "RecIssNo") & "") & " and CIBranch=" & Val(.Item(.Row, "Branch") & "") & " and CIYearControl='" & Replace(Trim(.Item(.Row, "YearControl") & ""), "'", "''") & "' and CIDate='" & Format(.Item(.Row, "RDate"), "dd/MMM/yyyy") & "' and CIBillNo='" & Replace(Trim(.Item(.Row, "BillNo") & ""), "'", "''") & "'", TranCon, TRANS)
+                    Try
+                        DelCmd.ExecuteNonQuery()
                         ' This is a soft delete: the row is kept with de='Y', the reason, the
                         ' date, the staff code and the time. The time parts are not padded, so
                         ' 9:05:03 is stored as "9:5:3". Only rows whose EntryPoint is this exact
                         ' text are marked.
-                        If SKCREATE("Update VoucherTrans  set Transfered='',DelReason='" & Replace(Trim(ReReason), "'", "''") & "',de='Y',dedated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where refno=" & Val(.Item(.Row, "RefNo") & "") & " and RecIssNo=" & Val(.Item(.Row, "RecIssNo") & "") & " and Branch=" & Val(.Item(.Row, "Branch") & "") & " and YearControl='" & Replace(Trim(.Item(.Row, "YearControl") & ""), "'", "''") & "' and RDate='" & Format(.Item(.Row, "RDate"), "dd/MMM/yyyy") & "' and cashcountercode='" & Replace(Trim(.Item(.Row, "CashCounterCode") & ""), "'", "''") & "' and node_id='" & Replace(Trim(.Item(.Row, "Node_ID") & ""), "'", "''") & "' and isnull(EntryPoint,'') in('VOUCHER ISSUECUSS') ", TranCon) = True Then blnDeleted = True
-                    End If
+                        DelCmd.CommandText = "Update VoucherTrans  set Transfered='',DelReason='" & Replace(Trim(ReReason), "'", "''") & "',de='Y',dedated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where refno=" & Val(.Item(.Row, "RefNo") & "") & " and RecIssNo=" & Val(.Item(.Row, "RecIssNo") & "") & " and Branch=" & Val(.Item(.Row, "Branch") & "") & " and YearControl='" & Replace(Trim(.Item(.Row, "YearControl") & ""), "'", "''") & "' and RDate='" & Format(.Item(.Row, "RDate"), "dd/MMM/yyyy") & "' and cashcountercode='" & Replace(Trim(.Item(.Row, "CashCounterCode") & ""), "'", "''") & "' and node_id='" & Replace(Trim(.Item(.Row, "Node_ID") & ""), "'", "''") & "' and isnull(EntryPoint,'') in('VOUCHER ISSUECUSS') "
+                        If DelCmd.ExecuteNonQuery() > 0 Then blnDeleted = True
+                    Catch ex As Exception
+                    End Try
+                    If blnDeleted = True Then TRANS.Commit() Else TRANS.Rollback()
                     ' The grid is reloaded only when both updates succeeded; otherwise it is left
                     ' as it was.
                     If blnDeleted = True Then CmdView_Click(CmdView, SKClick) Else MsgBox("Fail")
