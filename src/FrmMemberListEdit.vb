@@ -67,8 +67,8 @@ Public Class FrmMemberListEdit
     End Sub
 
     Private Sub CmdView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdView.Click
-        ' Any error jumps to L0. There the form is enabled again, the connection is closed and the
-        ' wait form is shut, so a failed load never leaves the screen disabled.
+        ' Any error jumps to L0. There it is shown, the form is enabled again, the connection is
+        ' closed and the wait form is shut, so a failed load never leaves the screen disabled.
         On Error GoTo L0
         Dim SqlConnectionObj As New SqlClient.SqlConnection
         FrmPleaseWait.Show()
@@ -404,10 +404,12 @@ Public Class FrmMemberListEdit
                 If RadioLive.Checked = True Then
                     StrSql += " and isnull(C.BadDebts,'')<>'Y' "
                 End If
-                ' Family-wise lists group by family and then cover. The other modes follow the
-                ' roll order first.
+                ' Family-wise lists group by family and then cover, cover-wise lists by cover and
+                ' then family. The member mode follows the roll order first.
                 If RadioFamily.Checked = True Then
                     StrSql += "Order by FamilyNos,CoverNos,CusOrder,Name"
+                ElseIf RadioCover.Checked = True Then
+                    StrSql += "Order by CoverNos,FamilyNos,CusOrder,Name"
                 Else
                     StrSql += "Order by CusOrder,FamilyNos,CoverNos,Name"
                 End If
@@ -425,6 +427,8 @@ Public Class FrmMemberListEdit
                 End If
                 If RadioFamily.Checked = True Then
                     StrSql += "Order by FamilyNos,CoverNos,CusOrder,Name"
+                ElseIf RadioCover.Checked = True Then
+                    StrSql += "Order by CoverNos,FamilyNos,CusOrder,Name"
                 Else
                     StrSql += "Order by CusOrder,FamilyNos,CoverNos,Name"
                 End If
@@ -505,6 +509,7 @@ Public Class FrmMemberListEdit
 
         End With
 L0:
+        If Err.Number <> 0 Then MsgBox(Err.Description)
         On Error Resume Next
         Me.Enabled = True
         ' ConnectionState.Closed is 0, so the connection is closed only when it was actually
@@ -699,8 +704,10 @@ L0:
                         DtpJoinFrom.Value = Format(RsCusMember("MemberJDate"), "dd/MMM/yyyy")
                         DtpJoinTo.Value = Format(RsCusMember("MemberJDate"), "dd/MMM/yyyy")
                     End If
+                    RsCusMember.Close()
                     DtpJoinFrom.Focus()
                 Else
+                    RsCusMember.Close()
                     MsgBox("Invalid Member No") : Exit Sub
                 End If
             End If

@@ -184,6 +184,9 @@ Namespace Tests
         <Test> Public Sub EditedNumbersOfSelectedRowsAreSavedAfterABackup()
             Dim f = OpenMemberListEdit()
             Assert.AreEqual({"101", "102"}, Column(f.Msf, 1), "live members")
+            f.RadioCover.Checked = True
+            f.CmdView.PerformClick()
+            Assert.AreEqual({"102", "101"}, Column(f.Msf, 1), "cover order 3, 5")
             Press(f, "LstCity_KeyDown", f.LstCity, Keys.F1)
             Assert.That(f.LstCity.Items.Cast(Of ListViewItem).Select(Function(i) i.Text), Has.Some.StartsWith("MADURAI"))
             Press(f, "Msf_KeyDown", f.Msf, Keys.F3)
